@@ -1,0 +1,1100 @@
+Option Strict Off
+Option Explicit On
+
+
+Imports CBMDasm3.CDisassemblyUtils
+
+
+Partial Public Class c65816CPU
+
+#Region "65816 Instructions"
+    Private Sub EORDirectPageIndirect()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            ' The operand byte at PC+1 is a pointer into the first 256 bytes of the buffer, low
+            ' byte at the pointer and high byte at pointer+1. For example, operand $20 with $34 at
+            ' $20 and $12 at $21 gives nAddress $1234.
+            Dim byTemp As Byte = m_byBuffer(m_byBuffer(m_PCReg + 1))
+            Dim nAddress As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1) * &H100 + byTemp
+
+            If (m_bGetEffectiveAddress = True) Then
+                ' "X6" pads to six hex digits, so $1234 is shown as 001234.
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                ' Return skips the PC += 2 at the end, so in query mode the program counter stays
+                ' on this instruction.
+                Return
+            End If
+
+            m_nLastInstructionCycles = 5
+
+            If (In8BitEmuMode()) Then
+                ' The mask keeps A within 8 bits in emulation mode.
+                m_AReg = (m_AReg Xor m_byBuffer(nAddress)) And &HFF
+                SetNZFlags(m_AReg)
+            Else
+                ' Without a mask, only the low 8 bits of A can change, since the memory value is 0
+                ' to 255.
+                m_AReg = m_AReg Xor m_byBuffer(nAddress)
+                Set65816Flags(m_AReg)
+                m_nLastInstructionCycles += 1
+            End If
+
+            ' An Integer condition is True when nonzero: one extra cycle whenever the low byte of
+            ' the direct page register is not zero.
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            ' Even when not executing, the PC still moves past the two-byte instruction below.
+            m_nLastInstructionCycles = 0
+        End If
+
+        ' Opcode plus one operand byte.
+        m_PCReg += 2
+    End Sub
+
+    Private Sub STADirectPageIndirect()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim byTemp As Byte = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nAddress As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1) * &H100 + byTemp
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            ' CByte raises OverflowException unless m_AReg is 0 to 255. Only the byte at nAddress
+            ' is written.
+            m_byBuffer(nAddress) = CByte(m_AReg)
+
+            m_nLastInstructionCycles = 5
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub LDADirectPageIndirect()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim byTemp As Byte = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nAddress As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1) * &H100 + byTemp
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            ' Only one byte is loaded, so A is 0 to 255 after this in either mode.
+            m_AReg = m_byBuffer(nAddress)
+
+            m_nLastInstructionCycles = 5
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            Set65816Flags(m_AReg)
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub CMPDirectPageIndirect()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                ' No address is worked out for this mode here, so the blank string is shown
+                ' instead.
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            ' CompareDirectPageIndirect reads its own operand and sets the flags.
+            CompareDirectPageIndirect(m_AReg)
+            m_nLastInstructionCycles = 5
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub PEIDirectPageIndirect()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim byTemp As Byte = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            ' Unlike the other direct page indirect handlers, m_DPReg is added here, to the
+            ' fetched pointer. With pointer bytes $34,$12 and DP $0100, this gives $1334, and the
+            ' next line makes it $1335.
+            Dim nAddress As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1) * &H100 + byTemp + m_DPReg
+
+            nAddress = nAddress + 1
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            ' Low byte first at m_SPReg, high byte at m_SPReg-1. SP must be at least 1, or the
+            ' second write indexes below the array.
+            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
+            m_SPReg -= 1
+            ' Only bits 8-15 are kept, so anything above $FFFF after adding DP is not pushed.
+            m_byBuffer(m_SPReg) = CByte((nAddress And &HFF00) >> 8)
+            m_SPReg -= 1
+
+            m_nLastInstructionCycles = 6
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub SBCDirectPageIndirect()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim byTemp As Byte = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nAddress As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1) * &H100 + byTemp
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            ' Both branches subtract the same byte. They differ only in the flag routine and base
+            ' cycles (5 or 6).
+            If In8BitEmuMode() Then
+                Dim byData As Integer = m_byBuffer(nAddress)
+                If DecimalFlagSet() Then
+                    SubBCDWithCarry(byData)
+                Else
+                    SubWithCarry(byData)
+                End If
+                SetNZFlags(m_AReg)
+                m_nLastInstructionCycles = 5
+            Else
+                Dim byData As Integer = m_byBuffer(nAddress)
+                If DecimalFlagSet() Then
+                    SubBCDWithCarry(byData)
+                Else
+                    SubWithCarry(byData)
+                End If
+                Set65816Flags(m_AReg)
+                m_nLastInstructionCycles = 6
+            End If
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub ANDDirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            ' Long form: three pointer bytes give a 24-bit address. Bytes $34,$12,$7E give
+            ' $7E1234, which must lie inside m_byBuffer.
+            Dim nLow As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nHigh As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            Dim nLongest As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2) 'high byte
+            Dim nAddress As Integer = nLongest * &H10000 + nHigh * &H100 + nLow
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            ' A single memory byte is combined, so in 16-bit mode every bit of A above bit 7
+            ' becomes zero.
+            m_AReg = m_AReg And m_byBuffer(nAddress)
+
+            m_nLastInstructionCycles = 6
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            Set65816Flags(m_AReg)
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub EORDirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim nLow As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nHigh As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            Dim nLongest As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2) 'high byte
+            Dim nAddress As Integer = nLongest * &H10000 + nHigh * &H100 + nLow
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            m_AReg = m_AReg Xor m_byBuffer(nAddress)
+
+            m_nLastInstructionCycles = 6
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            Set65816Flags(m_AReg)
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub ORADirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim nLow As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nHigh As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            Dim nLongest As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2) 'high byte
+            Dim nAddress As Integer = nLongest * &H10000 + nHigh * &H100 + nLow
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            m_AReg = m_AReg Or m_byBuffer(nAddress)
+
+            m_nLastInstructionCycles = 6
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            Set65816Flags(m_AReg)
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub ADCDirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim nLow As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nHigh As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            Dim nLongest As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2) 'high byte
+            Dim nAddress As Integer = nLongest * &H10000 + nHigh * &H100 + nLow
+
+            ' The cycle count is set before the address-query return, so a query leaves 6 in
+            ' m_nLastInstructionCycles rather than the earlier value.
+            m_nLastInstructionCycles = 6
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            If In8BitEmuMode() Then
+                Dim byData As Integer = m_byBuffer(nAddress)
+                If (DecimalFlagSet()) Then
+                    AddBCDWithCarry(byData)
+                Else
+                    AddWithCarry(byData)
+                End If
+                SetNZFlags(m_AReg)
+            Else
+                Dim byData As Integer = m_byBuffer(nAddress)
+                If (DecimalFlagSet()) Then
+                    AddBCDWithCarry(byData)
+                Else
+                    AddWithCarry(byData)
+                End If
+                Set65816Flags(m_AReg)
+            End If
+
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub STADirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim nLow As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nHigh As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            Dim nLongest As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2) 'high byte
+            Dim nAddress As Integer = nLongest * &H10000 + nHigh * &H100 + nLow
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            m_byBuffer(nAddress) = CByte(m_AReg)
+
+            m_nLastInstructionCycles = 6
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub LDADirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim nLow As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nHigh As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            Dim nLongest As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2) 'high byte
+            Dim nAddress As Integer = nLongest * &H10000 + nHigh * &H100 + nLow
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            m_AReg = m_byBuffer(nAddress)
+
+            m_nLastInstructionCycles = 6
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (m_DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            Set65816Flags(m_AReg)
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub CMPDirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            CompareDirectPageIndirectLong(m_AReg)
+
+            m_nLastInstructionCycles = 6
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub SBCDirectPageIndirectLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+
+            Dim nLow As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
+            Dim nHigh As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            Dim nLongest As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2) 'high byte
+            Dim nAddress As Integer = nLongest * &H10000 + nHigh * &H100 + nLow
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            If In8BitEmuMode() Then
+                Dim byData As Integer = m_byBuffer(nAddress)
+                If DecimalFlagSet() Then
+                    SubBCDWithCarry(byData)
+                Else
+                    SubWithCarry(byData)
+                End If
+                SetNZFlags(m_AReg)
+                m_nLastInstructionCycles = 6
+            Else
+                Dim byData As Integer = m_byBuffer(nAddress)
+                If DecimalFlagSet() Then
+                    SubBCDWithCarry(byData)
+                Else
+                    SubWithCarry(byData)
+                End If
+                Set65816Flags(m_AReg)
+                m_nLastInstructionCycles = 7
+            End If
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    Private Sub JMPIndirectX()
+        '65816 only instruction
+        If m_bExecute = True Then
+            Dim arr As Byte() = m_byBuffer
+            Dim byLow As Byte = arr(m_byBuffer(m_PCReg + 1))
+            Dim byHi As Byte = arr(arr(m_PCReg + 1) + 1)
+
+            ' arr is the same array as m_byBuffer. For example, DB $01, pointer $2000 and X $0004
+            ' give $012004.
+            Dim nAddress As Integer = (m_DBReg * &H10000) + byHi * &H100 + byLow + m_XReg 'new 65816 behavior
+
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+                Return
+            End If
+
+            ' A jump replaces the PC outright, so none of the jump or branch handlers add an
+            ' instruction length, even when m_bExecute is False.
+            m_PCReg = nAddress
+            m_nLastInstructionCycles = 6
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The address is computed and the query answered before m_bExecute is tested, so a query is
+    ''' answered here even when not executing.
+    ''' </summary>
+    Private Sub JSRIndirectX()
+        '65816 only instruction
+        Dim arr As Byte() = m_byBuffer
+        Dim byLow As Byte = arr(m_byBuffer(m_PCReg + 1))
+        Dim byHi As Byte = arr(arr(m_PCReg + 1) + 1)
+        Dim nAddress As Integer = (m_DBReg * &H10000) + byHi * &H100 + byLow + m_XReg 'new 65816 behavior
+
+        If (m_bGetEffectiveAddress = True) Then
+            m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
+            Return
+        End If
+
+        If (m_bExecute = True) Then
+            ' This pushes nAddress low byte first at m_SPReg, then the high byte one below. The
+            ' stack grows downward, and only 16 bits are pushed, so any bank bits are dropped.
+            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
+            m_SPReg -= 1
+            m_byBuffer(m_SPReg) = CByte((nAddress >> 8) And &HFF)
+            m_SPReg -= 1
+            ' The new PC comes straight from the two operand bytes, high byte at PC+2 and low at
+            ' PC+1. For example, bytes $00,$C0 give PC $C000. The bank is left out.
+            m_PCReg = m_byBuffer(m_PCReg + 2) * &H100 + m_byBuffer(m_PCReg + 1)
+
+            m_nLastInstructionCycles = 8
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+    End Sub
+
+    Private Sub BRLProgramCounterRelativeLong()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            ' The 16-bit operand plus 1. For example, bytes $10,$00 give $0011, and
+            ' UpdatePCRelativeLong applies it.
+            Dim nNewPC As Integer = m_byBuffer(m_PCReg + 1) + m_byBuffer(m_PCReg + 2) * &H100 + 1
+            UpdatePCRelativeLong(nNewPC)
+            m_nLastInstructionCycles = 4
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+    End Sub
+
+    Private Sub BRARelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            ' The raw operand byte is passed unchanged. Any signed handling is done by
+            ' UpdatePCRelative.
+            UpdatePCRelative(m_byBuffer(m_PCReg + 1))
+
+            ' 4 cycles in 8-bit emulation mode, 3 otherwise.
+            If In8BitEmuMode() Then
+                m_nLastInstructionCycles = 4
+            Else
+                m_nLastInstructionCycles = 3
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub ORAStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            ' Stack relative indirect indexed: the address is SP - offset - Y. SP $01F0, offset
+            ' $03 and Y $02 give $01EB, which must not go below zero.
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_AReg Or m_byBuffer(m_SPReg - byOffset - m_YReg)
+
+            Set65816Flags(m_AReg)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 8
+            Else
+                m_nLastInstructionCycles = 7
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub ANDStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_AReg And m_byBuffer(m_SPReg - byOffset - m_YReg)
+
+            Set65816Flags(m_AReg)
+
+            ' Unlike the other sr,s handlers, this one also adds a cycle for a nonzero direct page
+            ' low byte.
+            m_nLastInstructionCycles = 5
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub EORStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_AReg Xor m_byBuffer(m_SPReg - byOffset - m_YReg)
+
+            Set65816Flags(m_AReg)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 8
+            Else
+                m_nLastInstructionCycles = 7
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+    'new in 65816 (denoted by sr,s)
+    Private Sub ADCStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset - m_YReg)
+
+            m_nLastInstructionCycles = 7
+
+            If (DecimalFlagSet()) Then
+                ' The 16-bit add routines are used in both modes. The mode only changes the cycle
+                ' count.
+                AddBCDWithCarry16Bit(byData)
+            Else
+                AddWithCarry16Bit(byData)
+            End If
+
+            Set65816Flags(m_AReg)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub STAStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_byBuffer(m_SPReg - byOffset - m_YReg) = CByte(m_AReg)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 8
+            Else
+                m_nLastInstructionCycles = 7
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub LDAStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_byBuffer(m_SPReg - byOffset - m_YReg)
+            Set65816Flags(m_AReg)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 8
+            Else
+                m_nLastInstructionCycles = 7
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub CMPStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            CompareStackRelativeIndIndexY(m_AReg)
+
+            If In8BitEmuMode() Then
+                m_nLastInstructionCycles = 7
+            Else
+                m_nLastInstructionCycles = 8
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub SBCStackRelativeIndIndexY()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset - m_YReg)
+
+            If DecimalFlagSet() Then
+                SubBCDWithCarry16Bit(byData)
+            Else
+                SubWithCarry16Bit(byData)
+            End If
+
+            Set65816Flags(m_AReg)
+            m_nLastInstructionCycles = 7
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub ORAStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_AReg Or m_byBuffer(m_SPReg - byOffset)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 5
+            Else
+                m_nLastInstructionCycles = 4
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub ANDStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_AReg And m_byBuffer(m_SPReg - byOffset)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 5
+            Else
+                m_nLastInstructionCycles = 4
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub EORStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_AReg Xor m_byBuffer(m_SPReg - byOffset)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 5
+            Else
+                m_nLastInstructionCycles = 4
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub STAStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_byBuffer(m_SPReg - byOffset) = CByte(m_AReg)
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 5
+            Else
+                m_nLastInstructionCycles = 4
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub ADCStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset)
+
+            m_nLastInstructionCycles = 4
+            If (DecimalFlagSet()) Then
+                AddBCDWithCarry16Bit(byData)
+            Else
+                AddWithCarry16Bit(byData)
+            End If
+
+            Set65816Flags(m_AReg)
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+
+            If (DPReg And &HFF) Then
+                m_nLastInstructionCycles += 1
+            End If
+
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub LDAStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            m_AReg = m_byBuffer(m_SPReg - byOffset)
+            Set65816Flags(m_AReg)
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles = 5
+            Else
+                m_nLastInstructionCycles = 4
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub CMPStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            CompareStackRelative(m_AReg)
+            m_nLastInstructionCycles = 4
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    'new in 65816 (denoted by sr,s)
+    Private Sub SBCStackRelative()
+        '65816 only instruction
+        If m_bExecute = True Then
+            If (m_bGetEffectiveAddress = True) Then
+                m_szEffectiveAddress = m_szEABlank
+                Return
+            End If
+
+            Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
+            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset)
+
+            If DecimalFlagSet() Then
+                SubBCDWithCarry16Bit(byData)
+            Else
+                SubWithCarry16Bit(byData)
+            End If
+
+            Set65816Flags(m_AReg)
+            m_nLastInstructionCycles = 4
+
+            If Not In8BitEmuMode() Then
+                m_nLastInstructionCycles += 1
+            End If
+        Else
+            m_nLastInstructionCycles = 0
+        End If
+
+        m_PCReg += 2
+    End Sub
+
+    ''' <summary>
+    ''' Both directions truncate A, X and Y to their low 8 bits and set bit 8 of SP. Carry is set on
+    ''' the way into emulation and cleared on the way out.
+    ''' </summary>
+    Private Sub ChangeEmulationMode(ByVal bNativeIntoEMUMode As Boolean)
+
+        If (bNativeIntoEMUMode = True) Then
+            m_AReg = m_AReg And &HFF
+            m_XReg = m_XReg And &HFF
+            m_YReg = m_YReg And &HFF
+            ' Or only sets bit 8, so higher bits stay, e.g. $2050 becomes $2150. SP is forced into
+            ' page one only when it was already below $200.
+            m_SPReg = m_SPReg Or &H100
+            SetCarryFlag()
+        Else
+            m_AReg = m_AReg And &HFF
+            m_XReg = m_XReg And &HFF
+            m_YReg = m_YReg And &HFF
+            ' m_nStackBase is written only on this path. StackBase() below does not read it.
+            m_nStackBase = &H1FF
+            m_SPReg = m_SPReg Or &H100
+
+            ClearCarryFlag()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Returns $100 in 8-bit emulation mode, otherwise the current stack pointer value.
+    ''' </summary>
+    Private Function StackBase() As Integer
+        Dim nStackInEMU As Integer
+        If (In8BitEmuMode() = False) Then
+            nStackInEMU = m_SPReg
+        Else
+            nStackInEMU = &H100
+        End If
+        Return nStackInEMU
+    End Function
+#End Region
+
+End Class

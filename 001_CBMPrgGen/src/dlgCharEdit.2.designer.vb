@@ -1,0 +1,51 @@
+Partial Class dlgCharEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents btnHelp As System.Windows.Forms.Button
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents CharactersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FromFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FromListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FromMemoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToMemoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CharToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FromListingToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FromMemoryToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToListingToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToMemoryToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pbChar As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents dgCharEdit As System.Windows.Forms.DataGridView
+    Friend WithEvents chkReverse As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUpperCase As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMulticolour As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBoxColour As System.Windows.Forms.GroupBox
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents optCL3 As System.Windows.Forms.RadioButton
+    Friend WithEvents optBK2 As System.Windows.Forms.RadioButton
+    Friend WithEvents optBK1 As System.Windows.Forms.RadioButton
+    Friend WithEvents optBackgrnd As System.Windows.Forms.RadioButton
+    Friend WithEvents grpFlip As System.Windows.Forms.GroupBox
+    Friend WithEvents btnFlipLR As System.Windows.Forms.Button
+    Friend WithEvents btnFlipUD As System.Windows.Forms.Button
+    Friend WithEvents txtBuffer As System.Windows.Forms.TextBox
+    Friend WithEvents grpShift As System.Windows.Forms.GroupBox
+    Friend WithEvents btnShftRight As System.Windows.Forms.Button
+    Friend WithEvents btnShftDown As System.Windows.Forms.Button
+    Friend WithEvents btnShftLeft As System.Windows.Forms.Button
+    Friend WithEvents btnShftUp As System.Windows.Forms.Button
+    Friend WithEvents btnCopy As System.Windows.Forms.Button
+    Friend WithEvents btnPaste As System.Windows.Forms.Button
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+    Friend WithEvents ToPreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,54 @@
+Partial Class dlgSIDToolBase
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents udV3Sustain As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udV3Decay As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udV2Attack As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udV2Release As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udV2Sustain As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udV2Decay As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udV1PulseLo As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udV1PulseHi As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cboV3Note As System.Windows.Forms.ComboBox
+    Friend WithEvents txtV3Percent As System.Windows.Forms.TextBox
+    Friend WithEvents udV3PulseLo As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txtV3NoteInfo As System.Windows.Forms.TextBox
+    Friend WithEvents udV3PulseHi As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cboV3Octave As System.Windows.Forms.ComboBox
+    Friend WithEvents cboV2Note As System.Windows.Forms.ComboBox
+    Friend WithEvents txtV2Percent As System.Windows.Forms.TextBox
+    Friend WithEvents udV2PulseLo As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txtV2NoteInfo As System.Windows.Forms.TextBox
+    Friend WithEvents udV2PulseHi As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cboV2Octave As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox12 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkV3Sync As System.Windows.Forms.CheckBox
+    Friend WithEvents chkV3Ring As System.Windows.Forms.CheckBox
+    Friend WithEvents chkV2Sync As System.Windows.Forms.CheckBox
+    Friend WithEvents chkV2Ring As System.Windows.Forms.CheckBox
+    Friend WithEvents chkV1Sync As System.Windows.Forms.CheckBox
+    Friend WithEvents chkV1Ring As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtFilterHi As System.Windows.Forms.TextBox
+    Friend WithEvents txtFilterLo As System.Windows.Forms.TextBox
+    Friend WithEvents tbFilter As System.Windows.Forms.TrackBar
+    Friend WithEvents txtFilterValue As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtMode As System.Windows.Forms.TextBox
+    Friend WithEvents lblMode As System.Windows.Forms.Label
+    Friend WithEvents chkFiltLowPass As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFiltBandPass As System.Windows.Forms.CheckBox
+    Friend WithEvents udVolume As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents chkFiltHighPass As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCutOffV3 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtFilter As System.Windows.Forms.TextBox
+    Friend WithEvents lblFilter As System.Windows.Forms.Label
+    Friend WithEvents chkFilterV3 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFilterV2 As System.Windows.Forms.CheckBox
+    Friend WithEvents udResonance As System.Windows.Forms.NumericUpDown
+End Class

@@ -1,0 +1,51 @@
+Partial Class dlgSpriteEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CloseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BackgroundColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pbSprite As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ReorderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblLinks As System.Windows.Forms.Label
+    Friend WithEvents txtLinks As System.Windows.Forms.TextBox
+    Friend WithEvents btnInvert As System.Windows.Forms.Button
+    Friend WithEvents tbSprite As System.Windows.Forms.TrackBar
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RangeOperationsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnSPInvert As System.Windows.Forms.Button
+    Friend WithEvents btnSPFlipUD As System.Windows.Forms.Button
+    Friend WithEvents btnSPFlipLR As System.Windows.Forms.Button
+    Friend WithEvents btnExpX As System.Windows.Forms.Button
+    Friend WithEvents btnExpY As System.Windows.Forms.Button
+    Friend WithEvents btnSPColour As System.Windows.Forms.Button
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents optTwoX As System.Windows.Forms.RadioButton
+    Friend WithEvents optOneX As System.Windows.Forms.RadioButton
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cboMagnification As System.Windows.Forms.ComboBox
+    Friend WithEvents CopyCellToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnAddText As System.Windows.Forms.Button
+    Friend WithEvents InsertToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AfterCurrentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BeforeCurrentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnNewSprite As System.Windows.Forms.Button
+    Friend WithEvents cmsFlipLR As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToSpriteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents cmsFlipUD As System.Windows.Forms.ContextMenuStrip
+End Class

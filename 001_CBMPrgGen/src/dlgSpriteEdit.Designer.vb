@@ -1,0 +1,53 @@
+Partial Class dlgSpriteEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnShiftDown As System.Windows.Forms.Button
+    Friend WithEvents btnShiftL As System.Windows.Forms.Button
+    Friend WithEvents btnShiftUp As System.Windows.Forms.Button
+    Friend WithEvents btnPaste As System.Windows.Forms.Button
+    Friend WithEvents chkInclude As System.Windows.Forms.CheckBox
+    Friend WithEvents btnCopy As System.Windows.Forms.Button
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+    Friend WithEvents btnFlipUD As System.Windows.Forms.Button
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
+    Friend WithEvents btnFlipLR As System.Windows.Forms.Button
+    Friend WithEvents LblDescription As System.Windows.Forms.Label
+    Friend WithEvents txtDescription As System.Windows.Forms.TextBox
+    Friend WithEvents txtSpriteNo As System.Windows.Forms.TextBox
+    Friend WithEvents btnNext As System.Windows.Forms.Button
+    Friend WithEvents btnPrev As System.Windows.Forms.Button
+    Friend WithEvents GroupBoxPreview As System.Windows.Forms.GroupBox
+    Friend WithEvents lblPreview As System.Windows.Forms.Label
+    Friend WithEvents btnSetBackground As System.Windows.Forms.Button
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkExpandY As System.Windows.Forms.CheckBox
+    Friend WithEvents chkExpandX As System.Windows.Forms.CheckBox
+    Friend WithEvents pbPad As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lbPriority As System.Windows.Forms.ListBox
+    Friend WithEvents btnRemove As System.Windows.Forms.Button
+    Friend WithEvents btnMoveDown As System.Windows.Forms.Button
+    Friend WithEvents btnMoveUp As System.Windows.Forms.Button
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblYOffset As System.Windows.Forms.Label
+    Friend WithEvents lblXOffset As System.Windows.Forms.Label
+    Friend WithEvents btnResetAll As System.Windows.Forms.Button
+    Friend WithEvents btnRight As System.Windows.Forms.Button
+    Friend WithEvents btnLeft As System.Windows.Forms.Button
+    Friend WithEvents btnReset As System.Windows.Forms.Button
+    Friend WithEvents btnDown As System.Windows.Forms.Button
+    Friend WithEvents btnUp As System.Windows.Forms.Button
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents pbSpriteSource As System.Windows.Forms.PictureBox
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents ScratchPadToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ItemToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearScratchPadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GridToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+End Class

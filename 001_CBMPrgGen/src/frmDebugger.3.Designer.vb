@@ -1,0 +1,49 @@
+Partial Class frmDebugger
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbDebugSpeed As System.Windows.Forms.TrackBar
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents SetMemoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblCycles As System.Windows.Forms.Label
+    Friend WithEvents btnResetCycles As System.Windows.Forms.Button
+    Friend WithEvents MemoryToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FillMemoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyMemoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FillToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsBtnGotoPC As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AddBreakpointToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsBtnStepOver As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbViewMemory As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents tssHelpLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StepOverToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScrollBarEx1 As CustomScrollBar.ScrollBarEx
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblReturn As System.Windows.Forms.Label
+    Friend WithEvents ResetStackToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents VideoRAMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopySourceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents txtCopyBuffer As System.Windows.Forms.TextBox
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnNextBank As System.Windows.Forms.Button
+    Friend WithEvents btnPrevBank As System.Windows.Forms.Button
+    Friend WithEvents lblEffectiveAddress As System.Windows.Forms.Label
+    Friend WithEvents DefaultsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WindowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RestoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BringToFrontToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FindToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DebugSpeedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

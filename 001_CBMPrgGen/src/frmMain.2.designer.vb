@@ -1,0 +1,57 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ImageListProject As System.Windows.Forms.ImageList
+    Friend WithEvents tsMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripStatusLabelCaps As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelLine As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelColumn As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelTarget As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RenameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripProject As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents IncludeInProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExcludeFromBuildToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents AddNewBASICFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripStatusLabelWrap As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents ContextMenuStripItems As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents DockPanel1 As WeifenLuo.WinFormsUI.Docking.DockPanel
+    Friend WithEvents tmrTODOScanner As Timer
+    Friend WithEvents tmrLabelVarScanner As Timer
+    Friend WithEvents ToolStripStatusLabelIns As ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelAutoLineNum As ToolStripStatusLabel
+    Friend WithEvents mnuProject As MenuStrip
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NewProjectToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NewAssemblerProjectToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NewBASICProjectToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents OpenProjectToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents RecentProjectsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OutputToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProjectExplorerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProjectInformationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SourceOverviewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents StartPageToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents UserToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents OptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExtraToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BuildToFileMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToMemoryToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AndRunToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StartstopRecordingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbtnNewProject As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnOpenProject As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator35 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnAddNew As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ToolStripSeparator36 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnSaveAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator37 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnImportBinary As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnImportBASIC As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator38 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnCut As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnPaste As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator39 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnComment As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnUnComment As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator40 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnBookmark As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnNextBookmark As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnPreviousBookmark As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnRemoveBookmarks As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator41 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnTODO As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator42 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnFindInFiles As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator43 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnGenerate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnGenAndLaunch As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnGenerateP00 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnCancelBuild As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator44 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnGenerateBASICLoader As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnGenerateSYSCall As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator45 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnReformatCode As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator46 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnSpriteEditor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnCharacterEditor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnScreenEditor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
+End Class

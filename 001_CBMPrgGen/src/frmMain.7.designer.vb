@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsbtnOptions As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AddNewItemToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddExistingItemToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BinaryFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BASICFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SIDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CalcMemoryUsageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenumberToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatisticsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator49 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator50 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator57 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator56 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator55 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator54 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator53 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator51 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator52 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator58 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator59 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator60 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator62 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator61 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator63 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator64 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator65 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator66 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator67 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator68 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator69 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator70 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator71 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents IndentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OutdentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScreenCodeBuilderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator72 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenDebugger65816ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsProjectNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsProjectOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator74 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsProjectOptions As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator73 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsProjectHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BASICProgramsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AssemblyProgramsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbtnIncreaseIndent As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnDecreaseIndent As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator75 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbtnRenumber As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbtnAutoLineNumber As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmScreenDesigner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pbColour00 As PictureBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents optText As RadioButton
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents lblScreen As Label
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents tbChars As TabControl
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents TabPage2 As TabPage
+    Friend WithEvents chkReverse As CheckBox
+    Friend WithEvents pbKeyMap As PictureBox
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents ReverseGraphicsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents optPath As RadioButton
+    Friend WithEvents PathToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PathToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents GenerateToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ClearToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents AddPointAfterToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents DeletePointToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents UseFunctionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents ColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CMSSelection As ContextMenuStrip
+    Friend WithEvents CutToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents CopyToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents PasteToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents FillToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ClearToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents ReverseGraphicToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ShowOrderToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As ToolStripSeparator
+    Friend WithEvents SubdivideToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator15 As ToolStripSeparator
+    Friend WithEvents TestToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RecolourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ShiftUpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ShiftDownToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ShiftRightToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ShiftLeftToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmScreenDesigner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator16 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator17 As ToolStripSeparator
+    Friend WithEvents ReplaceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As ToolStripSeparator
+    Friend WithEvents ReplaceToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents SaveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator19 As ToolStripSeparator
+    Friend WithEvents lblCharSet As Label
+    Friend WithEvents EditToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents UndoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RedoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FlashToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OnToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OffToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents tmrFlash As Timer
+    Friend WithEvents chkFlashing As CheckBox
+    Friend WithEvents chkHoldFlash As CheckBox
+    Friend WithEvents ToolStripSeparator20 As ToolStripSeparator
+    Friend WithEvents ColumnsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents chkUnderline As CheckBox
+    Friend WithEvents UnderlineToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OnToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents OffToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents OnToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents OffToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents SaveAsGraphicToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetColour2ColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetColour3ColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator21 As ToolStripSeparator
+    Friend WithEvents ImportScratchpadToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmsSelectionMode As ContextMenuStrip
+    Friend WithEvents ImportScrachPadToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ModeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SingleColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MulticolourToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ExtendedColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator22 As ToolStripSeparator
+    Friend WithEvents ImportCharpadFileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents gbExtendedColour As GroupBox
+    Friend WithEvents pbECMD024 As PictureBox
+    Friend WithEvents pbECMD023 As PictureBox
+    Friend WithEvents pbECMD022 As PictureBox
+    Friend WithEvents pbECMD021 As PictureBox
+    Friend WithEvents pbECMCharColour As PictureBox
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmScreenDesigner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label6 As Label
+    Friend WithEvents optD024 As RadioButton
+    Friend WithEvents optD023 As RadioButton
+    Friend WithEvents optD022 As RadioButton
+    Friend WithEvents optD021 As RadioButton
+    Friend WithEvents ECMColoursToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetCharacterColourToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents SetD021ColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetD022ColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetD023ColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetD024ColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator23 As ToolStripSeparator
+    Friend WithEvents PathNodeColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents lblScreenMode As Label
+    Friend WithEvents optSet1 As RadioButton
+    Friend WithEvents optSet2 As RadioButton
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents optBoxes As RadioButton
+    Friend WithEvents optLines As RadioButton
+    Friend WithEvents optChars As RadioButton
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents btnConfigureBoxes As Button
+    Friend WithEvents chkMulticolour As CheckBox
+    Friend WithEvents CopyToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents PasteToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator24 As ToolStripSeparator
+    Friend WithEvents lblBorder As Label
+    Friend WithEvents BorderToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetBorderColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetBorderColourToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents tbScreen As TrackBar
+    Friend WithEvents QuickChangeIsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BackgroundToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Background1ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Background2ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CharacterColourToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator25 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator26 As ToolStripSeparator
+    Friend WithEvents OptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MapToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MapBackgroundToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents MapCharacterToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDigitiser As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator27 As ToolStripSeparator
+    Friend WithEvents SetSizeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator28 As ToolStripSeparator
+    Friend WithEvents ConvertToolStripMenuItem As ToolStripMenuItem
+End Class
