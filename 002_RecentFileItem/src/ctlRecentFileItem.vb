@@ -404,9 +404,9 @@ Public Class ctlRecentFileItem
 
     Private Sub OpenFileLocationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenFileLocationToolStripMenuItem.Click
         ' This opens the project folder in windows explorer
-        ' The path taken is the displayed (Truncated) path removing the filename first
+        ' The path taken is the stored full project path, removing the filename first
         Try
-            Process.Start(System.IO.Path.GetDirectoryName(lblFileDetails.Text))
+            Process.Start(System.IO.Path.GetDirectoryName(m_szFilename))
         Catch win32Exception As System.ComponentModel.Win32Exception
             ' A Win32Exception could be a result of cancelling the 
             ' User Account Control (UAC) dialog if it occurs.
@@ -418,7 +418,7 @@ Public Class ctlRecentFileItem
 
         Try
             ' Clipboard failures are ignored. Nothing is copied and no message is shown.
-            My.Computer.Clipboard.SetText(System.IO.Path.GetDirectoryName(lblFileDetails.Text))
+            My.Computer.Clipboard.SetText(System.IO.Path.GetDirectoryName(m_szFilename))
         Catch ex As Exception
 
         End Try
