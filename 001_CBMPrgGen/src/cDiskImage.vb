@@ -854,7 +854,8 @@ Public Class cDiskImage
     End Sub
 
     ''' <summary>
-    ''' Anz below 254 marks the last block: link track 0 and byte 1 set to Anz + 2. Otherwise
+    ''' Anz below 254 marks the last block: link track 0 and byte 1 set to Anz + 1, the index of
+    ''' its last data byte. Otherwise
     ''' bytes 0-1 take NextFreeTrack/NextFreeSector, which the caller has to set first. Data
     ''' goes to bytes 2 to Anz + 1 of the block.
     ''' </summary>
@@ -863,7 +864,7 @@ Public Class cDiskImage
         SectorPos = CalcSector(Track, Sector) * SectorSize
         If Anz < 254 Then
             RawData(SectorPos) = 0
-            RawData(SectorPos + 1) = CByte(Anz + 2)
+            RawData(SectorPos + 1) = CByte(Anz + 1)
         Else
             RawData(SectorPos) = NextFreeTrack
             RawData(SectorPos + 1) = NextFreeSector
@@ -1020,12 +1021,12 @@ Public Class cDiskImage
                 ' replaced file reuses its existing chain block by block. Finished switches to
                 ' fresh allocation once the old chain ends or holds an invalid link. For a new
                 ' file Finished is already True, so every further block is freshly allocated.
-                Do While BufferPos < Data.GetUpperBound(0)
+                Do While BufferPos < Data.Length
                     SectorPos = CalcSector(SaveTrack, SaveSector) * SectorSize
                     NewTrack = RawData(SectorPos)
                     NewSector = RawData(SectorPos + 1)
                     Call OccupySector(SaveTrack, SaveSector)
-                    If (Data.GetUpperBound(0) - BufferPos) > 254 Then
+                    If (Data.Length - BufferPos) > 254 Then
                         If (NewTrack = 0 Or Finished Or Not IsValidBlock(NewTrack, NewSector)) Then
                             Finished = True
                             Call GetNextFreeSector(SaveTrack, SaveSector)
@@ -1038,8 +1039,8 @@ Public Class cDiskImage
                         SaveSector = NextFreeSector
                         BufferPos = BufferPos + 254
                     Else
-                        WriteBlock(Data, BufferPos, Data.GetUpperBound(0) - BufferPos, SaveTrack, SaveSector)
-                        BufferPos = Data.GetUpperBound(0)
+                        WriteBlock(Data, BufferPos, Data.Length - BufferPos, SaveTrack, SaveSector)
+                        BufferPos = Data.Length
                     End If
                 Loop
                 Dim FreeSteps As Integer = 0
