@@ -26,9 +26,9 @@ Partial Public Class CBasic
         ' before the table is searched, so any table entry for it is never used.
         If ((szScreenCode = "pi") Or (szScreenCode = "PI")) Then
             Select Case m_nTarget
-                Case CBMTarget.CbmPET3040
+                Case targetMachine.PETBV2, targetMachine.PETBV4
                     Return 255
-                Case CBMTarget.Plus4
+                Case targetMachine.Plus4
                     Return 126
                 Case Else
                     Return 255

@@ -61,18 +61,18 @@ Partial Public Class CBasic
         '# Modified:                              Date:            01.10.2014    #
         '#########################################################################
         Select Case m_nTarget
-            ' PET_20, both VIC-20 variants, C64PP and C128_Z80 all share the V2 table.
-            Case CompileTarget.CT_PET_20, CompileTarget.CT_VIC20_64, CompileTarget.CT_VIC20_256, CompileTarget.CT_C64PP, CompileTarget.CT_C128_Z80
+            ' The PET with BASIC 2, the three VIC-20 variants and the C64 all share the V2 table.
+            Case targetMachine.PETBV2, targetMachine.VIC20, targetMachine.VIC20_3K, targetMachine.VIC20_8K, targetMachine.C64
                 LoadBasicV2Keywords()
-            Case CompileTarget.CT_PET_40
+            Case targetMachine.C128
                 LoadBasicV7Keywords()
-            Case CompileTarget.CT_C116, CompileTarget.CT_PLUS4
+            Case targetMachine.C16, targetMachine.Plus4
                 LoadBasicV35Keywords()
-            Case CompileTarget.CT_PET_4
+            Case targetMachine.PETBV4
                 LoadBasicV4Keywords()
-            Case CompileTarget.CT_MEGA65
+            Case targetMachine.Mega65
                 LoadMega65BasicKeywords()
-            Case CompileTarget.CT_X16
+            Case targetMachine.X16
                 LoadX16BasicKeywords()
         End Select
 
@@ -138,24 +138,24 @@ Partial Public Class CBasic
         '#########################################################################
         Select Case m_nTarget
 
-            ' Only the V7 table for PET_40, Mega65 and X16 read a prefix field. Every other
+            ' Only the V7 table for the C128, Mega65 and X16 read a prefix field. Every other
             ' target takes just name and token.
-            Case CompileTarget.CT_PET_20, CompileTarget.CT_VIC20_64, CompileTarget.CT_VIC20_256, CompileTarget.CT_C64PP, CompileTarget.CT_C128_Z80
+            Case targetMachine.PETBV2, targetMachine.VIC20, targetMachine.VIC20_3K, targetMachine.VIC20_8K, targetMachine.C64
                 AddUserExtensions(My.Settings.cfgExtV2, False)
 
-            Case CompileTarget.CT_PET_40
+            Case targetMachine.C128
                 AddUserExtensions(My.Settings.cfgExtV7, True)
 
-            Case CompileTarget.CT_C116, CompileTarget.CT_PLUS4
+            Case targetMachine.C16, targetMachine.Plus4
                 AddUserExtensions(My.Settings.cfgExtV35, False)
 
-            Case CompileTarget.CT_PET_4
+            Case targetMachine.PETBV4
                 AddUserExtensions(My.Settings.cfgExtV4, False)
 
-            Case CompileTarget.CT_MEGA65
+            Case targetMachine.Mega65
                 AddUserExtensions(My.Settings.cfgExtMega65, True)
 
-            Case CompileTarget.CT_X16
+            Case targetMachine.X16
                 AddUserExtensions(My.Settings.cfgExtX16, True)
 
         End Select

@@ -53,7 +53,7 @@ Public Class ColourGen
          }
 
     ''' <summary>
-    ''' GetBrush uses this table for the VIC20, PET and VIC20Expanded targets. Entries are 0xRRGGBB
+    ''' GetBrush uses this table for the VIC-20 and PET targets. Entries are 0xRRGGBB
     ''' with no alpha byte.
     ''' </summary>
     Private VIC20Palette() As Integer = {
@@ -523,7 +523,7 @@ Public Class ColourGen
                 ' byColour above 15 or byLuminance above 7 throws here, unlike the default path,
                 ' which falls back to black.
                 Return GetExtPaletteBrush(byColour, byLuminance)
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.PET, Constants.targetMachine.VIC20Expanded
+            Case Constants.targetMachine.VIC20, Constants.targetMachine.VIC20_3K, Constants.targetMachine.VIC20_8K, Constants.targetMachine.PETBV2, Constants.targetMachine.PETBV4
                 ' byLuminance is ignored for these targets; byColour above 15 throws.
                 Return GetVIC20PaletteBrush(byColour)
             Case Else
@@ -616,8 +616,8 @@ Public Class ColourGen
                 End Select
 
             ' Names from index 9 upward differ from the C64 list, and this branch covers the same
-            ' three targets that GetBrush draws from VIC20Palette.
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.PET, Constants.targetMachine.VIC20Expanded
+            ' targets that GetBrush draws from VIC20Palette.
+            Case Constants.targetMachine.VIC20, Constants.targetMachine.VIC20_3K, Constants.targetMachine.VIC20_8K, Constants.targetMachine.PETBV2, Constants.targetMachine.PETBV4
                 Select Case nIndex
                     Case 0
                         strColour = "Black"

@@ -132,7 +132,8 @@ Public Module Constants
     End Enum
     ''' <summary>
     ''' Each value equals its AssyTargetMachine counterpart, so casting between the two enums keeps
-    ''' its meaning. X16 has no counterpart and takes 12, the next free value after TGT_MEGA65 = 11.
+    ''' its meaning. X16 has no counterpart and takes 12, the next free value after TGT_MEGA65 = 11;
+    ''' C64dtv2 and C64dtv3 (the extended DTV palettes of ColourGen) have none either.
     ''' </summary>
     Public Enum targetMachine As Integer
         VIC20 = AssyTargetMachine.TGT_VIC20
@@ -147,6 +148,8 @@ Public Module Constants
         VIC20_8K = AssyTargetMachine.TGT_VIC20_8K
         Mega65 = AssyTargetMachine.TGT_MEGA65
         X16 = 12
+        C64dtv2 = 13
+        C64dtv3 = 14
     End Enum
 
     Public Enum video
@@ -246,6 +249,7 @@ Public Module Constants
         PathMode
         Dragging
         Digitiser
+        PixelsMode
     End Enum
 
     Public Enum CurrentScreen
@@ -421,6 +425,151 @@ Public Module Constants
         TGT_VIC20_3K = 9
         TGT_VIC20_8K = 10
         TGT_MEGA65 = 11
+    End Enum
+
+    ''' <summary>
+    ''' The 13 addressing modes of the 6502/6510, numbered as the disassemblers read them (0
+    ''' immediate to 12 implied). AddressModes, tAddrModes and AddrMode name the same modes and
+    ''' carry the same values, and so do the first 13 members of cAssembler.eAddrMode.
+    ''' </summary>
+    Public Enum ADDR_MODES
+        IMMEDIATE
+        ZEROPAGE
+        ZEROPAGEX
+        ZEROPAGEY
+        ABSOLUTE
+        ABSOLUTEX
+        ABSOLUTEY
+        INDIRECT
+        INDIRECTX
+        INDIRECTY
+        ACCUMULATOR
+        RELATIVE
+        IMPLIED
+    End Enum
+
+    Public Enum AddressModes
+        _IMM = ADDR_MODES.IMMEDIATE
+        _Z = ADDR_MODES.ZEROPAGE
+        _ZX = ADDR_MODES.ZEROPAGEX
+        _ZY = ADDR_MODES.ZEROPAGEY
+        _AB = ADDR_MODES.ABSOLUTE
+        _ABX = ADDR_MODES.ABSOLUTEX
+        _ABY = ADDR_MODES.ABSOLUTEY
+        _IND = ADDR_MODES.INDIRECT
+        _IZX = ADDR_MODES.INDIRECTX
+        _IZY = ADDR_MODES.INDIRECTY
+        _ACC = ADDR_MODES.ACCUMULATOR
+        _REL = ADDR_MODES.RELATIVE
+        _IMP = ADDR_MODES.IMPLIED
+    End Enum
+
+    Public Enum tAddrModes
+        Immediate = ADDR_MODES.IMMEDIATE
+        ZeroPage = ADDR_MODES.ZEROPAGE
+        ZeroPageX = ADDR_MODES.ZEROPAGEX
+        ZeroPageY = ADDR_MODES.ZEROPAGEY
+        Absolute = ADDR_MODES.ABSOLUTE
+        AbsoluteX = ADDR_MODES.ABSOLUTEX
+        AbsoluteY = ADDR_MODES.ABSOLUTEY
+        Indirect = ADDR_MODES.INDIRECT
+        IndexedIndirect = ADDR_MODES.INDIRECTX
+        IndirectIndexed = ADDR_MODES.INDIRECTY
+        Accumulator = ADDR_MODES.ACCUMULATOR
+        Relative = ADDR_MODES.RELATIVE
+        Implicit = ADDR_MODES.IMPLIED
+    End Enum
+
+    Public Enum AddrMode
+        Imm = ADDR_MODES.IMMEDIATE
+        Zero = ADDR_MODES.ZEROPAGE
+        ZeroX = ADDR_MODES.ZEROPAGEX
+        ZeroY = ADDR_MODES.ZEROPAGEY
+        Abs = ADDR_MODES.ABSOLUTE
+        AbsX = ADDR_MODES.ABSOLUTEX
+        AbsY = ADDR_MODES.ABSOLUTEY
+        Ind = ADDR_MODES.INDIRECT
+        IndX = ADDR_MODES.INDIRECTX
+        IndY = ADDR_MODES.INDIRECTY
+        Acc = ADDR_MODES.ACCUMULATOR
+        Rel = ADDR_MODES.RELATIVE
+        Impl = ADDR_MODES.IMPLIED
+    End Enum
+
+    ''' <summary>
+    ''' Addressing modes of the 65816 assembler's instruction table. The 6502 modes keep the
+    ''' numbers its listing (ShowDisassembly) reads, where zero page is 22; the 65816 modes take
+    ''' the numbers left free.
+    ''' </summary>
+    Public Enum Addressmode
+        Immediate_8bit_mode = 0
+        Immediate_16bit_mode = 1
+        Zero_page_X_mode = 2
+        Zero_page_Y_mode = 3
+        Zero_page_Absolute_mode = 4
+        Absolute_X_mode = 5
+        Absolute_Y_mode = 6
+        Indirect_Absolute_mode = 7
+        Indirect_Z_page_X_mode = 8
+        Indirect_Z_page_Y_mode = 9
+        Accumulator_mode = 10
+        Relative_mode = 11
+        Implied_mode = 12
+        Absolute_Long_Addressing_mode = 13
+        Absolute_Long_X_mode = 14
+        Absolute_Zero_page_Indirect_mode = 15
+        Indirect_Z_page_Absolute_mode = 16
+        Indirect_Z_page_mode = 17
+        Z_Indirect_Z_page_Y_mode = 18
+        Stack_S_mode = 19
+        Stack_S_indirect_mode = 20
+        Block_Move = 21
+        Zero_page_mode = 22
+    End Enum
+
+    ''' <summary>
+    ''' The 65816 disassembler's names for the modes of cAssembler.eAddrMode, with the same values.
+    ''' impl16 (the 16-bit implied transfers) shares the value of accimp, as the table lists both
+    ''' kinds as eAddrMode.I. No table entry uses pcrel_long.
+    ''' </summary>
+    Public Enum NT
+        imm_var = cAssembler.eAddrMode.IMM
+        zp = cAssembler.eAddrMode.D
+        zpx = cAssembler.eAddrMode.DX
+        zpy = cAssembler.eAddrMode.DY
+        abs = cAssembler.eAddrMode.A
+        absx = cAssembler.eAddrMode.AX
+        absy = cAssembler.eAddrMode.AY
+        ind = cAssembler.eAddrMode.AI
+        izx = cAssembler.eAddrMode.IX
+        izy = cAssembler.eAddrMode.IY
+        acc = cAssembler.eAddrMode.ACC
+        rel = cAssembler.eAddrMode.R
+        accimp = cAssembler.eAddrMode.I
+        impl16 = cAssembler.eAddrMode.I
+        rel16 = cAssembler.eAddrMode.RL
+        abs24 = cAssembler.eAddrMode.AL
+        abs24x = cAssembler.eAddrMode.ALX
+        dp_ind = cAssembler.eAddrMode.DI
+        dp_ind_long = cAssembler.eAddrMode.DL
+        dp_ind_long_y = cAssembler.eAddrMode.DIL
+        dp_ind6 = cAssembler.eAddrMode.SR
+        ind_ind6 = cAssembler.eAddrMode.SIY
+        imm8 = cAssembler.eAddrMode.SIG
+        abs_ind_long = cAssembler.eAddrMode.AIIndirectLabel
+        abs16 = cAssembler.eAddrMode.BM
+        pcrel_long = cAssembler.eAddrMode.SI + 1
+    End Enum
+
+    ''' <summary>
+    ''' The build's names for the kinds of sourceFileType that it sorts (SourceFile.FileType holds
+    ''' a sourceFileType value).
+    ''' </summary>
+    Public Enum eFileType
+        BasicFile = sourceFileType.BASIC
+        AssyFile = sourceFileType.Assembly
+        SuperAssembler = sourceFileType.Assembly65816
+        SequentialFile = sourceFileType.SEQ
     End Enum
 
     ''' <summary>
