@@ -255,6 +255,7 @@ Partial Public Class CBasic
         T_MWHEEL = &HDB
         T_TDATA = &HDC
         T_TATTR = &HDD
+        T_PI = &HFF
     End Enum
 
     Public Enum cbasic_prefixes

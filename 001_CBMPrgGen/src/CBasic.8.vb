@@ -173,7 +173,7 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("ST", Asc("S"), Asc("T")))
         m_cKeywords.Add(New cKeyWord("TI", Asc("T"), Asc("I")))
         m_cKeywords.Add(New cKeyWord("TO", cbasic_tokens.T_TO))
-        m_cKeywords.Add(New cKeyWord("PI", cbasic_tokens.T_PRINT))
+        m_cKeywords.Add(New cKeyWord("PI", cbasic_tokens.T_PI))
 
         ' The lower-case copies are gathered in a separate collection and appended only after the
         ' loop, so m_cKeywords is never added to while it is being enumerated.
