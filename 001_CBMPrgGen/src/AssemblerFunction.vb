@@ -180,4 +180,115 @@ Module AssemblerFunction
     End Function
 
 
+    ''' <summary>
+    ''' The text of an assembler error code for the error list: the AssemblyError values, the
+    ''' numeric codes of the operand, directive and macro parsers, and FindInstruction's -1 and -2.
+    ''' </summary>
+    Public Function GetErrorText(ByVal nError As Integer) As String
+        Select Case nError
+            Case AssemblyError.DuplicateLabel : Return "Label already defined"
+            Case AssemblyError.InvalidVarLabel : Return "Name already used by a label, variable or instruction"
+            Case AssemblyError.InvalidStartAddress, -4 : Return "Invalid start address"
+            Case AssemblyError.StartAddressError, -6 : Return "No start address (*=) before this line"
+            Case AssemblyError.UndocumentedOpcode : Return "Invalid instruction or addressing mode"
+            Case AssemblyError.PCOverflow : Return "Program counter past $FFFF"
+            Case AssemblyError.ImmediateOpBoundsError : Return "Immediate value out of range"
+            Case AssemblyError.FuncArgCountError : Return "Wrong number of arguments"
+            Case AssemblyError.ArgumentError : Return "Invalid argument"
+            Case AssemblyError.OutOfMemory : Return "Line could not be assembled"
+            Case -1 : Return "Unknown instruction or macro"
+            Case -2 : Return "Addressing mode not available for this instruction"
+            Case ErrNo.UnknownLabelOrSymbol : Return "Undefined label or variable"
+            Case ErrNo.BranchOutOfRange : Return "Branch out of range"
+            Case ErrNo.InvalidNumber : Return "Invalid number"
+            Case ErrNo.SyntaxError : Return "Syntax error"
+            Case ErrNo.BoundaryError : Return "Value out of range or not valid"
+            Case -24 : Return "incbin file not found"
+            Case -25 : Return "Invalid incbin arguments"
+            Case -26 : Return "Program runs past the end of memory"
+            Case -31 : Return "Invalid operand"
+            Case -32 : Return "No Matching Start Definition"
+            Case -33 : Return "No Matching End Definition"
+            Case -34 : Return "Macro already defined"
+            Case -35 : Return "Too many macro parameters"
+            Case -41 : Return "Invalid align value"
+            Case -42 : Return "Build cancelled"
+            Case -43 : Return "incasm file not found"
+            Case -44 : Return "incasm needs a file name"
+            Case -45 : Return "Circular incasm"
+            Case -46 : Return "A file cannot incasm itself"
+            Case -48 : Return "zpopt takes on or off"
+            Case -50 : Return "Warning takes on or off"
+            Case -51 : Return "Invalid checksum"
+            Case -52 : Return "Too few macro parameters"
+            Case -54 : Return "Variable without a name"
+            Case -55 : Return "Operator takes calc, hilo or lohi"
+            Case -56 : Return "longa and longi take on or off"
+            Case -62 : Return "export needs a label"
+            Case -66 : Return "watch needs an expression"
+            Case -67 : Return "Invalid charmap"
+            Case -69 : Return "Invalid saveblock range"
+            Case -76 : Return "debugstartaddress needs an address"
+            Case -77 : Return "Macro parameters count from 1"
+            Case -78 : Return "Invalid padbyte"
+            Case Else : Return "Assembly error " & nError.ToString
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' A number as the five bytes of a Commodore floating point value (fltp): the exponent + 128,
+    ''' then four mantissa bytes with the sign in the top bit of the first, as the BASIC ROM keeps
+    ''' them. 0 gives five zero bytes. Returns False when the value does not fit the format.
+    ''' </summary>
+    Public Function GetCBMFloatBytes(ByVal dValue As Double, ByVal lBytes As List(Of Byte)) As Boolean
+        If dValue = 0 Then
+            lBytes.AddRange(New Byte() {0, 0, 0, 0, 0})
+            Return True
+        End If
+
+        Dim bNegative As Boolean = dValue < 0
+        Dim nExponent As Integer = CInt(Math.Floor(Math.Log(Math.Abs(dValue), 2))) + 1
+        Dim lMantissa As Long = CLng(Math.Round(Math.Abs(dValue) / Math.Pow(2, nExponent) * 4294967296.0))
+
+        ' Rounding may carry into a 33rd bit: the mantissa is then halved.
+        If lMantissa >= 4294967296L Then
+            lMantissa = lMantissa >> 1
+            nExponent += 1
+        End If
+        If nExponent + 128 < 1 Or nExponent + 128 > 255 Then Return False
+
+        lBytes.Add(CByte(nExponent + 128))
+        lBytes.Add(CByte(((lMantissa >> 24) And &H7F) Or If(bNegative, &H80, 0)))
+        lBytes.Add(CByte((lMantissa >> 16) And &HFF))
+        lBytes.Add(CByte((lMantissa >> 8) And &HFF))
+        lBytes.Add(CByte(lMantissa And &HFF))
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A bit pattern (bits), highest bit first: 1, *, # and X set a bit, 0, . and - clear it, so
+    ''' "..####.." gives $3C. Every 8 characters make a byte; a shorter last group is filled with
+    ''' clear bits. Returns False for an empty pattern or any other character.
+    ''' </summary>
+    Public Function GetBitPatternBytes(ByVal szPattern As String, ByVal lBytes As List(Of Byte)) As Boolean
+        szPattern = szPattern.Replace(" ", "")
+        If szPattern = "" Then Return False
+
+        szPattern = szPattern.PadRight(((szPattern.Length + 7) \ 8) * 8, "0"c)
+        For nStart As Integer = 0 To szPattern.Length - 1 Step 8
+            Dim nByte As Integer = 0
+            For Each ch As Char In szPattern.Substring(nStart, 8)
+                nByte = nByte << 1
+                Select Case ch
+                    Case "1"c, "*"c, "#"c, "X"c : nByte = nByte Or 1
+                    Case "0"c, "."c, "-"c
+                    Case Else : Return False
+                End Select
+            Next
+            lBytes.Add(CByte(nByte))
+        Next
+
+        Return True
+    End Function
+
 End Module

@@ -27,7 +27,7 @@ Module SampleProgsMega65
     ''' </summary>
     Private Sub LoadBasicSample(ByVal sProgram As String)
 
-        Nag()
+        SampleProgs.Nag()
 
         ' Starts empty so each case can append from its first line. Every appended line ends in
         ' vbCrLf so the next one starts on its own line.
@@ -195,7 +195,7 @@ Module SampleProgsMega65
     ''' </summary>
     Private Sub LoadAssemblySample(ByVal sProgram As String)
 
-        Nag()
+        SampleProgs.Nag()
 
         Dim rawText As String = ""
 

@@ -60,7 +60,7 @@ Module SampleProgsPETBV2
 
     Private Sub LoadBasicSample(ByVal sProgram As String)
 
-        Nag()
+        SampleProgs.Nag()
 
         Dim rawText As String = ""
 
@@ -110,7 +110,7 @@ Module SampleProgsPETBV2
     End Sub
     Private Sub LoadAssemblySample(ByVal sProgram As String)
 
-        Nag()
+        SampleProgs.Nag()
 
         Dim rawText As String = ""
 

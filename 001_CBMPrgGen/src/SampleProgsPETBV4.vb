@@ -58,7 +58,7 @@ Module SampleProgsPETBV4
 
     Private Sub LoadBasicSample(ByVal sProgram As String)
 
-        Nag()
+        SampleProgs.Nag()
 
         Dim rawText As String = ""
 
@@ -107,7 +107,7 @@ Module SampleProgsPETBV4
     End Sub
     Private Sub LoadAssemblySample(ByVal sProgram As String)
 
-        Nag()
+        SampleProgs.Nag()
 
         Dim rawText As String = ""
 

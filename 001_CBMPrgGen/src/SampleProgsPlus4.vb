@@ -21,7 +21,7 @@ Module SampleProgsPlus4
     ' Lädt die Vorlagen von Plus/4 BASIC
     '*************************************************************************
     Private Sub LoadBasicSample(ByVal sProgram As String)
-        Nag()
+        SampleProgs.Nag()
 
         ' An unmatched name leaves this empty, and an empty file with that name is still created.
         Dim sCode As String = ""
@@ -253,7 +253,7 @@ Module SampleProgsPlus4
     ' Lädt die Vorlagen von Plus4 Assembly
     '*************************************************************************
     Private Sub LoadAssemblySample(ByVal sProgram As String)
-        Nag()
+        SampleProgs.Nag()
 
         Dim sCode As String = ""
         Select Case sProgram

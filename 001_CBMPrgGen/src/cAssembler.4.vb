@@ -327,7 +327,7 @@ Partial Public Class cAssembler
                     Return colMacroErrors
                 End If
 
-                If Not LTrim(szSourceLine.StartsWith(";")) Then
+                If Not LTrim(szSourceLine).StartsWith(";") Then
 
                     ' Lines are lowercased, so stored macro names and macro code are lowercase.
                     szSourceLine = szSourceLine.ToLower
@@ -418,7 +418,7 @@ Partial Public Class cAssembler
                 colMacroErrors.Add(New cMacroError(-33, nMacroNameLine - 2, szSavedMacroName, szSourceFile), vbNullString)
             End If
         Catch ex As Exception
-            WriteLine("Error")
+            Debug.WriteLine("Error")
         End Try
         Return colMacroErrors
     End Function

@@ -800,3 +800,30 @@ Partial Public Class Assembler65816
 #End Region
 
 End Class
+
+Partial Public Class frmMain
+
+    ''' <summary>
+    ''' The number that renames the local labels of the macro expansion being made, e.g. "@loop"
+    ''' becomes "~~~loop{00042}".
+    ''' </summary>
+    Public Function GetLabelID() As Integer
+        Return m_nLocalLabelID
+    End Function
+
+    ''' <summary>
+    ''' Moves on to the next number once an expansion is complete.
+    ''' </summary>
+    Public Sub GenerateLabelID()
+        m_nLocalLabelID += 1
+    End Sub
+
+    ''' <summary>
+    ''' Each assembler pass numbers its expansions from the start again, so a macro's labels get
+    ''' the same names in every pass.
+    ''' </summary>
+    Public Sub ResetLabelID()
+        m_nLocalLabelID = 0
+    End Sub
+
+End Class
