@@ -3,7 +3,7 @@ Partial Public Class frmScreenDesigner
 
     Private Sub SetCharacterColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetCharacterColourToolStripMenuItem.Click
         Select Case frmMain.m_project.TargetMachineType
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.AtariXL, Constants.targetMachine.Atari800
+            Case Constants.targetMachine.VIC20
                 Dim aForm As New dlgVIC20Palette(m_n11MCol3)
                 If aForm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     m_n11MCol3 = aForm.Colour
@@ -42,9 +42,9 @@ Partial Public Class frmScreenDesigner
         RefreshDGChars(False)
     End Sub
 
-    Private Sub SetBackgroundColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetBackgroundColourToolStripMenuItem.Click
+    Private Sub SetBackgroundColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetBackgroundColourToolStripMenuItem.Click, pbColour00.Click
         Select Case frmMain.m_project.TargetMachineType
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.AtariXL, Constants.targetMachine.Atari800
+            Case Constants.targetMachine.VIC20
                 Dim aForm As New dlgVIC20Palette(m_n00BackgroundColour)
                 If aForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     m_n00BackgroundColour = aForm.Colour
@@ -89,9 +89,9 @@ Partial Public Class frmScreenDesigner
         RefreshDGChars(False)
     End Sub
 
-    Private Sub SetColour2ColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetColour2ColourToolStripMenuItem.Click
+    Private Sub SetColour2ColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetColour2ColourToolStripMenuItem.Click, pbColour10.Click
         Select Case frmMain.m_project.TargetMachineType
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.AtariXL, Constants.targetMachine.Atari800
+            Case Constants.targetMachine.VIC20
                 Dim aForm As New dlgVIC20Palette(m_n10BK2)
                 If aForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     m_n10BK2 = aForm.Colour
@@ -127,9 +127,9 @@ Partial Public Class frmScreenDesigner
         RefreshDGChars(False)
     End Sub
 
-    Private Sub SetColour3ColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetColour3ColourToolStripMenuItem.Click
+    Private Sub SetColour3ColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetColour3ColourToolStripMenuItem.Click, pbColour11.Click
         Select Case frmMain.m_project.TargetMachineType
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.AtariXL, Constants.targetMachine.Atari800
+            Case Constants.targetMachine.VIC20
                 Dim aForm As New dlgVIC20Palette(m_n11MCol3)
                 If aForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     m_n11MCol3 = aForm.Colour
@@ -229,9 +229,9 @@ Partial Public Class frmScreenDesigner
     ''' Fills the current screen. VIC20 and Atari targets use colour slot 10, and all other targets
     ''' use slot 11.
     ''' </summary>
-    Private Sub FillToolStripMenuItem1_Click_1(sender As Object, e As EventArgs) Handles FillToolStripMenuItem1.Click
+    Private Sub FillToolStripMenuItem1_Click_1(sender As Object, e As EventArgs) Handles FillToolStripMenuItem1.Click, FillToolStripMenuItem2.Click
         Select Case frmMain.m_project.TargetMachineType
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.AtariXL, Constants.targetMachine.Atari800
+            Case Constants.targetMachine.VIC20
                 ' Draw and select modes fill with the current character code and colour, recolour
                 ' mode changes only the colours, and any other mode leaves the screen unchanged.
                 Select Case bMode
@@ -257,7 +257,7 @@ Partial Public Class frmScreenDesigner
         lblScreen.Refresh()
     End Sub
 
-    Private Sub ClearToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ClearToolStripMenuItem1.Click
+    Private Sub ClearToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ClearToolStripMenuItem1.Click, ClearToolStripMenuItem3.Click
         ' Clear uses slot 11 as the character colour and slot 00 as the background, each with its
         ' own luminance.
         SDscreens.Clear(m_nCurrentScreen, m_n11MCol3, m_n11MCol3Luminance, m_n00BackgroundColour, m_n00BackgroundLuminance)

@@ -16,7 +16,7 @@ Partial Public Class frmScreenDesigner
         lblScreen.Refresh()
     End Sub
 
-    Private Sub RecolourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RecolourToolStripMenuItem.Click
+    Private Sub RecolourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RecolourToolStripMenuItem.Click, RecolourToolStripMenuItem1.Click
         If m_nScreenMode = ScreenMode.ExtendedColour Then
             Dim nData As Integer = 0
             ' Maps the checked option to 0-3 in order. If none is checked, it stays 0.
@@ -122,7 +122,7 @@ Partial Public Class frmScreenDesigner
         ' The arcsine only covers the first quadrant, so the quadrant comes from the signs of the
         ' X and Y differences. Example: (0,0) to (3,4) gives length 5 and asin(4/5) = 0.927; the
         ' end is right of and below the start, so the result is 2π - 0.927 = 5.356.
-        If (ptEnd.X <= ptStart.X) And (ptEnd.Y < ptStart.Y) Then
+        If (ptEnd.X <= ptStart.X) And (ptEnd.Y <= ptStart.Y) Then
             j = Math.PI - j
             Return j
         ElseIf (ptEnd.X <= ptStart.X) And (ptEnd.Y > ptStart.Y) Then

@@ -299,7 +299,7 @@ Partial Public Class frmScreenDesigner
         GetNewECMColour("CharColour")
     End Sub
 
-    Private Sub PathNodeColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PathNodeColourToolStripMenuItem.Click
+    Private Sub PathNodeColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PathNodeColourToolStripMenuItem.Click, ColourToolStripMenuItem.Click
         Dim dlg As New dlgColour
         dlg.m_brNodeBrush = m_brNodeBrush
         dlg.m_brPathBrush = m_brPathBrush
@@ -581,6 +581,8 @@ Partial Public Class frmScreenDesigner
     End Sub
 
     Private Sub tbScreen_ValueChanged(sender As Object, e As EventArgs) Handles tbScreen.ValueChanged
+        ' The designer sets the value before Load has made the screens.
+        If SDscreens Is Nothing Then Exit Sub
         ' The order matters here. The name and colours must be saved to the outgoing screen before
         ' m_nCurrentScreen moves to the new value.
         SDscreens.screens(m_nCurrentScreen).Name = txtName.Text

@@ -17,36 +17,64 @@ Partial Public Class frmScreenDesigner
     End Sub
 
     ''' <summary>
-    ''' Builds a Windows cursor from the bitmap through CreateIconIndirect. The hotspot is the
-    ''' top-left pixel.
+    ''' Builds a cursor from the bitmap, with the hotspot at the top-left pixel: the bitmap is
+    ''' written as a one-image .cur stream (32 bit colour, transparent pixels masked out), which
+    ''' Cursor reads.
     ''' </summary>
     Public Function CreateCursor(bmp As Bitmap) As Cursor
 
-        Dim tmp = New IconInfo()
+        Dim nWidth As Integer = bmp.Width
+        Dim nHeight As Integer = bmp.Height
+        Dim nMaskStride As Integer = ((nWidth + 31) \ 32) * 4
+        Dim nImageSize As Integer = 40 + nWidth * nHeight * 4 + nMaskStride * nHeight
+        Dim oStream As New IO.MemoryStream
+        Dim oWriter As New IO.BinaryWriter(oStream)
 
-        tmp.xHotspot = 0
-        tmp.yHotspot = 0
-        ' False makes Windows build a cursor rather than an icon, so the hotspot values above are
-        ' used.
-        tmp.fIcon = False
-        ' GetHbitmap returns a new GDI bitmap on each call, so the mask and colour are separate
-        ' handles and both are deleted below.
-        tmp.hbmMask = bmp.GetHbitmap()
-        tmp.hbmColor = bmp.GetHbitmap()
+        ' Cursor directory: one cursor image, hotspot (0, 0).
+        oWriter.Write(CShort(0))
+        oWriter.Write(CShort(2))
+        oWriter.Write(CShort(1))
+        oWriter.Write(CByte(nWidth And 255))
+        oWriter.Write(CByte(nHeight And 255))
+        oWriter.Write(CByte(0))
+        oWriter.Write(CByte(0))
+        oWriter.Write(CShort(0))
+        oWriter.Write(CShort(0))
+        oWriter.Write(nImageSize)
+        oWriter.Write(22)
 
-        Dim pTmp = Marshal.AllocHGlobal(Marshal.SizeOf(tmp))
+        ' Bitmap header: the height counts the colour rows and the mask rows.
+        oWriter.Write(40)
+        oWriter.Write(nWidth)
+        oWriter.Write(nHeight * 2)
+        oWriter.Write(CShort(1))
+        oWriter.Write(CShort(32))
+        oWriter.Write(0)
+        oWriter.Write(nImageSize - 40)
+        oWriter.Write(0)
+        oWriter.Write(0)
+        oWriter.Write(0)
+        oWriter.Write(0)
 
-        Marshal.StructureToPtr(tmp, pTmp, True)
+        ' Rows run bottom-up; a mask bit of 1 leaves the screen showing through.
+        For nY As Integer = nHeight - 1 To 0 Step -1
+            For nX As Integer = 0 To nWidth - 1
+                oWriter.Write(bmp.GetPixel(nX, nY).ToArgb())
+            Next
+        Next
+        For nY As Integer = nHeight - 1 To 0 Step -1
+            Dim byMask(nMaskStride - 1) As Byte
+            For nX As Integer = 0 To nWidth - 1
+                If bmp.GetPixel(nX, nY).A = 0 Then
+                    byMask(nX \ 8) = byMask(nX \ 8) Or CByte(128 >> (nX Mod 8))
+                End If
+            Next
+            oWriter.Write(byMask)
+        Next
+        oWriter.Flush()
+        oStream.Position = 0
 
-        Dim pCur = CreateIconIndirect(pTmp)
-
-        DestroyIcon(pTmp)
-        ' The GDI bitmaps can be released here because CreateIconIndirect copies them into the new
-        ' cursor.
-        DeleteObject(tmp.hbmMask)
-        DeleteObject(tmp.hbmColor)
-
-        Return New Cursor(pCur)
+        Return New Cursor(oStream)
 
     End Function
 
@@ -125,7 +153,7 @@ Partial Public Class frmScreenDesigner
     End Sub
 
     ''' <summary>
-    ''' Only VIC20, PETSCII_ULTIMATE and PET targets resize the screen label. For any other target
+    ''' Only VIC20 and PET targets resize the screen label. For any other target
     ''' the label keeps its size, and only the border is recalculated from it.
     ''' </summary>
     Private Sub UpdateScreenSize()
@@ -134,7 +162,7 @@ Partial Public Class frmScreenDesigner
 
             Select Case .TargetMachineType
 
-                Case Constants.targetMachine.VIC20, Constants.targetMachine.PETSCII_ULTIMATE, Constants.targetMachine.PET
+                Case Constants.targetMachine.VIC20, Constants.targetMachine.PETBV2, Constants.targetMachine.PETBV4
 
                     ' Height is rows times character height, plus one pixel, plus the vertical
                     ' adjust. With 23 rows, 16-pixel characters and no adjust, that is 23*16+1 =
@@ -168,6 +196,8 @@ Partial Public Class frmScreenDesigner
         End With
         lblBorder.Width = lblScreen.Width + 80
         lblBorder.Height = lblScreen.Height + 80
+        ' The colour boxes go under the border, and the form must still hold every group.
+        SizeScreenArea()
 
     End Sub
 
@@ -175,14 +205,14 @@ Partial Public Class frmScreenDesigner
 
     End Sub
 
-    Private Sub ToSingleColourToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ToSingleColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToSingleColourToolStripMenuItem.Click
         SDscreens.SetGraphicMode(m_nCurrentScreen, False)
         lblScreen.Refresh()
         CommitChange()
 
     End Sub
 
-    Private Sub ToMulticolourToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ToMulticolourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToMulticolourToolStripMenuItem.Click
         SDscreens.SetGraphicMode(m_nCurrentScreen, True)
         lblScreen.Refresh()
         CommitChange()
@@ -192,39 +222,39 @@ Partial Public Class frmScreenDesigner
     ''' Slots 0 to 8 back the Key1 to Key9 items. Each of these handlers needs a selected row in
     ''' dgChars.
     ''' </summary>
-    Private Sub Key1ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key1ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key1ToolStripMenuItem.Click
         RefreshDGQuickSelect(0, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key2ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key2ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key2ToolStripMenuItem.Click
         RefreshDGQuickSelect(1, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key3ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key3ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key3ToolStripMenuItem.Click
         RefreshDGQuickSelect(2, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key4ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key4ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key4ToolStripMenuItem.Click
         RefreshDGQuickSelect(3, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key5ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key5ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key5ToolStripMenuItem.Click
         RefreshDGQuickSelect(4, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key6ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key6ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key6ToolStripMenuItem.Click
         RefreshDGQuickSelect(5, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key7ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key7ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key7ToolStripMenuItem.Click
         RefreshDGQuickSelect(6, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key8ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key8ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key8ToolStripMenuItem.Click
         RefreshDGQuickSelect(7, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
-    Private Sub Key9ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Key9ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Key9ToolStripMenuItem.Click
         RefreshDGQuickSelect(8, dgChars.SelectedRows(0).Cells(0).Value)
     End Sub
 
@@ -233,7 +263,7 @@ Partial Public Class frmScreenDesigner
     ''' non-numeric first word makes Convert throw. The row index is the drag payload; it is -1 when
     ''' the header was pressed.
     ''' </summary>
-    Private Sub dgQuickSelect_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub dgQuickSelect_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgQuickSelect.CellMouseDown
 
         Dim nRow As Integer = e.RowIndex
 
@@ -274,7 +304,7 @@ Partial Public Class frmScreenDesigner
 
     End Sub
 
-    Private Sub ShowToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ShowToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowToolStripMenuItem.Click
 
         ShowToolStripMenuItem.Checked = Not ShowToolStripMenuItem.Checked
         m_bShowStencil = ShowToolStripMenuItem.Checked
@@ -287,7 +317,7 @@ Partial Public Class frmScreenDesigner
 
     End Sub
 
-    Private Sub LoadToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LoadToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LoadToolStripMenuItem.Click
 
         Dim dgOpen As New OpenFileDialog
 
@@ -317,7 +347,7 @@ Partial Public Class frmScreenDesigner
 
     End Sub
 
-    Private Sub ExportRawToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ExportRawToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportRawToolStripMenuItem.Click
 
         Dim dlg As dlgGenRaw = New dlgGenRaw(SDscreens.Count())
 
@@ -392,7 +422,7 @@ Partial Public Class frmScreenDesigner
 
     End Sub
 
-    Private Sub TranslateToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub TranslateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TranslateToolStripMenuItem.Click
         Dim dlg = New dlgPathTranslate
 
         If dlg.ShowDialog() = vbOK Then
@@ -402,7 +432,7 @@ Partial Public Class frmScreenDesigner
         End If
     End Sub
 
-    Private Sub ExportPBASICToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ExportPBASICToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportPBASICToolStripMenuItem.Click
         ExportBASIC(True)
     End Sub
 
@@ -410,14 +440,14 @@ Partial Public Class frmScreenDesigner
         ShowCharColoursToolStripMenuItem.Checked = My.Settings.cfgShowSpaceColourValues
     End Sub
 
-    Private Sub ShowCharColoursToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ShowCharColoursToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowCharColoursToolStripMenuItem.Click
         My.Settings.cfgShowSpaceColourValues = Not My.Settings.cfgShowSpaceColourValues
         ' Saved straight away so the choice persists across sessions.
         My.Settings.Save()
         lblScreen.Refresh()
     End Sub
 
-    Private Sub SetColourToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SetColourToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetColourToolStripMenuItem.Click
         Dim dlg = New ColorDialog
 
         If dlg.ShowDialog = DialogResult.OK Then
@@ -442,12 +472,12 @@ Partial Public Class frmScreenDesigner
 
     End Sub
 
-    Private Sub optLayout1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub optLayout1_CheckedChanged(sender As Object, e As EventArgs) Handles optLayout1.CheckedChanged
         m_nLayout = 1
         pbKeyMap.Refresh()
     End Sub
 
-    Private Sub optLayout2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub optLayout2_CheckedChanged(sender As Object, e As EventArgs) Handles optLayout2.CheckedChanged
         m_nLayout = 2
         pbKeyMap.Refresh()
     End Sub
@@ -567,7 +597,7 @@ Partial Public Class frmScreenDesigner
     ''' <summary>
     ''' Each floating window is raised only if it has been created. Ones never opened stay Nothing.
     ''' </summary>
-    Private Sub BringToFrontToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BringToFrontToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BringToFrontToolStripMenuItem.Click
         If m_oScreenKbd IsNot Nothing Then
             m_oScreenKbd.BringToFront()
         End If
