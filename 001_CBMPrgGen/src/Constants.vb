@@ -189,6 +189,15 @@ Public Module Constants
         DiskImage
         PBASIC
         Other
+        TopBASIC
+    End Enum
+
+    ''' <summary>
+    ''' Colour resolution of a character cell; the colour tool tips pass it as GetBrush's
+    ''' luminance, where 7 is the default, full level.
+    ''' </summary>
+    Public Enum COL_RESOLUTION
+        RES_1X8 = 7
     End Enum
 
     Public Enum TidyCodeOpts

@@ -3,7 +3,7 @@ Partial Public Class dlgCharEdit
 
     ' default colours
 
-    Private Sub PasteToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PasteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PasteCharMenuItem.Click, btnPaste.Click
 
         m_oCharSet.Paste(GetCurrentCharCode())
 
@@ -42,7 +42,7 @@ Partial Public Class dlgCharEdit
 
     End Function
 
-    Private Sub RevertAllToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RevertAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RevertAllToolStripMenuItem.Click
 
         If (MessageBox.Show("Revert all characters?", My.Settings.cfgAppName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes) Then
             ' Revert works on grid rows 0-127. Column 3 carries a " *" marker on modified
@@ -102,7 +102,7 @@ Partial Public Class dlgCharEdit
     Private Sub TrackBar1_Scroll(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub TrackBar1_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub TrackBar1_ValueChanged(sender As Object, e As EventArgs) Handles TrackBar1.ValueChanged
 
         ' The preview is kept square at the track value, and the pixel size in the paint handler
         ' is derived from it.
@@ -125,7 +125,7 @@ Partial Public Class dlgCharEdit
         End If
 
     End Sub
-    Private Sub lblPreview_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub lblPreview_Paint(sender As Object, e As PaintEventArgs) Handles lblPreview.Paint
 
         Dim gDraw As Graphics = e.Graphics
 
@@ -197,7 +197,7 @@ Partial Public Class dlgCharEdit
 
     End Sub
 
-    Private Sub btnAnimate_Click(sender As Object, e As EventArgs)
+    Private Sub btnAnimate_Click(sender As Object, e As EventArgs) Handles btnAnimate.Click
 
         m_bAnimating = Not m_bAnimating
 
@@ -227,7 +227,7 @@ Partial Public Class dlgCharEdit
 
     End Sub
 
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
 
         ' In loop mode the index wraps from the end char back to the start char.
         If (optLoop.Checked) Then
@@ -248,7 +248,7 @@ Partial Public Class dlgCharEdit
 
     End Sub
 
-    Private Sub tkbSpeed_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub tkbSpeed_ValueChanged(sender As Object, e As EventArgs) Handles tkbSpeed.ValueChanged
 
         ' The interval is in milliseconds. A value of 0 gives 100 ms and 4 gives 500 ms; the +1
         ' keeps the interval above zero at a value of 0.
@@ -256,7 +256,7 @@ Partial Public Class dlgCharEdit
 
     End Sub
 
-    Private Sub txtStartChar_DragDrop(sender As Object, e As DragEventArgs)
+    Private Sub txtStartChar_DragDrop(sender As Object, e As DragEventArgs) Handles txtStartChar.DragDrop
 
         Dim nData As Integer
         ' The dropped Int32 is offset by CharCodeBase() before it is shown.
@@ -268,16 +268,16 @@ Partial Public Class dlgCharEdit
     End Sub
 
 
-    Private Sub txtStartChar_DragEnter(sender As Object, e As DragEventArgs)
+    Private Sub txtStartChar_DragEnter(sender As Object, e As DragEventArgs) Handles txtStartChar.DragEnter
         e.Effect = DragDropEffects.Copy
     End Sub
 
-    Private Sub txtStartChar_DragOver(sender As Object, e As DragEventArgs)
+    Private Sub txtStartChar_DragOver(sender As Object, e As DragEventArgs) Handles txtStartChar.DragOver
         e.Effect = DragDropEffects.Copy
     End Sub
 
 
-    Private Sub txtEndChar_DragDrop(sender As Object, e As DragEventArgs)
+    Private Sub txtEndChar_DragDrop(sender As Object, e As DragEventArgs) Handles txtEndChar.DragDrop
         Dim nData As Integer
         nData = Convert.ToInt32(e.Data.GetData(GetType(System.Int32)))
 
@@ -285,30 +285,30 @@ Partial Public Class dlgCharEdit
         txtEndChar.Text = nData.ToString
     End Sub
 
-    Private Sub txtEndChar_DragEnter(sender As Object, e As DragEventArgs)
+    Private Sub txtEndChar_DragEnter(sender As Object, e As DragEventArgs) Handles txtEndChar.DragEnter
         e.Effect = DragDropEffects.Copy
     End Sub
 
-    Private Sub txtEndChar_DragOver(sender As Object, e As DragEventArgs)
+    Private Sub txtEndChar_DragOver(sender As Object, e As DragEventArgs) Handles txtEndChar.DragOver
         e.Effect = DragDropEffects.Copy
     End Sub
 
-    Private Sub txtStartChar_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtStartChar_TextChanged(sender As Object, e As EventArgs) Handles txtStartChar.TextChanged
 
         m_nCurrentAnimChar = Val(txtStartChar.Text)
         lblPreview.Refresh()
         ValidStartEnd()
     End Sub
 
-    Private Sub txtEndChar_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtEndChar_TextChanged(sender As Object, e As EventArgs) Handles txtEndChar.TextChanged
         ValidStartEnd()
     End Sub
 
-    Private Sub chkRawAsHex_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkRawAsHex_CheckedChanged(sender As Object, e As EventArgs) Handles chkRawAsHex.CheckedChanged
         pbChar.Refresh()
     End Sub
 
-    Private Sub btnCopyRaw_Click(sender As Object, e As EventArgs)
+    Private Sub btnCopyRaw_Click(sender As Object, e As EventArgs) Handles btnCopyRaw.Click
         txtRaw.SelectAll()
         txtRaw.Copy()
         ' The selection is cleared after copying so the box is not left highlighted.
@@ -350,7 +350,7 @@ Partial Public Class dlgCharEdit
     ''' filled in by code is not written back into the character. Nothing is stored until all fields
     ''' have parsed; any bad field throws and leaves every row unchanged.
     ''' </summary>
-    Private Sub txtRaw_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtRaw_TextChanged(sender As Object, e As EventArgs) Handles txtRaw.TextChanged
         Dim nCharcode As Integer = GetCurrentCharCode()
 
         Dim raw(8) As Integer
@@ -416,7 +416,7 @@ Partial Public Class dlgCharEdit
 
     End Sub
 
-    Private Sub dlgCharEdit_Shown(sender As Object, e As EventArgs)
+    Private Sub dlgCharEdit_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         m_dlgAnimation.BringToFront()
         m_dlgScratchPad.BringToFront()
     End Sub
@@ -489,7 +489,7 @@ Partial Public Class dlgCharEdit
 
     End Sub
 
-    Private Sub RestoreToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RestoreToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RestoreToolStripMenuItem.Click
         m_dlgAnimation.BringToFront()
         m_dlgScratchPad.BringToFront()
     End Sub

@@ -88,23 +88,23 @@ Partial Public Class dlgSIDToolBase
     Private Sub RefreshWaveForm()
     End Sub
 
-    Private Sub udResonance_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub udResonance_ValueChanged(sender As Object, e As EventArgs) Handles udResonance.ValueChanged
         RefreshResonance()
     End Sub
 
-    Private Sub chkFiltExt_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFiltExt_CheckedChanged(sender As Object, e As EventArgs) Handles chkFiltExt.CheckedChanged
         RefreshResonance()
     End Sub
 
-    Private Sub chkFilterV1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFilterV1_CheckedChanged(sender As Object, e As EventArgs) Handles chkFilterV1.CheckedChanged
         RefreshResonance()
     End Sub
 
-    Private Sub chkFilterV2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFilterV2_CheckedChanged(sender As Object, e As EventArgs) Handles chkFilterV2.CheckedChanged
         RefreshResonance()
     End Sub
 
-    Private Sub chkFilterV3_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFilterV3_CheckedChanged(sender As Object, e As EventArgs) Handles chkFilterV3.CheckedChanged
         RefreshResonance()
     End Sub
 
@@ -128,25 +128,26 @@ Partial Public Class dlgSIDToolBase
             nValue = CType(nValue Or 1UL, Byte)
         End If
         m_cSID.byResonance = nValue
+        m_Sid.Write(23, nValue)
         txtFilter.Text = CType(nValue, Byte).ToString
     End Sub
 
     Private Sub TrackBar2_Scroll(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub chkCutOffV3_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkCutOffV3_CheckedChanged(sender As Object, e As EventArgs) Handles chkCutOffV3.CheckedChanged
         RefreshModeAndVolume()
     End Sub
 
-    Private Sub chkFiltHighPass_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFiltHighPass_CheckedChanged(sender As Object, e As EventArgs) Handles chkFiltHighPass.CheckedChanged
         RefreshModeAndVolume()
     End Sub
 
-    Private Sub chkFiltBandPass_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFiltBandPass_CheckedChanged(sender As Object, e As EventArgs) Handles chkFiltBandPass.CheckedChanged
         RefreshModeAndVolume()
     End Sub
 
-    Private Sub chkFiltLowPass_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFiltLowPass_CheckedChanged(sender As Object, e As EventArgs) Handles chkFiltLowPass.CheckedChanged
         RefreshModeAndVolume()
     End Sub
 
@@ -171,10 +172,12 @@ Partial Public Class dlgSIDToolBase
             nValue = CType(nValue Or 16UL, Byte)
         End If
 
+        m_cSID.byModeVolume = nValue
+        m_Sid.Write(24, nValue)
         txtMode.Text = nValue.ToString
     End Sub
 
-    Private Sub udVolume_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub udVolume_ValueChanged(sender As Object, e As EventArgs) Handles udVolume.ValueChanged
         RefreshModeAndVolume()
     End Sub
 

@@ -451,7 +451,7 @@ Partial Public Class dlgSpriteEdit
 
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
         UpdateDrawList()
 
@@ -616,7 +616,7 @@ Partial Public Class dlgSpriteEdit
 
     End Sub
 
-    Private Sub btnAnimate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAnimate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnimate.Click
         Dim nTempSprite As Integer
 
         m_bAnimating = Not m_bAnimating
@@ -668,14 +668,14 @@ Partial Public Class dlgSpriteEdit
 
     End Sub
 
-    Private Sub tkbSpeed_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tkbSpeed_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tkbSpeed.ValueChanged
         ' The interval is (value + 1) tenths of a second: value 0 gives 100 ms and value 9 gives
         ' 1000 ms. The + 1 keeps it above zero, which Timer.Interval requires.
         Timer1.Interval = (tkbSpeed.Value + 1) / 10 * 1000
 
     End Sub
 
-    Private Sub PreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewToolStripMenuItem.Click
         Dim nColumns As Integer
         Dim nRows As Integer
         Dim nCurX As Integer = 0
@@ -739,7 +739,7 @@ Partial Public Class dlgSpriteEdit
 
     End Sub
 
-    Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoToolStripMenuItem.Click
         Dim oTempSprite As CSprite
         Dim i As Integer
 
@@ -755,7 +755,7 @@ Partial Public Class dlgSpriteEdit
         End If
     End Sub
 
-    Private Sub RedoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RedoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedoToolStripMenuItem.Click
         Dim oTempSprite As CSprite
         Dim i As Integer
 
@@ -771,7 +771,7 @@ Partial Public Class dlgSpriteEdit
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRotate.Click
         If IsNumeric(txtAngle.Text) Then
             ' The rotation is made before the commit, so the undo stack receives the rotated
             ' state.
@@ -798,7 +798,7 @@ Partial Public Class dlgSpriteEdit
 
     End Sub
 
-    Private Sub HelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem.Click, btnHelp.Click
 
         Dim hn As HelpNavigator = HelpNavigator.TableOfContents
         hn = HelpNavigator.TopicId

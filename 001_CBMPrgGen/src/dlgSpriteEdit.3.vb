@@ -164,7 +164,7 @@ Partial Public Class dlgSpriteEdit
         Me.Close()
     End Sub
 
-    Private Sub dlgSpriteEdit_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dlgSpriteEdit_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Select Case (e.KeyCode)
             Case Keys.Escape
                 lblStatus.Text = "Mode : Select (click a sprite in the 'Sprites' pad for 'draw' mode)"
@@ -184,7 +184,7 @@ Partial Public Class dlgSpriteEdit
                 If (m_bShiftPressed) Then
                     btnMoveDown_Click(sender, e)
                 End If
-            Case Keys.Shift
+            Case Keys.ShiftKey
                 m_bShiftPressed = False
         End Select
 
@@ -228,8 +228,8 @@ Partial Public Class dlgSpriteEdit
         e.Effect = DragDropEffects.Copy
     End Sub
 
-    Private Sub dlgSpriteEdit_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
-        If e.KeyCode = Keys.Shift Then
+    Private Sub dlgSpriteEdit_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.ShiftKey Then
             m_bShiftPressed = True
         End If
     End Sub

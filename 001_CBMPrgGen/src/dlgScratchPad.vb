@@ -1,0 +1,102 @@
+''' <summary>
+''' The character editor's scratch pad: a 32 x 32 grid of character places. Drag a character from
+''' the editor's list onto a place to put it there, right-click a place to empty it. Each character
+''' is drawn from the editor's current set and colours, so edits show at once. Closing the window
+''' only hides it; the editor owns it.
+''' </summary>
+Public Class dlgScratchPad
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents pbScratch As New PictureBox
+    Private WithEvents btnClear As New Button
+    Private m_oEditor As dlgCharEdit
+    Private m_nChars(31, 31) As Integer
+
+    Public Sub New(ByVal oEditor As dlgCharEdit)
+        m_oEditor = oEditor
+        Text = "Scratch Pad"
+        FormBorderStyle = FormBorderStyle.FixedToolWindow
+        ShowInTaskbar = False
+        ClientSize = New Size(280, 300)
+
+        pbScratch.SetBounds(12, 12, 256, 256)
+        pbScratch.BackColor = Color.Gray
+        pbScratch.BorderStyle = BorderStyle.FixedSingle
+        pbScratch.AllowDrop = True
+        Controls.Add(pbScratch)
+        btnClear.Text = "Clear"
+        btnClear.SetBounds(193, 272, 75, 23)
+        Controls.Add(btnClear)
+
+        btnClear_Click(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click
+        For nX As Integer = 0 To 31
+            For nY As Integer = 0 To 31
+                m_nChars(nX, nY) = -1
+            Next
+        Next
+        pbScratch.Refresh()
+    End Sub
+
+    Private Sub pbScratch_DragEnter(sender As Object, e As DragEventArgs) Handles pbScratch.DragEnter
+        e.Effect = DragDropEffects.Copy
+    End Sub
+
+    ' The list drags its row number; the character code adds the editor's current base.
+    Private Sub pbScratch_DragDrop(sender As Object, e As DragEventArgs) Handles pbScratch.DragDrop
+        Dim pt As Point = pbScratch.PointToClient(New Point(e.X, e.Y))
+        Dim nX As Integer = pt.X \ 8
+        Dim nY As Integer = pt.Y \ 8
+        If nX < 0 Or nX > 31 Or nY < 0 Or nY > 31 Then Return
+        m_nChars(nX, nY) = Convert.ToInt32(e.Data.GetData(GetType(System.Int32))) + m_oEditor.CharCodeBase()
+        pbScratch.Refresh()
+    End Sub
+
+    Private Sub pbScratch_MouseClick(sender As Object, e As MouseEventArgs) Handles pbScratch.MouseClick
+        If e.Button <> MouseButtons.Right Then Return
+        If e.X \ 8 > 31 Or e.Y \ 8 > 31 Then Return
+        m_nChars(e.X \ 8, e.Y \ 8) = -1
+        pbScratch.Refresh()
+    End Sub
+
+    Private Sub pbScratch_Paint(sender As Object, e As PaintEventArgs) Handles pbScratch.Paint
+        If m_oEditor.m_oCharSet Is Nothing Then Return
+        For nX As Integer = 0 To 31
+            For nY As Integer = 0 To 31
+                If m_nChars(nX, nY) >= 0 Then
+                    Dim byData() As Byte = m_oEditor.m_oCharSet.GetCharData(m_nChars(nX, nY))
+                    For nRow As Integer = 0 To 7
+                        If m_oEditor.m_bMulticolour Then
+                            ' Pairs 01, 10 and 11 take BK1, BK2 and colour 3; 00 shows the pad.
+                            For nPair As Integer = 0 To 3
+                                Dim br As Brush = Nothing
+                                Select Case (byData(nRow) >> (6 - nPair * 2)) And 3
+                                    Case 1 : br = m_oEditor.m_brBK1
+                                    Case 2 : br = m_oEditor.m_brBK2
+                                    Case 3 : br = m_oEditor.m_brCol3
+                                End Select
+                                If br IsNot Nothing Then e.Graphics.FillRectangle(br, nX * 8 + nPair * 2, nY * 8 + nRow, 2, 1)
+                            Next
+                        Else
+                            For nBit As Integer = 0 To 7
+                                If ((byData(nRow) >> (7 - nBit)) And 1) = 1 Then
+                                    e.Graphics.FillRectangle(m_oEditor.m_brBK1, nX * 8 + nBit, nY * 8 + nRow, 1, 1)
+                                End If
+                            Next
+                        End If
+                    Next
+                End If
+            Next
+        Next
+    End Sub
+
+    Private Sub dlgScratchPad_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Hide()
+        End If
+    End Sub
+
+End Class
