@@ -52,7 +52,7 @@ Partial Public Class DlgConfig
         Close()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
         Dim whelp As HelpNavigator = HelpNavigator.TableOfContents
         Dim szHelpRef As String
@@ -108,7 +108,7 @@ Partial Public Class DlgConfig
     ''' again. Each AddressOf must name the same method that was attached, or the removal has no
     ''' effect.
     ''' </summary>
-    Private Sub DlgConfig_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub DlgConfig_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         RemoveHandler My.Forms.frmCfgConstants.btnAddCst.Click, AddressOf btnAddConstant_Click
         RemoveHandler My.Forms.frmCfgConstants.btnDeleteCst.Click, AddressOf btnDeleteConstant_Click
         RemoveHandler My.Forms.frmCfgTools.btnAdd.Click, AddressOf btnAdd_Click

@@ -25,7 +25,7 @@ Partial Public Class DlgConfig : Inherits System.Windows.Forms.Form
         Files = 19
     End Enum
 
-    Private Sub lblDiskImages_Click(sender As Object, e As EventArgs)
+    Private Sub lblDiskImages_Click(sender As Object, e As EventArgs) Handles lblDiskImages.Click
         'Select the specific pages and "Deselect" all other labels
         DeSelectLabels()
         Me.lblDiskImages.ForeColor = Color.White
@@ -45,7 +45,7 @@ Partial Public Class DlgConfig : Inherits System.Windows.Forms.Form
         Me.m_eCurrentPage = ConfigPages.DiskImages
     End Sub
 
-    Private Sub lblDiskImages_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub lblDiskImages_MouseEnter(sender As Object, e As EventArgs) Handles lblDiskImages.MouseEnter
         ' The highlight is only applied on hover while the label is unselected, so the click
         ' colours stay in charge.
         If Not Me.blblDiskImages Then
@@ -54,7 +54,7 @@ Partial Public Class DlgConfig : Inherits System.Windows.Forms.Form
         End If
     End Sub
 
-    Private Sub lblDiskImages_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub lblDiskImages_MouseLeave(sender As Object, e As EventArgs) Handles lblDiskImages.MouseLeave
         ' A selected label keeps its highlight when the pointer leaves. Only unselected labels go
         ' back to black on white.
         If Not Me.blblDiskImages Then
@@ -68,7 +68,7 @@ Partial Public Class DlgConfig : Inherits System.Windows.Forms.Form
 
     End Sub
 
-    Private Sub lblPBASIC_Click(sender As Object, e As EventArgs)
+    Private Sub lblPBASIC_Click(sender As Object, e As EventArgs) Handles lblPBASIC.Click
         'Select the specific pages and "Deselect" all other labels
         DeSelectLabels()
         Me.lblPBASIC.ForeColor = Color.White
@@ -83,14 +83,14 @@ Partial Public Class DlgConfig : Inherits System.Windows.Forms.Form
         Me.m_eCurrentPage = ConfigPages.PBASIC
     End Sub
 
-    Private Sub lblPBASIC_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub lblPBASIC_MouseEnter(sender As Object, e As EventArgs) Handles lblPBASIC.MouseEnter
         If Not Me.blblPBASIC Then
             Me.lblPBASIC.ForeColor = Color.White
             Me.lblPBASIC.BackColor = m_cBackHighlightColour
         End If
     End Sub
 
-    Private Sub lblPBASIC_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub lblPBASIC_MouseLeave(sender As Object, e As EventArgs) Handles lblPBASIC.MouseLeave
         If Not Me.blblPBASIC Then
             Me.lblPBASIC.Image = Nothing
             Me.lblPBASIC.ForeColor = Color.Black
@@ -98,7 +98,7 @@ Partial Public Class DlgConfig : Inherits System.Windows.Forms.Form
         End If
     End Sub
 
-    Private Sub lblFiles_Click(sender As Object, e As EventArgs)
+    Private Sub lblFiles_Click(sender As Object, e As EventArgs) Handles lblFiles.Click
         'Select the specific pages and "Deselect" all other labels
         DeSelectLabels()
         Me.lblFiles.ForeColor = Color.White
@@ -113,14 +113,14 @@ Partial Public Class DlgConfig : Inherits System.Windows.Forms.Form
         Me.m_eCurrentPage = ConfigPages.Files
     End Sub
 
-    Private Sub lblFiles_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub lblFiles_MouseEnter(sender As Object, e As EventArgs) Handles lblFiles.MouseEnter
         If Not Me.blblFiles Then
             Me.lblFiles.ForeColor = Color.White
             Me.lblFiles.BackColor = m_cBackHighlightColour
         End If
     End Sub
 
-    Private Sub lblFiles_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub lblFiles_MouseLeave(sender As Object, e As EventArgs) Handles lblFiles.MouseLeave
         If Not Me.blblFiles Then
             Me.lblFiles.Image = Nothing
             Me.lblFiles.ForeColor = Color.Black

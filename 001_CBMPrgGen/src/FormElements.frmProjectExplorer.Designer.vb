@@ -464,7 +464,6 @@ Partial Class frmProjectExplorer
         '
         'PropertyGrid1
         '
-        Me.PropertyGrid1.CategorySplitterColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.PropertyGrid1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PropertyGrid1.HelpVisible = False
         Me.PropertyGrid1.Location = New System.Drawing.Point(0, 0)

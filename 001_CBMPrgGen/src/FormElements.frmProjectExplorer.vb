@@ -602,14 +602,14 @@ Public Class frmProjectExplorer
 
         Try
             If (mySelectedNode.FullPath.Contains(".")) Then
-                Dim msg As String = String.Format(Chr$(34) + "{0}" + Chr$(34) + " will be deleted.", mySelectedNode.FullPath())
+                Dim msg As String = String.Format(Chr(34) + "{0}" + Chr(34) + " will be deleted.", mySelectedNode.FullPath())
 
                 If (MessageBox.Show(Me, msg, "Node Label Edit", MessageBoxButtons.OKCancel) = DialogResult.OK) Then
                     IO.File.Delete(mySelectedNode.FullPath)
                 End If
 
             Else
-                Dim msg As String = String.Format(Chr$(34) + "{0}" + Chr$(34) + " and all subdirectories/files will be deleted.", mySelectedNode.FullPath())
+                Dim msg As String = String.Format(Chr(34) + "{0}" + Chr(34) + " and all subdirectories/files will be deleted.", mySelectedNode.FullPath())
 
                 If (MessageBox.Show(Me, msg, "Node Label Edit", MessageBoxButtons.OKCancel) = DialogResult.OK) Then
                     For Each dir As String In System.IO.Directory.GetDirectories(mySelectedNode.FullPath)
@@ -818,7 +818,7 @@ Public Class frmProjectExplorer
             Dim szMinusLocation As String
             For Each file As String In System.IO.Directory.GetFiles(f)
                 If ShowFile(file) Then
-                    file = file.Replace("\\", "\")
+                    file = file.Replace("/", "\").Replace("\\", "\")
                     szFile2Add = N.Nodes.Add(System.IO.Path.GetFileName(file)).Text
                     ' Add appends, so Nodes(Count - 1) is always the node just added. Text is only
                     ' the display name. Name carries the full file path, and the open, rename,
@@ -1277,10 +1277,10 @@ Public Class frmProjectExplorer
             Case ".sdd"
                 iType = sourceFileType.ScreenDesignerData
             Case ".d64", ".d71", ".d81"
-                iType = sourceFileType.D64
+                iType = sourceFileType.DiskImage
 
             Case Else
-                iType = sourceFileType.Unknown
+                iType = sourceFileType.None
         End Select
         Return iType
     End Function
@@ -1296,7 +1296,7 @@ Public Class frmProjectExplorer
         If szPath.StartsWith("\") Then szPath = szPath.Remove(0, 1)
         szPath = GitHubLib.RemoveFileStatus(szPath)
         If bAddInclude Then
-            szPath = "Incasm " & Chr$(34) + GitHubLib.RemoveFileStatus(szPath) + Chr$(34)
+            szPath = "Incasm " & Chr(34) + GitHubLib.RemoveFileStatus(szPath) + Chr(34)
         End If
         Clipboard.SetText(szPath)
 

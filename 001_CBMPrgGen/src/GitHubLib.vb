@@ -50,7 +50,7 @@ Module GitHubLib
         Return m_szCommandResult
     End Function
     Public Sub GitSetRepository(szRepo As String)
-        m_szRepo = szRepo
+        m_szRepo = GitRepositoryPath(szRepo)
     End Sub
     Public Sub Main()
 
@@ -61,6 +61,7 @@ Module GitHubLib
     ''' </summary>
     Public Function gitInit(PathofRepo As String, szProjectName As String, szComment As String, szAuthor As String, BareGit As Boolean)
         Try
+            PathofRepo = GitRepositoryPath(PathofRepo)
             Dim repoPath As String = LibGit2Sharp.Repository.Init(PathofRepo, BareGit)
             Console.WriteLine(repoPath)
             m_szRepo = PathofRepo
@@ -461,7 +462,7 @@ Module GitHubLib
         Dim co As New LibGit2Sharp.CloneOptions()
         ' The same credentials are returned for any URL or request. No Try is used, so failures
         ' reach the caller.
-        co.CredentialsProvider = Function(_url, _user, _cred) New LibGit2Sharp.UsernamePasswordCredentials() With {.Username = Username, .Password = Password}
+        co.FetchOptions.CredentialsProvider = Function(_url, _user, _cred) New LibGit2Sharp.UsernamePasswordCredentials() With {.Username = Username, .Password = Password}
 
         LibGit2Sharp.Repository.Clone(URLClone, PathofRepo, co)
 
@@ -470,6 +471,7 @@ Module GitHubLib
         Try
             ' The flag is set from IsValid even when the result is false, so opening a bad path
             ' clears it. m_szRepo changes only on success.
+            PathofRepo = GitRepositoryPath(PathofRepo)
             frmMain.m_project.HasGitRepository = LibGit2Sharp.Repository.IsValid(PathofRepo)
             If frmMain.m_project.HasGitRepository Then
                 m_szRepo = PathofRepo
@@ -548,5 +550,20 @@ Module GitHubLib
 
             LibGit2Sharp.Commands.Checkout(repo, foundBranch)
         End Using
+    End Sub
+    ''' <summary>
+    ''' The repository's folder as libgit2 takes it: the project's paths are written with "\", which
+    ''' only Windows reads as a separator.
+    ''' </summary>
+    Private Function GitRepositoryPath(ByVal szPath As String) As String
+        If IO.Path.DirectorySeparatorChar = "\"c Then Return szPath
+        Return szPath.Replace("\", IO.Path.DirectorySeparatorChar)
+    End Function
+    ''' <summary>
+    ''' Git's answers go to the output panel, shown if it is hidden, and to the build log.
+    ''' </summary>
+    Public Sub ShowGitOutput(ByVal szOutput As String)
+        If frmMain.OutputPanelForm Is Nothing Then ViewEventHandler.ShowOutput()
+        frmMain.m_Logger.LogOutput(szOutput, False)
     End Sub
 End Module

@@ -282,7 +282,7 @@ Public Module MiscFunctions
         Threading.Thread.Sleep(CInt(Val(cEmu(Constants.EmuSettings.EmuWaitBeforeLaunch)) * 1000))
 
         frmMain.m_Logger.LogOutput("Starting " & Path.GetFileName(szEmulator) & " " & Trim(szParams), False)
-        Process.Start(New ProcessStartInfo(szEmulator, Trim(szParams)) With {.UseShellExecute = False, .WorkingDirectory = frmMain.m_project.Location})
+        Process.Start(New ProcessStartInfo(szEmulator, Trim(szParams)) With {.UseShellExecute = False, .WorkingDirectory = frmMain.m_project.Location.Replace("\", Path.DirectorySeparatorChar)})
     End Sub
 
 #End Region

@@ -8,7 +8,7 @@ Module ViewEventHandler
 
         Try
             If frmMain.StartForm Is Nothing Then
-                frmMain.StartForm = New frmStartPageV2
+                frmMain.StartForm = New frmStartPage
                 frmMain.StartForm.ShowHint = WeifenLuo.WinFormsUI.Docking.DockState.Document
                 frmMain.StartForm.Show(frmMain.DockPanel1)
             Else

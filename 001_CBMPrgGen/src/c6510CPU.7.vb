@@ -1055,6 +1055,11 @@ Partial Public Class c6510CPU
 
     Private Sub CMPIndxInd()
 
+        If m_bGetEffectiveAddress = True Then
+            Dim nZBAddress As Integer = (CInt(m_byBuffer(m_PCReg + 1)) + m_XReg) And &HFF
+            m_szEffectiveAddress = m_szEA & (CInt(m_byBuffer((nZBAddress + 1) And &HFF)) * &H100 + m_byBuffer(nZBAddress)).ToString("X4")
+            Exit Sub
+        End If
         If m_bExecute = True Then
             ' CompareIndxInd computes the indexed indirect address itself, and PC then advances by
             ' the two-byte length.

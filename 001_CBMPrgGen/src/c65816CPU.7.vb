@@ -1002,6 +1002,16 @@ Partial Public Class c65816CPU
 
         If m_bExecute Then
 
+            ' With KERNAL calls skipped, a JSR into $FF81-$FFF3 only moves past itself.
+            If m_bSkipKernal Then
+                Dim nDestination As Integer = m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1)
+                If nDestination >= &HFF81 And nDestination <= &HFFF3 Then
+                    m_PCReg += 3
+                    m_nLastInstructionCycles = 6
+                    Exit Sub
+                End If
+            End If
+
             ' The low byte goes to SP and the high byte to SP-1, with SP lowered after each store.
             ' The stack grows downward, and a matching return must pull the high byte first.
             m_byBuffer(m_SPReg) = CByte(nReturnAddress And &HFF)
@@ -1015,6 +1025,8 @@ Partial Public Class c65816CPU
             m_nLastInstructionCycles = 6
 
         Else
+            ' Not executed: the PC still moves past the instruction, as in the other handlers.
+            m_PCReg += 3
             m_nLastInstructionCycles = 0
 
         End If

@@ -67,14 +67,16 @@ Public Class cKickAssembler
             If frmMain.m_project.KickGenDebugInfo Then
                 ' -asminfo "errors|files" requests the error and file lists read back from
                 ' asminfo.txt below. -debugdump is added only when debug info is enabled.
-                szAssemblyCmd = String.Format("""{0}\java.exe"" -jar ""{1}"" -asminfo ""errors|files"" -debugdump -cfgFile ""{2}"" ""{3}""", m_szJavaExe, m_szKickass, m_szConfigFile, szFile)
+                szAssemblyCmd = String.Format("-jar ""{1}"" -asminfo ""errors|files"" -debugdump -cfgFile ""{2}"" ""{3}""", m_szJavaExe, m_szKickass, m_szConfigFile, szFile)
             Else
-                szAssemblyCmd = String.Format("""{0}\java.exe"" -jar ""{1}"" -asminfo ""errors|files"" -cfgFile ""{2}"" ""{3}""", m_szJavaExe, m_szKickass, m_szConfigFile, szFile)
+                szAssemblyCmd = String.Format("-jar ""{1}"" -asminfo ""errors|files"" -cfgFile ""{2}"" ""{3}""", m_szJavaExe, m_szKickass, m_szConfigFile, szFile)
             End If
-            Dim p = Process.Start(New ProcessStartInfo(szAssemblyCmd) With {.CreateNoWindow = True, .UseShellExecute = False, .RedirectStandardOutput = True})
+            ' java.exe in the Java folder is started with the command as its arguments.
+            Dim p = Process.Start(New ProcessStartInfo(IO.Path.Combine(m_szJavaExe, "java.exe"), szAssemblyCmd) With {.CreateNoWindow = True, .UseShellExecute = False, .RedirectStandardOutput = True})
             ' Standard output is read to the end before the exit code is examined, so the
             ' assembler cannot stall on a full pipe.
             Dim output = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
             m_bAssemblySuccess = True
 
             If p.ExitCode <> 0 Then

@@ -154,7 +154,7 @@ Partial Public Class frmDebugger
     End Sub
 
 
-    Private Sub frmDebugger_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub frmDebugger_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
 
         Select Case e.KeyCode
 

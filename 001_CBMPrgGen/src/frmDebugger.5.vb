@@ -217,7 +217,7 @@ Partial Public Class frmDebugger
         Next
     End Sub
 
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         ' Tool window layouts and view options are saved before CloseDebugger runs.
         My.Settings.cfgDbgWatchlistPos = frmWatches.Location

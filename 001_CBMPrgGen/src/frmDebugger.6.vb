@@ -27,7 +27,7 @@ Partial Public Class frmDebugger
     ''' Keys are compared against configurable settings, and Select Case runs only the first
     ''' matching case, so two settings bound to the same key act as the earlier one.
     ''' </summary>
-    Private Sub frmDebugger_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub frmDebugger_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
 
         Select Case e.KeyCode
@@ -318,7 +318,7 @@ Partial Public Class frmDebugger
     ''' A positive delta scrolls up; zero or negative scrolls down. The scroll bar is moved by one
     ''' as well as the view.
     ''' </summary>
-    Private Sub frmDebugger_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmDebugger_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         If e.Delta > 0 Then
             ScrollUpSmallChange()
             ScrollBarEx1.Value -= 1
@@ -469,7 +469,7 @@ Partial Public Class frmDebugger
 
 #Region " Arrange windows "
 
-    Private Sub frmDebugger_Shown(sender As Object, e As EventArgs)
+    Private Sub frmDebugger_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
 
         ' With persistence off the fixed layout of the Restore menu item is used. Otherwise an X

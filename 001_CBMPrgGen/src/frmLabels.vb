@@ -109,4 +109,13 @@ Public Class frmLabels
         Next
 
     End Sub
+
+    ''' <summary>
+    ''' True when the line begins with the label as a whole word: the label ends the line or a
+    ''' space, tab, colon or "=" follows it.
+    ''' </summary>
+    Private Function CustomStartsWith(ByVal szLine As String, ByVal szLabel As String) As Boolean
+        If szLabel = "" OrElse Not szLine.StartsWith(szLabel) Then Return False
+        Return szLine.Length = szLabel.Length OrElse (" " & vbTab & ":=").IndexOf(szLine(szLabel.Length)) >= 0
+    End Function
 End Class

@@ -104,9 +104,13 @@ Public Class frmPBasic
         CBMResult = pBASICProgram.CompileProgram(ErrCol, Program, False)
 
         If CBMResult = True Then
-            ' Collection is 1-based. On success, item 1 is passed to Notepad as its argument.
+            ' Collection is 1-based. On success, item 1 is the file the listing was written to,
+            ' which opens in a preview window.
             txtOutput.Text = "Generation finished with zero errors" : sCBMInstance = Program.Item(1).ToString
-            Process.Start("notepad.exe", sCBMInstance)
+            Dim oPreview As New frmPreview
+            oPreview.Text = sCBMInstance
+            oPreview.txtPreview.Text = IO.File.ReadAllText(sCBMInstance)
+            oPreview.Show()
         Else
             txtOutput.Text = "" : ReportString = New System.Text.StringBuilder
             ReportString.AppendLine("Generation finished with error(s)")

@@ -121,12 +121,12 @@ Partial Public Class frmProgram
             ' loading.
             Select Case frmMain.m_project.GetTopmostFileType()
 
-                Case SourceFileType.Assembler _
-                    , SourceFileType.ASM64TASS _
-                    , SourceFileType.WinASM64TASS
+                Case SourceFileType.Assembly _
+                    , SourceFileType.Assembly65816 _
+                    , SourceFileType.KickAssembler
                     frmMain.UpdateMenus(CurrentScreen.EditingAssemblyFile)
 
-                Case SourceFileType.BASICFile
+                Case SourceFileType.BASIC
                     frmMain.UpdateMenus(CurrentScreen.EditingBASICFile)
 
                 Case SourceFileType.pBasic
@@ -171,13 +171,13 @@ Partial Public Class frmProgram
 
         ' Other file types keep no context menu and get no autocomplete setup.
         Select Case m_nSourceType
-            Case SourceFileType.Assembler, SourceFileType.ASM64TASS, SourceFileType.WinASM64TASS
+            Case SourceFileType.Assembly, SourceFileType.Assembly65816, SourceFileType.KickAssembler
                 Me.FastColoredTextBox1.ContextMenuStrip = CMSAssy
                 InitAutoCompleteAssyMenu()
 
                 UpdateBreakpointList()
 
-            Case SourceFileType.BASICFile
+            Case SourceFileType.BASIC
                 Me.FastColoredTextBox1.ContextMenuStrip = CMSSourceBasic
                 InitAutoCompleteBASICMenu()
 
@@ -186,7 +186,7 @@ Partial Public Class frmProgram
 
                 ScanForConsts()
 
-            Case SourceFileType.SEMFile
+            Case SourceFileType.SEQ
                 Me.FastColoredTextBox1.ContextMenuStrip = CMSSEQFile
                 SEQDecimalToolStripMenuItem.Checked = True
                 SEQHexToolStripMenuItem.Checked = False

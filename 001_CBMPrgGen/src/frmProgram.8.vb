@@ -317,23 +317,23 @@ Partial Public Class frmProgram
 
 #Region " Edit Menu Events "
 
-    Private Sub CutToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CutToolStripMenuItem.Click
+    Private Sub CutToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CutToolStripMenuItem.Click, ToolStripMenuItem2.Click, ToolStripMenuItem8.Click
         EditEventHandler.EditCut()
     End Sub
 
-    Private Sub CopyToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CopyToolStripMenuItem.Click
+    Private Sub CopyToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CopyToolStripMenuItem.Click, ToolStripMenuItem3.Click, SEQCopyToolStripMenuItem.Click
         EditEventHandler.EditCopy()
     End Sub
 
-    Private Sub PasteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles PasteToolStripMenuItem.Click
+    Private Sub PasteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles PasteToolStripMenuItem.Click, ToolStripMenuItem4.Click
         EditEventHandler.EditPaste()
     End Sub
 
-    Private Sub CommentToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CommentToolStripMenuItem.Click
+    Private Sub CommentToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CommentToolStripMenuItem.Click, ToolStripMenuItem5.Click
         EditEventHandler.EditComment()
     End Sub
 
-    Private Sub UncommentToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles UncommentToolStripMenuItem.Click
+    Private Sub UncommentToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles UncommentToolStripMenuItem.Click, ToolStripMenuItem6.Click
         EditEventHandler.EditUnComment()
     End Sub
 
@@ -341,7 +341,7 @@ Partial Public Class frmProgram
 
 #Region " Project Menu Events "
 
-    Private Sub AddToProjectToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddToProjectToolStripMenuItem.Click
+    Private Sub AddToProjectToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddToProjectToolStripMenuItem.Click, ToolStripMenuItem1.Click
         ' This acts on the project's current source window, which need not be this form.
         Dim thisFrmProgram As frmProgram = frmMain.m_project.CurrentSource
         ' The caption is used as the file name and is added under the project's Location.

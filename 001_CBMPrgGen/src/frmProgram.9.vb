@@ -38,12 +38,12 @@ Partial Public Class frmProgram
         ' whatever state they were last given.
         Select Case frmMain.m_project.CurrentSource.SourceType
 
-            Case Constants.sourceType.BASIC
+            Case Constants.sourceFileType.BASIC
 
                 CreateLabelToolStripMenuItem.Enabled = False
                 RemoveLineNumbersToolStripMenuItem.Enabled = False
 
-            Case Constants.sourceType.ASSY
+            Case Constants.sourceFileType.Assembly
                 If frmMain.m_project.CurrentSource.FastColoredTextBox1.SelectionLength > 0 Then
                     CreateLabelToolStripMenuItem.Enabled = True
                 Else

@@ -14,6 +14,22 @@ Public Class frmTaskList
     End Sub
 
     Private Sub lvTaskList_DoubleClick(sender As Object, e As EventArgs) Handles lvTaskList.DoubleClick
+        If lvTaskList.SelectedItems.Count = 0 Then Exit Sub
+        Dim oTODO As TODODetails = CType(lvTaskList.SelectedItems(0).Tag, TODODetails)
+        frmMain.GotoSourceLine(oTODO.szFile, oTODO.nLine)
+    End Sub
 
+    ''' <summary>
+    ''' Lists the TODO notes of the last scan (frmMain.cTODOs).
+    ''' </summary>
+    Public Sub ShowTODOs()
+        lvTaskList.BeginUpdate()
+        lvTaskList.Items.Clear()
+        For Each oTODO As TODODetails In frmMain.cTODOs
+            Dim item As New ListViewItem(New String() {oTODO.szTODO, oTODO.szFile, oTODO.nLine.ToString})
+            item.Tag = oTODO
+            lvTaskList.Items.Add(item)
+        Next
+        lvTaskList.EndUpdate()
     End Sub
 End Class

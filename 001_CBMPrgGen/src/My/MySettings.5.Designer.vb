@@ -1232,6 +1232,272 @@ Namespace My
                 Me("cfgCoffeeAddress") = value
             End Set
         End Property
+
+        ''' <summary>
+        ''' The options General page: Auto Refresh Project Information.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+        Public Property cfgAutoRefreshLabVars() As Boolean
+            Get
+                Return CType(Me("cfgAutoRefreshLabVars"),Boolean)
+            End Get
+            Set
+                Me("cfgAutoRefreshLabVars") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options General page: show the memory viewer when a build goes to memory.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property cfgShowMemory() As Boolean
+            Get
+                Return CType(Me("cfgShowMemory"),Boolean)
+            End Get
+            Set
+                Me("cfgShowMemory") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options General page: Use current culture.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property cfgUseCurrentCulture() As Boolean
+            Get
+                Return CType(Me("cfgUseCurrentCulture"),Boolean)
+            End Get
+            Set
+                Me("cfgUseCurrentCulture") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options General page: Use VS Build shortcut keys.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property cfgVSShortcuts() As Boolean
+            Get
+                Return CType(Me("cfgVSShortcuts"),Boolean)
+            End Get
+            Set
+                Me("cfgVSShortcuts") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options General page: seconds between scans for tasks.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("5")>  _
+        Public Property cfgTaskScanPeriod() As Integer
+            Get
+                Return CType(Me("cfgTaskScanPeriod"),Integer)
+            End Get
+            Set
+                Me("cfgTaskScanPeriod") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Fonts page: the font dialogs offer mono-spaced fonts only.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+        Public Property cfgMonoFontsOnly() As Boolean
+            Get
+                Return CType(Me("cfgMonoFontsOnly"),Boolean)
+            End Get
+            Set
+                Me("cfgMonoFontsOnly") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options prg Import page: runs of spaces become {space * n} codes.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+        Public Property cfgImportConvertSpaces() As Boolean
+            Get
+                Return CType(Me("cfgImportConvertSpaces"),Boolean)
+            End Get
+            Set
+                Me("cfgImportConvertSpaces") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Git page: a new repository gets the default ignore list.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+        Public Property cfgGitCreateIgnoreList() As Boolean
+            Get
+                Return CType(Me("cfgGitCreateIgnoreList"),Boolean)
+            End Get
+            Set
+                Me("cfgGitCreateIgnoreList") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Git page: the colour of inserted lines in a diff.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("LightGreen")>  _
+        Public Property cfgGitInsertedColour() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("cfgGitInsertedColour"),Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("cfgGitInsertedColour") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Git page: the colour of deleted lines in a diff.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("LightPink")>  _
+        Public Property cfgGitDeletedColour() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("cfgGitDeletedColour"),Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("cfgGitDeletedColour") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Git page: the opacity (percent) of the diff colours.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("50")>  _
+        Public Property cfgGitOpacity() As Integer
+            Get
+                Return CType(Me("cfgGitOpacity"),Integer)
+            End Get
+            Set
+                Me("cfgGitOpacity") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Screen Editor page: character colours load with a character set.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property cfgLoadColoursWithCharset() As Boolean
+            Get
+                Return CType(Me("cfgLoadColoursWithCharset"),Boolean)
+            End Get
+            Set
+                Me("cfgLoadColoursWithCharset") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Screen Editor page: the default characters of quick select keys 1 to 9.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("32,160,102,64,93,112,110,109,125")>  _
+        Public Property cfgQuickSelectChars() As String
+            Get
+                Return CType(Me("cfgQuickSelectChars"),String)
+            End Get
+            Set
+                Me("cfgQuickSelectChars") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options Screen Editor page: a loaded character set is associated with the screen designer file.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property cfgAssociateCharSet() As Boolean
+            Get
+                Return CType(Me("cfgAssociateCharSet"),Boolean)
+            End Get
+            Set
+                Me("cfgAssociateCharSet") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options General page: show the error list when a build has errors.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+        Public Property cfgShowErrorWindow() As Boolean
+            Get
+                Return CType(Me("cfgShowErrorWindow"),Boolean)
+            End Get
+            Set
+                Me("cfgShowErrorWindow") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options General page: show file information when the project is saved.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+        Public Property cfgShowFileInfo() As Boolean
+            Get
+                Return CType(Me("cfgShowFileInfo"),Boolean)
+            End Get
+            Set
+                Me("cfgShowFileInfo") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The options General page: the step of automatic BASIC line numbers.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("10")>  _
+        Public Property cfgAutoLineNumberInc() As Integer
+            Get
+                Return CType(Me("cfgAutoLineNumberInc"),Integer)
+            End Get
+            Set
+                Me("cfgAutoLineNumberInc") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Mono's settings store writes a setting that was never assigned as an empty value, which
+        ''' reads back as "" at the next start. Each value is assigned to itself before a save, so
+        ''' every setting is written as it stands.
+        ''' </summary>
+        Private Sub MySettings_SettingsSaving(ByVal sender As Object, ByVal e As Global.System.ComponentModel.CancelEventArgs) Handles Me.SettingsSaving
+            For Each oProperty As Global.System.Configuration.SettingsProperty In Me.Properties
+                Me(oProperty.Name) = Me(oProperty.Name)
+            Next
+        End Sub
     End Class
 End Namespace
 

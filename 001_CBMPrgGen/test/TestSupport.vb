@@ -1,0 +1,62 @@
+Imports System.IO
+Imports CBMPrgGen
+Imports Xunit
+
+' The jobs share the main window's state, so the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The main window's state as its Load sets it up, and a project in a new folder built the way the
+''' Project menu builds it.
+''' </summary>
+Friend Module TestSupport
+
+    Friend ReadOnly Property Main As frmMain
+        Get
+            Return CBMPrgGen.My.MyProject.Forms.frmMain
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A new project for the target, with each source (name, then its lines joined by vbCrLf)
+    ''' written to the project folder and added to the project.
+    ''' </summary>
+    Friend Function NewProject(ByVal eTarget As Constants.targetMachine, ParamArray aszSources() As String) As Project
+        Static bDefaults As Boolean
+        ' The settings' defaults apply, whatever an earlier run saved.
+        If Not bDefaults Then CBMPrgGen.My.Settings.Reset()
+        bDefaults = True
+
+        Dim szFolder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(szFolder)
+        With Main
+            .m_project = New Project
+            .m_Logger = New Logger
+            .m_cExportList = New Collection
+            .m_lWatchList = New List(Of cWatch)
+            .m_cBreakpoints = New Collection
+            .m_project.NewProject(Path.Combine(szFolder, "test" & Constants.gszProjectExtension), eTarget)
+        End With
+        For n As Integer = 0 To aszSources.Length - 1 Step 2
+            File.WriteAllText(Path.Combine(szFolder, aszSources(n)), aszSources(n + 1))
+            Main.m_project.AddFile(aszSources(n), Main.m_project.Location, Main.m_project.GetFileTypeFromName(aszSources(n)))
+        Next
+        Return Main.m_project
+    End Function
+
+    ''' <summary>
+    ''' Builds the project to its program file, as Project > Build does, and returns the file's bytes
+    ''' (Nothing when the build wrote none).
+    ''' </summary>
+    Friend Function Build(ByVal oProject As Project) As Byte()
+        Dim szPrg As String = MiscFunctions.GetOutputPrgName(oProject.ExeName)
+        oProject.BuildToFile()
+        If Not File.Exists(szPrg) Then Return Nothing
+        Return File.ReadAllBytes(szPrg)
+    End Function
+
+    Friend Function Bytes(ByVal szHex As String) As Byte()
+        Return szHex.Split(" "c).Select(Function(s) Convert.ToByte(s, 16)).ToArray()
+    End Function
+
+End Module
