@@ -130,11 +130,16 @@ Public Class BasicV2Tools
 
                             ctr = 0
                             szThen = szLine
+                            Dim nEnd As Integer = Len(szLine)
                             Do
+                                ' Each target is found left of the one after it, so a number already
+                                ' written, or other digits on the line, are not changed again.
+                                Dim nAt As Integer = InStrRev(szLine, strLineNums(ctr), nEnd)
+                                nEnd = nAt - 1
                                 target = GetONTargetLineNumber(cLineNumbers, szSrc, strLineNums(ctr))
                                 If target <> -1 Then
                                     szNewNum = CStr(nStart + target * nIncrement)
-                                    szThen = Replace(szLine, strLineNums(ctr), szNewNum, 1, -1, CompareMethod.Text)
+                                    szThen = Left(szLine, nAt - 1) & szNewNum & Mid(szLine, nAt + Len(strLineNums(ctr)))
                                 Else
                                     frmMain.m_Logger.LogWarning("Line """ & szSrc(y) & """ does not refer to an existing line number.", fileName, y + 1)
                                     bOutOfRange = True

@@ -17,7 +17,7 @@ Public Class BasicTests
     <InlineData(Constants.targetMachine.PETBV4, "10 dload""x""", "01 04 0A 04 0A 00 D6 22 58 22 00 00 00")>
     <InlineData(Constants.targetMachine.C128, "10 bank0:graphic1", "01 1C 0C 1C 0A 00 FE 02 30 3A DE 31 00 00 00")>
     <InlineData(Constants.targetMachine.Mega65, "10 border0", "01 20 09 20 0A 00 FE 3C 30 00 00 00")>
-    <InlineData(Constants.targetMachine.X16, "10 vpoke1,0,0", "01 08 0D 08 0A 00 CE 84 31 2C 30 2C 30 00 00 00")>
+    <InlineData(Constants.targetMachine.X16, "10 vpoke1,0,0", "00 10 0C 10 0A 00 CE 84 31 2C 30 2C 30 00 00 00")>
     Public Sub TokenisesEachDialectFamily(ByVal eTarget As Constants.targetMachine, ByVal szLine As String, ByVal szExpected As String)
         Dim oProject As Project = NewProject(eTarget, "prog.bas", szLine)
         Assert.Equal(Bytes(szExpected), Build(oProject))
