@@ -6,9 +6,9 @@
 Public Class dlgBASICLoaderPreview
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents nudLineNumber As New NumericUpDown
-    Private WithEvents nudLineInc As New NumericUpDown
-    Private WithEvents nudValsPerLine As New NumericUpDown
+    Private nudLineNumber As New NumericUpDown
+    Private nudLineInc As New NumericUpDown
+    Private nudValsPerLine As New NumericUpDown
     Private txtPreview As New TextBox
     Private WithEvents OK_Button As New Button
     Private Cancel_Button As New Button
@@ -59,13 +59,17 @@ Public Class dlgBASICLoaderPreview
         Controls.Add(Cancel_Button)
         AcceptButton = OK_Button
         CancelButton = Cancel_Button
+        ' Joined once every box holds its value, so the preview never sees a half set-up form.
+        AddHandler nudLineNumber.ValueChanged, AddressOf ShowPreview
+        AddHandler nudLineInc.ValueChanged, AddressOf ShowPreview
+        AddHandler nudValsPerLine.ValueChanged, AddressOf ShowPreview
         ShowPreview()
     End Sub
 
     ''' <summary>
     ''' The loader for a made-up 40 byte program at $C000.
     ''' </summary>
-    Private Sub ShowPreview() Handles nudLineNumber.ValueChanged, nudLineInc.ValueChanged, nudValsPerLine.ValueChanged
+    Private Sub ShowPreview()
         Dim oSample As New cPrg(&HC000)
         For i As Integer = 0 To 39
             oSample.AddByte(0)
