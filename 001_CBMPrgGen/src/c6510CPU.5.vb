@@ -31,18 +31,18 @@ Partial Public Class c6510CPU
                 'decode
                 Select Case xmlTRL.Name
                     Case "StartAddress"
-                        nStart = Convert.ToInt32(xmlTRL.ReadInnerXml())
+                        nStart = Convert.ToInt32(xmlTRL.ReadString())
                     Case "Binary"
-                        byBuffer = Convert.FromBase64String(xmlTRL.ReadInnerXml())
+                        byBuffer = Convert.FromBase64String(xmlTRL.ReadString())
                     Case "BreakpointLine"
                         'Obsolete
                     Case "DebuggerStartAddress"
-                        nDebugStart = Convert.ToInt32(xmlTRL.ReadInnerXml())
+                        nDebugStart = Convert.ToInt32(xmlTRL.ReadString())
                     Case "BreakpointDetails"
                         Dim szBPInfo As String
                         Dim bp As cBreakpoint
 
-                        szBPInfo = xmlTRL.ReadInnerXml()
+                        szBPInfo = xmlTRL.ReadString()
                         bp = New cBreakpoint
                         bp.Decode(szBPInfo)
                         ' A breakpoint on PC equal to 0 is dropped when the file is loaded.

@@ -461,7 +461,7 @@ Partial Public Class c65816CPU
 
                 Select Case szCurrentName
                     Case "StartAddress"
-                        nStartAddress = Convert.ToInt32(oXMLTextReader.ReadInnerXml)
+                        nStartAddress = Convert.ToInt32(oXMLTextReader.ReadString)
                         If My.Settings.cfgLONGION Then
                             m_cTransitions.Insert(0, New cLongAITrans(nStartAddress, LongAITransType.TypeLONGI, LongAITransStatus.longAION))
                         Else
@@ -474,15 +474,15 @@ Partial Public Class c65816CPU
                         End If
 
                     Case "Binary"
-                        byBinary = Convert.FromBase64String(oXMLTextReader.ReadInnerXml)
+                        byBinary = Convert.FromBase64String(oXMLTextReader.ReadString)
 
                     Case "BreakpointLine"
 
                     Case "DebuggerStartAddress"
-                        nDebuggerStartAddress = Convert.ToInt32(oXMLTextReader.ReadInnerXml)
+                        nDebuggerStartAddress = Convert.ToInt32(oXMLTextReader.ReadString)
 
                     Case "BreakpointDetails"
-                        Dim szBreakpoint As String = oXMLTextReader.ReadInnerXml
+                        Dim szBreakpoint As String = oXMLTextReader.ReadString
                         Dim cNewBreakPoint As New cBreakpoint
                         cNewBreakPoint.Decode(szBreakpoint)
                         m_cBreakPoints.Add(cNewBreakPoint)

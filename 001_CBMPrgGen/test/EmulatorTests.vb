@@ -1,9 +1,11 @@
 Imports System.IO
+Imports System.Windows.Forms
 Imports CBMPrgGen
 Imports Xunit
 
 ''' <summary>
-''' The debugger's 6510 emulator runs a loaded program until a breakpoint.
+''' Debug Project: the build hands the program to the debugger through its .dbg file, and the 6510
+''' emulator runs it until a breakpoint.
 ''' </summary>
 Public Class EmulatorTests
 
@@ -13,12 +15,15 @@ Public Class EmulatorTests
     ''' </summary>
     <Fact>
     Public Sub RunsAProgramToABreakpoint()
-        NewProject(Constants.targetMachine.C64)
-        Dim szPrg As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".prg")
-        File.WriteAllBytes(szPrg, Bytes("00 C0 A9 00 A2 05 18 69 03 CA D0 FA 8D 00 02 00"))
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "main.asm", String.Join(vbCrLf,
+            "*=$c000", " lda #0", " ldx #5", "loop clc", " adc #3", " dex", " bne loop", " sta $0200", " brk"))
+        oProject.BuildToDebugger()
+        For Each frm As frmDebugger In Application.OpenForms.OfType(Of frmDebugger)().ToList()
+            frm.Close()
+        Next
 
         Dim oCPU As New c6510CPU(0)
-        Assert.Equal(&HC000, oCPU.LoadProgram(szPrg, True))
+        Assert.Equal(&HC000, oCPU.LoadProgram(Path.ChangeExtension(MiscFunctions.GetOutputPrgName(oProject.ExeName), ".dbg"), True))
         oCPU.AddBreakpoint(cBreakpoint.BreakPointSource.BPPC, cBreakpoint.BreakPointType.EqualTo, &HC00D, 0, True)
         Dim nSteps As Integer = 0
         Do While oCPU.ExecuteInstruction(True)

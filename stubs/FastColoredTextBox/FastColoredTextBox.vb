@@ -819,6 +819,12 @@ Namespace FastColoredTextBoxNS
             If [ReadOnly] Then Return
             MacrosManager.Record("c" & AscW(c))
             Dim p As Place = m_oSelection.Start
+            ' a closing character typed before the same one steps over it
+            If AutoCompleteBrackets AndAlso AutoCompleteBracketsList IsNot Nothing AndAlso Array.LastIndexOf(AutoCompleteBracketsList, c) Mod 2 = 1 AndAlso
+               m_oSelection.IsEmpty AndAlso p.iChar < m_lLines(p.iLine).Count AndAlso m_lLines(p.iLine).m_szText(p.iChar) = c Then
+                MoveCaret(New Place(p.iChar + 1, p.iLine), False)
+                Return
+            End If
             If IsReplaceMode AndAlso m_oSelection.IsEmpty AndAlso p.iChar < m_lLines(p.iLine).Count Then
                 m_oSelection.SetPlaces(p, New Place(p.iChar + 1, p.iLine))
             End If
