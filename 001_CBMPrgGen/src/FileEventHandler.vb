@@ -41,15 +41,23 @@ Module FileEventHandler
     ''' <summary>
     ''' Sprites, characters, screens and SID settings are made in their own editors, which add the
     ''' file to the project when it is saved. True when nType is one of them and its editor opened.
+    ''' An editor that was not open yet opens on szFile when one is given.
     ''' </summary>
-    Public Function OpenDataEditor(ByVal nType As Integer) As Boolean
+    Public Function OpenDataEditor(ByVal nType As Integer, Optional ByVal szFile As String = "") As Boolean
         Select Case nType
             Case sourceFileType.SpriteData
+                Dim bOpen As Boolean = frmMain.m_bDisplayingSpriteEditor
                 frmMain.SpriteEditorToolStripMenuItem.PerformClick()
+                If szFile <> "" And Not bOpen Then frmMain.m_frmSpriteEditor.LoadSpriteFile(szFile)
             Case sourceFileType.CharData
                 frmMain.CharacterEditorToolStripMenuItem.PerformClick()
             Case sourceFileType.ScreenDesignerData
-                frmMain.ScreenEditorToolStripMenuItem.PerformClick()
+                If szFile <> "" And Not frmMain.m_bDisplayingScreenDesigner Then
+                    frmMain.m_frmScreenDesigner = New frmScreenDesigner(szFile)
+                    frmMain.m_frmScreenDesigner.Show(frmMain)
+                Else
+                    frmMain.ScreenEditorToolStripMenuItem.PerformClick()
+                End If
             Case sourceFileType.SIDSettings
                 frmMain.SIDToolStripMenuItem.PerformClick()
             Case Else

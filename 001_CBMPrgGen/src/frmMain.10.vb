@@ -254,7 +254,8 @@ Partial Public Class frmMain
         Dim nPerLine As Integer = Math.Max(1, My.Settings.cfgDATAValsPerLine)
         Dim nLine As Integer = My.Settings.cfgLineNumber
         Dim sb As New StringBuilder
-        sb.AppendLine(CommentPrefix() & "f(x) = " & dlg.m_szFunction)
+        sb.AppendLine(If(bBASIC, nLine.ToString & " ", "") & CommentPrefix() & "f(x) = " & dlg.m_szFunction)
+        If bBASIC Then nLine += My.Settings.cfgLineInc
         For nIdx As Integer = 0 To lValues.Count - 1 Step nPerLine
             Dim aszValues As IEnumerable(Of String) = lValues.Skip(nIdx).Take(nPerLine).Select(Function(n) If(bBASIC, n.ToString, If(bWords, "$" & (n And &HFFFF).ToString("X4"), "$" & n.ToString("X2"))))
             If bBASIC Then

@@ -844,14 +844,17 @@ Partial Public Class frmMain
 #Region "Window and Extras menus"
 
     Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem.Click
+        m_bCancelConfirmSave = False
         If DockPanel1.ActivePane IsNot Nothing Then WindowEventHandler.Close()
     End Sub
 
     Private Sub CloseAllButCurrentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseAllButCurrentToolStripMenuItem.Click
+        m_bCancelConfirmSave = False
         WindowEventHandler.CloseAllButThis()
     End Sub
 
     Private Sub CloseAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseAllToolStripMenuItem.Click
+        m_bCancelConfirmSave = False
         WindowEventHandler.CloseAll()
     End Sub
 

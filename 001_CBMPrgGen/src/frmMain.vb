@@ -468,7 +468,7 @@ Partial Public Class frmMain
             End If
         End If
 
-        If FileEventHandler.OpenDataEditor(sf.FileType) Then Exit Sub
+        If FileEventHandler.OpenDataEditor(sf.FileType, sf.FullName) Then Exit Sub
 
         m_project.OpenSourceFile(sf)
         m_project.UpdateTopmost(sf.FullName)

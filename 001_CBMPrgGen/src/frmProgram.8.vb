@@ -283,7 +283,8 @@ Partial Public Class frmProgram
                     Case Windows.Forms.DialogResult.No
                         'OK
                     Case Windows.Forms.DialogResult.Yes
-                        FileEventHandler.SaveFile()
+                        FileEventHandler.SaveFile(Me)
+                        sFullname = If(frmMain.m_project.NewProjectStructure, Fullname, Me.Text.Replace("*", ""))
                     ' Cancel keeps the window open. The early exit skips marking the file closed,
                     ' the menu update and stopping the timer.
                     Case Windows.Forms.DialogResult.Cancel

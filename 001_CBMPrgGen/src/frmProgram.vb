@@ -46,7 +46,7 @@ Partial Public Class frmProgram
     ''' allow for it changing between events.
     ''' </summary>
     Public m_bLoading As Boolean
-    Private m_szFullName As String
+    Private m_szFullName As String = ""
     Private m_nSourceType As Integer
     Private m_nSelStart As Integer
     Private m_nSelLength As Integer

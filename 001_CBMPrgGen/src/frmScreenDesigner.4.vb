@@ -60,6 +60,7 @@ Partial Public Class frmScreenDesigner
         ' current code unchanged.
         nX = e.RowIndex
         If nX >= 0 Then
+            dgChars.ClearSelection()
             dgChars.Rows(nX).Selected = True
         End If
         If e.Button = Windows.Forms.MouseButtons.Right Then
