@@ -50,7 +50,9 @@ Module FileEventHandler
                 frmMain.SpriteEditorToolStripMenuItem.PerformClick()
                 If szFile <> "" And Not bOpen Then frmMain.m_frmSpriteEditor.LoadSpriteFile(szFile)
             Case sourceFileType.CharData
+                Dim bOpen As Boolean = frmMain.m_bDisplayingCharEditor
                 frmMain.CharacterEditorToolStripMenuItem.PerformClick()
+                If szFile <> "" And Not bOpen Then frmMain.m_frmCharacterEditor.LoadCharSetFile(szFile)
             Case sourceFileType.ScreenDesignerData
                 If szFile <> "" And Not frmMain.m_bDisplayingScreenDesigner Then
                     frmMain.m_frmScreenDesigner = New frmScreenDesigner(szFile)

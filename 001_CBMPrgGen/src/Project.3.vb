@@ -466,6 +466,18 @@ Partial Public Class Project
                     End If
                 End If
             Next
+            ' A window of no file yet (an import or a generated text) is offered too; saving it
+            ' asks for a name and adds it to the project.
+            For Each frm As frmProgram In frmMain.DockPanel1.Documents.OfType(Of frmProgram)().Where(Function(f) f.Fullname = "" And Not f.FileSaved).ToList()
+                Select Case MessageBox.Show("Save this File (" & frm.Text.Replace("*", "") & ")?", My.Settings.cfgAppName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
+                    Case DialogResult.Yes
+                        ' A name dialog cancelled leaves the window unsaved and the project open.
+                        FileEventHandler.SaveFile(frm)
+                        If frm.Fullname = "" Then Return False
+                    Case DialogResult.Cancel
+                        Return False
+                End Select
+            Next
             SaveProject(False)
         End If
 
@@ -477,6 +489,10 @@ Partial Public Class Project
                 sf.m_frmProgram.Close()
                 sf.m_frmProgram = Nothing
             End If
+        Next
+        For Each frm As frmProgram In frmMain.DockPanel1.Documents.OfType(Of frmProgram)().Where(Function(f) f.Fullname = "").ToList()
+            frm.FileSaved = True
+            frm.Close()
         Next
         m_bLoadingProject = False
 

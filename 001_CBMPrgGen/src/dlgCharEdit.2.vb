@@ -236,10 +236,10 @@ Partial Public Class dlgCharEdit
                 m_nCurrentAnimChar = m_nStartChar
             End If
         Else
-            ' The direction flips only once the index has passed a bound. The test for 0 sends it
-            ' back up at 0, so it never goes negative when the start is 0.
-            If (m_nCurrentAnimChar > m_nEndChar) Then m_nAnimInc = -1
-            If ((m_nCurrentAnimChar < m_nStartChar) Or m_nCurrentAnimChar = 0) Then m_nAnimInc = +1
+            ' The direction turns at either end of the range, so start 1 and end 3 run 1, 2, 3, 2,
+            ' 1, 2, 3.
+            If (m_nCurrentAnimChar >= m_nEndChar) Then m_nAnimInc = -1
+            If (m_nCurrentAnimChar <= m_nStartChar) Then m_nAnimInc = +1
 
             m_nCurrentAnimChar += m_nAnimInc
         End If

@@ -12,12 +12,6 @@ Partial Public Class dlgCharEdit
         m_oCharSet = New CCharSet
         m_oUndoStack = New UndoRedo
         m_oCharBuffer = New CCharacter
-        m_nBK1Colour = m_oCharSet.m_nBK1
-        m_nBK2Colour = m_oCharSet.m_nBK2
-        m_nCol3Colour = m_oCharSet.m_nMCol3
-        m_nBK1Luminance = m_oCharSet.m_nBK1Luminance
-        m_nBK2Luminance = m_oCharSet.m_nBK2Luminance
-        m_nCol3Luminance = m_oCharSet.m_nMCol3Luminance
         UpdateBrushes()
         m_brshScratch = New SolidBrush(Color.Gray)
         ReDim m_imgEditChar(MAX_CHARS - 1)
@@ -97,7 +91,16 @@ Partial Public Class dlgCharEdit
         Return GetCharCodeFromRow(m_nCurrentCharCode)
     End Function
 
+    ''' <summary>
+    ''' Takes the colours of the set and makes the brushes from them.
+    ''' </summary>
     Private Sub UpdateBrushes()
+        m_nBK1Colour = m_oCharSet.m_nBK1
+        m_nBK2Colour = m_oCharSet.m_nBK2
+        m_nCol3Colour = m_oCharSet.m_nMCol3
+        m_nBK1Luminance = m_oCharSet.m_nBK1Luminance
+        m_nBK2Luminance = m_oCharSet.m_nBK2Luminance
+        m_nCol3Luminance = m_oCharSet.m_nMCol3Luminance
         m_brBK1 = frmMain.m_oColourGen.GetBrush(CByte(m_nBK1Colour), CByte(m_nBK1Luminance))
         m_brBK2 = frmMain.m_oColourGen.GetBrush(CByte(m_nBK2Colour), CByte(m_nBK2Luminance))
         m_brCol3 = frmMain.m_oColourGen.GetBrush(CByte(m_nCol3Colour), CByte(m_nCol3Luminance))
@@ -402,7 +405,7 @@ Partial Public Class dlgCharEdit
 
 #Region "Character operations"
 
-    Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click
+    Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click, ClearToolStripMenuItem.Click, ClearCharacterToolStripMenuItem.Click
         m_oCharSet.ClearCharData(GetCurrentCharCode())
         CharChanged()
     End Sub
@@ -443,11 +446,80 @@ Partial Public Class dlgCharEdit
         CharChanged()
     End Sub
 
+    Private Sub btnInvert_Click(sender As Object, e As EventArgs) Handles btnInvert.Click, InvertToolStripMenuItem.Click
+        m_oCharSet.InvertChar(GetCurrentCharCode())
+        CharChanged()
+    End Sub
+
+    Private Sub btnRotate_Click(sender As Object, e As EventArgs) Handles btnRotate.Click
+        m_oCharSet.RotateChar(GetCurrentCharCode(), 90)
+        CharChanged()
+    End Sub
+
+    ' A reverted character counts as unmodified again, so the list is filled afresh.
+    Private Sub btnRevert_Click(sender As Object, e As EventArgs) Handles btnRevert.Click, RevertToolStripMenuItem.Click
+        m_oCharSet.RevertChar(GetCurrentCharCode())
+        UpdateCharCodeGrid()
+        CommitChange()
+        SendChangeToScreenDesigner()
+        pbChar.Refresh()
+        lblPreview.Refresh()
+        m_dlgScratchPad.pbScratch.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Puts back the recorded state of the current character before (Undo) or after (Redo) the
+    ''' last change.
+    ''' </summary>
+    Private Sub UndoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UndoToolStripMenuItem.Click, RedoToolStripMenuItem.Click
+        Dim nCharCode As Integer = GetCurrentCharCode()
+        m_oCharSet.m_oChars(nCharCode).CopyFrom(If(sender Is UndoToolStripMenuItem, m_oUndoStack.Undo(), m_oUndoStack.Redo()))
+        m_oCharSet.Edited = True
+        m_imgEditChar(m_nCurrentCharCode) = CreateCharImageFromCharData(nCharCode, m_imgEditChar(m_nCurrentCharCode))
+        dgCharEdit.Rows(m_nCurrentCharCode).Cells(0).Value = m_imgEditChar(m_nCurrentCharCode)
+        SendChangeToScreenDesigner()
+        pbChar.Refresh()
+        dgCharEdit.Refresh()
+        lblPreview.Refresh()
+        m_dlgScratchPad.pbScratch.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Copies characters first to last (codes as in the list) to the codes from a destination on.
+    ''' </summary>
+    Private Sub CopyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyToolStripMenuItem.Click, CopyToolStripMenuItem1.Click
+        Dim nCharCode As Integer = GetCurrentCharCode()
+        Dim szValues() As String = InputBox("First, last and target character:", My.Settings.cfgAppName, nCharCode & "," & nCharCode & ",").Split(","c)
+        If szValues.Length <> 3 Then Return
+        Dim nValues() As Integer = Array.ConvertAll(szValues, AddressOf dlgExportToMemory.ParseAddress)
+        If nValues(0) < 0 Or nValues(1) < nValues(0) Or nValues(2) < 0 Or nValues(2) + nValues(1) - nValues(0) > 511 Then Return
+        m_oCharSet.CopyRangeTo(nValues(0), nValues(1), nValues(2))
+        UpdateCharCodeGrid()
+        SelectCharRow(m_nCurrentCharCode)
+    End Sub
+
+#End Region
+
+#Region "Scratch pad"
+
+    ' The Shift buttons under the scratch pad move its characters one place, wrapping round.
+    Private Sub btnScratchShift_Click(sender As Object, e As EventArgs) Handles btnUp.Click, btnDown.Click, btnLeft.Click, btnRight.Click
+        m_dlgScratchPad.ShiftChars(If(sender Is btnLeft, -1, If(sender Is btnRight, 1, 0)), If(sender Is btnUp, -1, If(sender Is btnDown, 1, 0)))
+    End Sub
+
+    ' The scratch pad's background takes a palette colour.
+    Private Sub btnBkgColour_Click(sender As Object, e As EventArgs) Handles btnBkgColour.Click
+        Dim dlg As New dlgPalette(0, True)
+        If dlg.ShowDialog() <> DialogResult.OK Then Return
+        m_brshScratch = frmMain.m_oColourGen.GetBrush(CByte(dlg.SpriteColour))
+        pbScratch.Refresh()
+    End Sub
+
 #End Region
 
 #Region "Import and export"
 
-    Private Sub ToListingToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToListingToolStripMenuItem1.Click
+    Private Sub ToListingToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToListingToolStripMenuItem1.Click, ToListingToolStripMenuItem.Click
         Dim oSource As frmProgram = frmMain.m_project.CurrentSource
         If oSource Is Nothing Then
             MessageBox.Show("Open the listing to export the characters to first.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -466,13 +538,13 @@ Partial Public Class dlgCharEdit
     End Sub
 
     ' The 256 characters of the shown bank (normal and reversed) make one 2K set in memory.
-    Private Sub ToMemoryToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToMemoryToolStripMenuItem1.Click
+    Private Sub ToMemoryToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToMemoryToolStripMenuItem1.Click, ToMemoryToolStripMenuItem.Click
         Dim nAddress As Integer = dlgExportToMemory.ParseAddress(InputBox("Address of the character set ($hex or decimal):", My.Settings.cfgAppName, "$3000"))
         If nAddress = -1 Or nAddress + 256 * 8 > 65536 Then Return
         m_oCharSet.SaveCharSetToMemory(nAddress, If(m_bUpperCase, 0, 256), 256)
     End Sub
 
-    Private Sub FromMemoryToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles FromMemoryToolStripMenuItem1.Click
+    Private Sub FromMemoryToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles FromMemoryToolStripMenuItem1.Click, FromMemoryToolStripMenuItem.Click
         Dim nAddress As Integer = dlgExportToMemory.ParseAddress(InputBox("Address of the character set ($hex or decimal):", My.Settings.cfgAppName, "$3000"))
         If nAddress = -1 Or nAddress + 256 * 8 > 65536 Then Return
         m_oCharSet.LoadCharSetFromMemory(nAddress, 256, If(m_bUpperCase, 0, 256))
@@ -486,7 +558,7 @@ Partial Public Class dlgCharEdit
     ''' a code and its eight bytes (as exported); a line of eight values fills the next character
     ''' from the current one on.
     ''' </summary>
-    Private Sub FromListingToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles FromListingToolStripMenuItem1.Click
+    Private Sub FromListingToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles FromListingToolStripMenuItem1.Click, FromListingToolStripMenuItem.Click
         Dim oSource As frmProgram = frmMain.m_project.CurrentSource
         If oSource Is Nothing Then
             MessageBox.Show("Open the listing that holds the character data first.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -518,6 +590,107 @@ Partial Public Class dlgCharEdit
         Next
         UpdateCharCodeGrid()
         SelectCharRow(m_nCurrentCharCode)
+    End Sub
+
+    ' Raw character data: the skip-bytes dialog, then the file.
+    Private Sub FromFileToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles FromFileToolStripMenuItem1.Click, FromFileToolStripMenuItem.Click
+        If Not m_oCharSet.LoadCharSet() Then Return
+        UpdateCharCodeGrid()
+        SelectCharRow(m_nCurrentCharCode)
+    End Sub
+
+    ' The shown bank's 256 characters as raw data, after a load address unless it is left blank.
+    Private Sub ToFileToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToFileToolStripMenuItem1.Click, ToFileToolStripMenuItem.Click
+        Dim dlg As New SaveFileDialog
+        dlg.InitialDirectory = frmMain.m_project.Location
+        dlg.Filter = "Raw Character Data Files (*.*)|*.*"
+        If dlg.ShowDialog() <> DialogResult.OK Then Return
+        Dim szAddress As String = InputBox("Load address (blank for none):", My.Settings.cfgAppName, "$3000")
+        m_oCharSet.SaveCharSetAsBinary(dlg.FileName, If(m_bUpperCase, 0, 256), 256, If(szAddress = "", -1, dlgExportToMemory.ParseAddress(szAddress)))
+    End Sub
+
+    ' The shown bank's 256 characters as an image, 16 characters a row.
+    Private Sub ToBitmapToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToBitmapToolStripMenuItem.Click
+        Dim dlg As New SaveFileDialog
+        dlg.InitialDirectory = frmMain.m_project.Location
+        dlg.Filter = "Images (*.png;*.bmp;*.gif)|*.png;*.bmp;*.gif"
+        If dlg.ShowDialog() <> DialogResult.OK Then Return
+        Dim nFirst As Integer = If(m_bUpperCase, 0, 256)
+        If Not New CharBmpExporter(m_oCharSet, dlg.FileName, m_bMulticolour, False, 16, nFirst, nFirst + 255).Export() Then
+            MessageBox.Show("The image cannot be written.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads the shown bank from an image laid out as To Bitmap writes it, 8 x 8 cells row by row:
+    ''' a dark dot is set; in multicolour a pair in BK1, BK2 or colour 3 is 01, 10 or 11.
+    ''' </summary>
+    Private Sub FromBitmapToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FromBitmapToolStripMenuItem.Click
+        Dim dlg As New OpenFileDialog
+        dlg.InitialDirectory = frmMain.m_project.Location
+        dlg.Filter = "Images (*.png;*.bmp;*.gif;*.jpg)|*.png;*.bmp;*.gif;*.jpg"
+        If dlg.ShowDialog() <> DialogResult.OK Then Return
+        Dim bmp As New Bitmap(dlg.FileName)
+        Dim nColumns As Integer = bmp.Width \ 8
+        Dim nFirst As Integer = If(m_bUpperCase, 0, 256)
+        Dim nColours() As Integer = {CType(m_brBK1, SolidBrush).Color.ToArgb(), CType(m_brBK2, SolidBrush).Color.ToArgb(), CType(m_brCol3, SolidBrush).Color.ToArgb()}
+        For nChar As Integer = 0 To Math.Min(255, nColumns * (bmp.Height \ 8) - 1)
+            For nRow As Integer = 0 To 7
+                Dim nData As Integer = 0
+                For nX As Integer = 0 To 7 Step If(m_bMulticolour, 2, 1)
+                    Dim col As Color = bmp.GetPixel((nChar Mod nColumns) * 8 + nX, (nChar \ nColumns) * 8 + nRow)
+                    If m_bMulticolour Then
+                        nData = nData Or ((Array.IndexOf(nColours, col.ToArgb()) + 1) << (6 - nX))
+                    ElseIf col.GetBrightness() < 0.5 Then
+                        nData = nData Or (128 >> nX)
+                    End If
+                Next
+                m_oCharSet.SetCharData(nFirst + nChar, nRow, nData)
+            Next
+        Next
+        bmp.Dispose()
+        UpdateCharCodeGrid()
+        SelectCharRow(m_nCurrentCharCode)
+    End Sub
+
+#End Region
+
+#Region "File"
+
+    ''' <summary>
+    ''' Opens a character set file: its characters, colours and options.
+    ''' </summary>
+    Public Sub LoadCharSetFile(ByVal szFileName As String)
+        If Not m_oCharSet.LoadCharSetFromXML(szFileName) Then Return
+        m_szFileName = szFileName
+        m_oCharSet.Edited = False
+        Text = "Character Editor [" & IO.Path.GetFileName(szFileName) & "]"
+        UpdateBrushes()
+        chkMulticolour.Checked = m_oCharSet.m_bMulticolour
+        chkReverse.Checked = m_oCharSet.m_bReversed
+        chkUpperCase.Checked = m_oCharSet.m_bUppercase
+        UpdateCharCodeGrid()
+        SelectCharRow(m_nCurrentCharCode)
+    End Sub
+
+    ''' <summary>
+    ''' Saves the set to the editor's file; Save As, or the first save, asks for the name. A new
+    ''' file joins the project, where opening it brings it back into this editor.
+    ''' </summary>
+    Private Sub SaveToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles SaveToolStripMenuItem2.Click, SaveAsToolStripMenuItem.Click
+        If m_szFileName = "" Or sender Is SaveAsToolStripMenuItem Then
+            Dim dlg As New SaveFileDialog
+            dlg.InitialDirectory = frmMain.m_project.Location
+            dlg.Filter = "Character Data Files (*.cst)|*.cst"
+            If dlg.ShowDialog() <> DialogResult.OK Then Return
+            m_szFileName = dlg.FileName
+        End If
+        m_oCharSet.SaveCharSetAsXML(m_szFileName)
+        Text = "Character Editor [" & IO.Path.GetFileName(m_szFileName) & "]"
+        If frmMain.m_project.ProjectLoaded Then
+            frmMain.m_project.AddFile(m_szFileName, frmMain.m_project.Location, Constants.sourceFileType.CharData)
+            frmMain.m_project.ShowInProjectTree()
+        End If
     End Sub
 
 #End Region

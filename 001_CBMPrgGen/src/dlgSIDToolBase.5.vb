@@ -23,13 +23,14 @@ Partial Public Class dlgSIDToolBase
 
     Private Const SID_BASE As Integer = 54272
 
-    ' Presets: waveform bit, attack, decay, sustain, release, pulse width high, pulse width low.
-    Private Shared ReadOnly m_nPresets(,) As Integer = {
-        {64, 0, 9, 0, 0, 8, 0},
-        {16, 0, 0, 15, 0, 0, 0},
-        {16, 6, 0, 10, 0, 0, 0},
-        {32, 8, 8, 10, 9, 0, 0},
-        {128, 0, 8, 0, 0, 0, 0}}
+    ' Presets: waveform bits, attack, decay, sustain, release, pulse width high, pulse width low.
+    ' Save Preset adds to them while the tool is open.
+    Private m_lPresets As New List(Of Integer()) From {
+        New Integer() {64, 0, 9, 0, 0, 8, 0},
+        New Integer() {16, 0, 0, 15, 0, 0, 0},
+        New Integer() {16, 6, 0, 10, 0, 0, 0},
+        New Integer() {32, 8, 8, 10, 9, 0, 0},
+        New Integer() {128, 0, 8, 0, 0, 0, 0}}
 
     ''' <summary>
     ''' The SID stand-in and the settings exist before the controls, whose value events write to
@@ -58,7 +59,7 @@ Partial Public Class dlgSIDToolBase
         m_nSIDV3MIDIChannel = 2
         m_bSIDCreated = True
 
-        For Each cbo As ComboBox In New ComboBox() {cboV1Note, cboV2Note, cboV3Note}
+        For Each cbo As ComboBox In New ComboBox() {cboV1Note, cboV2Note, cboV3Note, cboCopyV1, cboCopyV2, cboCopyV3}
             cbo.SelectedIndex = 0
         Next
         For Each cbo As ComboBox In New ComboBox() {cboV1Octave, cboV2Octave, cboV3Octave}
@@ -279,7 +280,7 @@ Partial Public Class dlgSIDToolBase
     ''' </summary>
     Private Sub cboPresets_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboPresets.SelectedIndexChanged
         Dim n As Integer = cboPresets.SelectedIndex
-        If n < 0 Or n > m_nPresets.GetUpperBound(0) Then Return
+        If n < 0 Or n >= m_lPresets.Count Then Return
 
         Dim udVoices(,) As NumericUpDown = {{udV1Attack, udV1Decay, udV1Sustain, udV1Release, udV1PulseHi, udV1PulseLo},
                                             {udV2Attack, udV2Decay, udV2Sustain, udV2Release, udV2PulseHi, udV2PulseLo},
@@ -291,11 +292,59 @@ Partial Public Class dlgSIDToolBase
 
         For nVoice As Integer = 0 To 2
             For i As Integer = 0 To 5
-                udVoices(nVoice, i).Value = m_nPresets(n, i + 1)
+                udVoices(nVoice, i).Value = m_lPresets(n)(i + 1)
             Next
             For i As Integer = 0 To 3
-                chkWaves(nVoice, i).Checked = (m_nPresets(n, 0) = nWaveBits(i))
+                chkWaves(nVoice, i).Checked = (m_lPresets(n)(0) And nWaveBits(i)) <> 0
             Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Adds the sound of voice 1 (waveforms, envelope, pulse width) to the presets under a name.
+    ''' </summary>
+    Private Sub btnPresetSave_Click(sender As Object, e As EventArgs) Handles btnPresetSave.Click
+        Dim szName As String = Trim(InputBox("Name of the preset:", My.Settings.cfgAppName, "Preset " & (cboPresets.Items.Count + 1)))
+        If szName = "" Then Return
+        m_lPresets.Add(New Integer() {GetControlValue(1) And &HF0, udV1Attack.Value, udV1Decay.Value, udV1Sustain.Value, udV1Release.Value, udV1PulseHi.Value, udV1PulseLo.Value})
+        cboPresets.Items.Add(szName)
+    End Sub
+
+    ''' <summary>
+    ''' Copies a voice's waveforms, ring, sync, envelope and pulse width to the voices picked in its
+    ''' list; the gate and the note go too as the SID options say. The list then shows "Copy to..."
+    ''' again.
+    ''' </summary>
+    Private Sub cboCopyV_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboCopyV1.SelectedIndexChanged, cboCopyV2.SelectedIndexChanged, cboCopyV3.SelectedIndexChanged
+        Dim cbo As ComboBox = CType(sender, ComboBox)
+        If cbo.SelectedIndex < 1 Then Return
+        Dim ctlVoices(,) As Control = {{chkV1Noise, chkV1Pulse, chkV1Saw, chkV1Tri, chkV1Ring, chkV1Sync, udV1Attack, udV1Decay, udV1Sustain, udV1Release, udV1PulseHi, udV1PulseLo, chkV1Output, cboV1Note, cboV1Octave},
+                                       {chkV2Noise, chkV2Pulse, chkV2Saw, chkV2Tri, chkV2Ring, chkV2Sync, udV2Attack, udV2Decay, udV2Sustain, udV2Release, udV2PulseHi, udV2PulseLo, chkV2Output, cboV2Note, cboV2Octave},
+                                       {chkV3Noise, chkV3Pulse, chkV3Saw, chkV3Tri, chkV3Ring, chkV3Sync, udV3Attack, udV3Decay, udV3Sustain, udV3Release, udV3PulseHi, udV3PulseLo, chkV3Output, cboV3Note, cboV3Octave}}
+        Dim nFrom As Integer = Array.IndexOf(New ComboBox() {cboCopyV1, cboCopyV2, cboCopyV3}, cbo)
+        ' Items 1 and 2 are the other voices in order, item 3 both.
+        Dim nOthers() As Integer = {If(nFrom = 0, 1, 0), If(nFrom = 2, 1, 2)}
+        For i As Integer = 0 To 1
+            If cbo.SelectedIndex = i + 1 Or cbo.SelectedIndex = 3 Then
+                For j As Integer = 0 To 14
+                    If (j = 12 And Not My.Settings.cfgSIDCopyGate) Or (j > 12 And Not My.Settings.cfgSIDCopyNotes) Then Continue For
+                    Dim ctlFrom As Control = ctlVoices(nFrom, j)
+                    Dim ctlTo As Control = ctlVoices(nOthers(i), j)
+                    If TypeOf ctlFrom Is CheckBox Then CType(ctlTo, CheckBox).Checked = CType(ctlFrom, CheckBox).Checked
+                    If TypeOf ctlFrom Is NumericUpDown Then CType(ctlTo, NumericUpDown).Value = CType(ctlFrom, NumericUpDown).Value
+                    If TypeOf ctlFrom Is ComboBox Then CType(ctlTo, ComboBox).SelectedIndex = CType(ctlFrom, ComboBox).SelectedIndex
+                Next
+            End If
+        Next
+        cbo.SelectedIndex = 0
+    End Sub
+
+    ' Locked settings can't be changed: the voice, filter and note groups, the copy lists, the
+    ' presets and Reset are off.
+    Private Sub chkLock_CheckedChanged(sender As Object, e As EventArgs) Handles chkLock.CheckedChanged
+        m_bLocked = chkLock.Checked
+        For Each ctl As Control In New Control() {GroupBox3, GroupBox4, GroupBox5, GroupBox12, cboCopyV1, cboCopyV2, cboCopyV3, cboPresets, btnReset}
+            ctl.Enabled = Not m_bLocked
         Next
     End Sub
 

@@ -1,14 +1,15 @@
 ''' <summary>
 ''' The character editor's scratch pad: a 32 x 32 grid of character places. Drag a character from
 ''' the editor's list onto a place to put it there, right-click a place to empty it. Each character
-''' is drawn from the editor's current set and colours, so edits show at once. Closing the window
-''' only hides it; the editor owns it.
+''' is drawn from the editor's current set and colours, so edits show at once. The window holds
+''' the editor's Scratch Pad group (the pad, Clear, Colour and Shift). Closing the window only hides
+''' it; the editor owns it.
 ''' </summary>
 Public Class dlgScratchPad
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents pbScratch As New PictureBox
-    Private WithEvents btnClear As New Button
+    Public WithEvents pbScratch As PictureBox
+    Private WithEvents btnClear As Button
     Private m_oEditor As dlgCharEdit
     Private m_nChars(31, 31) As Integer
 
@@ -17,16 +18,13 @@ Public Class dlgScratchPad
         Text = "Scratch Pad"
         FormBorderStyle = FormBorderStyle.FixedToolWindow
         ShowInTaskbar = False
-        ClientSize = New Size(280, 300)
 
-        pbScratch.SetBounds(12, 12, 256, 256)
-        pbScratch.BackColor = Color.Gray
-        pbScratch.BorderStyle = BorderStyle.FixedSingle
+        pbScratch = oEditor.pbScratch
+        btnClear = oEditor.btnClearScratchpad
         pbScratch.AllowDrop = True
-        Controls.Add(pbScratch)
-        btnClear.Text = "Clear"
-        btnClear.SetBounds(193, 272, 75, 23)
-        Controls.Add(btnClear)
+        oEditor.GroupBox3.Location = New Point(4, 4)
+        Controls.Add(oEditor.GroupBox3)
+        ClientSize = New Size(oEditor.GroupBox3.Width + 8, oEditor.GroupBox3.Height + 8)
 
         btnClear_Click(Me, EventArgs.Empty)
     End Sub
@@ -37,6 +35,20 @@ Public Class dlgScratchPad
                 m_nChars(nX, nY) = -1
             Next
         Next
+        pbScratch.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Moves every place of the pad nDX across and nDY down, wrapping round at the edges.
+    ''' </summary>
+    Public Sub ShiftChars(ByVal nDX As Integer, ByVal nDY As Integer)
+        Dim nChars(31, 31) As Integer
+        For nX As Integer = 0 To 31
+            For nY As Integer = 0 To 31
+                nChars((nX + nDX + 32) Mod 32, (nY + nDY + 32) Mod 32) = m_nChars(nX, nY)
+            Next
+        Next
+        m_nChars = nChars
         pbScratch.Refresh()
     End Sub
 
@@ -63,6 +75,7 @@ Public Class dlgScratchPad
 
     Private Sub pbScratch_Paint(sender As Object, e As PaintEventArgs) Handles pbScratch.Paint
         If m_oEditor.m_oCharSet Is Nothing Then Return
+        e.Graphics.FillRectangle(m_oEditor.m_brshScratch, pbScratch.ClientRectangle)
         For nX As Integer = 0 To 31
             For nY As Integer = 0 To 31
                 If m_nChars(nX, nY) >= 0 Then

@@ -84,6 +84,15 @@ Public Class frmPBasic
         FastColoredTextBox1.Text = FastColoredTextBox1.Text + " "
     End Sub
 
+    Private Sub OpenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenToolStripMenuItem.Click
+        Dim dlg As New OpenFileDialog
+        dlg.Filter = "Structured BASIC Files (*.pbas)|*.pbas|All Files (*.*)|*.*"
+        dlg.InitialDirectory = MiscFunctions.GetLastDirectory()
+        If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        FastColoredTextBox1.Text = IO.File.ReadAllText(dlg.FileName)
+        MiscFunctions.SaveLastDirectory(dlg.FileName)
+    End Sub
+
     Private Sub GenerateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GenerateToolStripMenuItem.Click
         Dim pBASICProgram As New pBASIC.cProcBASIC
         Dim Program As New Collection

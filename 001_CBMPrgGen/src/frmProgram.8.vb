@@ -275,7 +275,7 @@ Partial Public Class frmProgram
             ' m_bCancelConfirmSave is set by a Cancel answer below and is not cleared in this
             ' handler. While it is True, the window closes without asking.
             If (Not Me.FileSaved) And frmMain.m_bCancelConfirmSave = False Then
-                Select Case MessageBox.Show("Save this File (" & sFullname & ")?", _
+                Select Case MessageBox.Show("Save this File (" & If(sFullname = "", Me.Text.Replace("*", ""), sFullname) & ")?", _
                                                         My.Settings.cfgAppName, _
                                                         MessageBoxButtons.YesNoCancel, _
                                                         MessageBoxIcon.Question)

@@ -379,7 +379,7 @@ Partial Public Class frmScreenDesigner
         lblScreen.Refresh()
     End Sub
 
-    Private Sub OnToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles OnToolStripMenuItem2.Click
+    Private Sub OnToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles OnToolStripMenuItem2.Click, ReverseGraphicToolStripMenuItem.Click
         SDscreens.ReverseSelection(m_nCurrentScreen, True)
         lblScreen.Refresh()
     End Sub
