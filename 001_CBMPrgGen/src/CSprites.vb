@@ -49,16 +49,23 @@ Public Class CSprite
         For nRow As Integer = 0 To 21
             m_nData(nRow) = oSprite.GetData(nRow)
         Next
-        Colour = oSprite.Colour
-        M1Colour = oSprite.M1Colour
-        M2Colour = oSprite.M2Colour
-        BackgroundColour = oSprite.BackgroundColour
-        MultiColour = oSprite.MultiColour
+        CopyColours(oSprite)
         ExpandX = oSprite.ExpandX
         ExpandY = oSprite.ExpandY
         Description = oSprite.Description
         Included = oSprite.Included
         Links = oSprite.Links
+    End Sub
+
+    ''' <summary>
+    ''' Takes the colours and the multicolour setting of oFrom.
+    ''' </summary>
+    Public Sub CopyColours(ByVal oFrom As CSprite)
+        Colour = oFrom.Colour
+        M1Colour = oFrom.M1Colour
+        M2Colour = oFrom.M2Colour
+        BackgroundColour = oFrom.BackgroundColour
+        MultiColour = oFrom.MultiColour
     End Sub
 
     Public Function GetData(ByVal nRow As Integer) As Integer
@@ -223,10 +230,10 @@ Public Class CSprite
 
     Private Sub DrawPixels(ByVal g As Graphics, ByVal nSX As Integer, ByVal nSY As Integer)
         Dim brColour As Brush = frmMain.m_oColourGen.GetBrush(CByte(Colour), 7)
+        Dim brM1 As Brush = If(MultiColour, frmMain.m_oColourGen.GetBrush(CByte(M1Colour), 7), Nothing)
+        Dim brM2 As Brush = If(MultiColour, frmMain.m_oColourGen.GetBrush(CByte(M2Colour), 7), Nothing)
         For nY As Integer = 0 To 20
             If MultiColour Then
-                Dim brM1 As Brush = frmMain.m_oColourGen.GetBrush(CByte(M1Colour), 7)
-                Dim brM2 As Brush = frmMain.m_oColourGen.GetBrush(CByte(M2Colour), 7)
                 For j As Integer = 0 To 11
                     Select Case (m_nData(nY) >> (j * 2)) And 3
                         Case 1
@@ -590,11 +597,7 @@ Public Class CSprites
             Dim byData(63) As Byte
             Array.Copy(byFile, nPos, byData, 0, Math.Min(63, byFile.Length - nPos))
             Dim oSprite As New CSprite(byData)
-            oSprite.Colour = oColours.Colour
-            oSprite.M1Colour = oColours.M1Colour
-            oSprite.M2Colour = oColours.M2Colour
-            oSprite.BackgroundColour = oColours.BackgroundColour
-            oSprite.MultiColour = oColours.MultiColour
+            oSprite.CopyColours(oColours)
             m_cSprites.Add(oSprite)
             nPos += nSize
         End While

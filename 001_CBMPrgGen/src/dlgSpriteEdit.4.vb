@@ -258,11 +258,7 @@ Partial Public Class dlgSpriteEdit
     Private Sub InsertNewSprite(ByVal nPosition As Integer)
         Dim oSprite As CSprite = m_oSprites.NewSprite()
         If m_oSprites.Count > 0 Then
-            oSprite.Colour = CurrentSprite().Colour
-            oSprite.M1Colour = CurrentSprite().M1Colour
-            oSprite.M2Colour = CurrentSprite().M2Colour
-            oSprite.BackgroundColour = CurrentSprite().BackgroundColour
-            oSprite.MultiColour = CurrentSprite().MultiColour
+            oSprite.CopyColours(CurrentSprite())
         End If
         If nPosition <= m_oSprites.Count Then
             For Each oCell As cell In m_oCells
@@ -295,11 +291,7 @@ Partial Public Class dlgSpriteEdit
         Dim nSize As Integer = If(bPadded, 64, 63)
         For nStart As Integer = 0 To lBytes.Count - 63 Step nSize
             Dim oSprite As New CSprite(lBytes.GetRange(nStart, 63).ToArray())
-            oSprite.Colour = CurrentSprite().Colour
-            oSprite.M1Colour = CurrentSprite().M1Colour
-            oSprite.M2Colour = CurrentSprite().M2Colour
-            oSprite.BackgroundColour = CurrentSprite().BackgroundColour
-            oSprite.MultiColour = CurrentSprite().MultiColour
+            oSprite.CopyColours(CurrentSprite())
             lSprites.Add(oSprite)
         Next
         Return lSprites
@@ -625,11 +617,7 @@ Partial Public Class dlgSpriteEdit
 
         For nSprite As Integer = nFrom To nTo
             Dim oSprite As CSprite = m_oSprites.m_cSprites(nSprite)
-            oSprite.Colour = oSource.Colour
-            oSprite.M1Colour = oSource.M1Colour
-            oSprite.M2Colour = oSource.M2Colour
-            oSprite.BackgroundColour = oSource.BackgroundColour
-            oSprite.MultiColour = oSource.MultiColour
+            oSprite.CopyColours(oSource)
             oSprite.ExpandX = oSource.ExpandX
             oSprite.ExpandY = oSource.ExpandY
         Next
