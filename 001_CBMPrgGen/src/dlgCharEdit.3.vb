@@ -118,24 +118,32 @@ Partial Public Class dlgCharEdit
         If bmp Is Nothing Then bmp = New Bitmap(16, 16)
         Dim g As Graphics = Graphics.FromImage(bmp)
         g.Clear(Color.White)
+        DrawCharDots(g, byData, 0, 0, 2, Brushes.Black)
+        g.Dispose()
+        Return bmp
+    End Function
+
+    ''' <summary>
+    ''' Draws eight rows of character data with g from nLeft, nTop on, nDot pixels a dot: hires
+    ''' dots in brHires, multicolour pairs 01, 10, 11 in BK1, BK2 and colour 3; 00 is left as it is.
+    ''' </summary>
+    Friend Sub DrawCharDots(ByVal g As Graphics, ByVal byData() As Byte, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nDot As Integer, ByVal brHires As Brush)
         For nRow As Integer = 0 To 7
             If m_bMulticolour Then
                 For nPair As Integer = 0 To 3
                     Select Case (byData(nRow) >> (6 - nPair * 2)) And 3
-                        Case 1 : g.FillRectangle(m_brBK1, nPair * 4, nRow * 2, 4, 2)
-                        Case 2 : g.FillRectangle(m_brBK2, nPair * 4, nRow * 2, 4, 2)
-                        Case 3 : g.FillRectangle(m_brCol3, nPair * 4, nRow * 2, 4, 2)
+                        Case 1 : g.FillRectangle(m_brBK1, nLeft + nPair * nDot * 2, nTop + nRow * nDot, nDot * 2, nDot)
+                        Case 2 : g.FillRectangle(m_brBK2, nLeft + nPair * nDot * 2, nTop + nRow * nDot, nDot * 2, nDot)
+                        Case 3 : g.FillRectangle(m_brCol3, nLeft + nPair * nDot * 2, nTop + nRow * nDot, nDot * 2, nDot)
                     End Select
                 Next
             Else
                 For nBit As Integer = 0 To 7
-                    If ((byData(nRow) >> (7 - nBit)) And 1) = 1 Then g.FillRectangle(Brushes.Black, nBit * 2, nRow * 2, 2, 2)
+                    If ((byData(nRow) >> (7 - nBit)) And 1) = 1 Then g.FillRectangle(brHires, nLeft + nBit * nDot, nTop + nRow * nDot, nDot, nDot)
                 Next
             End If
         Next
-        g.Dispose()
-        Return bmp
-    End Function
+    End Sub
 
     Private Function CreateCharImageFromCharData(ByVal nCharCode As Integer, ByVal bmp As Bitmap) As Bitmap
         Return DrawCharImage(m_oCharSet.GetCharData(nCharCode), bmp)
@@ -177,10 +185,17 @@ Partial Public Class dlgCharEdit
     Private Sub CharChanged()
         Dim nCharCode As Integer = GetCurrentCharCode()
         m_oCharSet.m_oChars(nCharCode).SetModded(True)
-        m_imgEditChar(m_nCurrentCharCode) = CreateCharImageFromCharData(nCharCode, m_imgEditChar(m_nCurrentCharCode))
-        dgCharEdit.Rows(m_nCurrentCharCode).Cells(0).Value = m_imgEditChar(m_nCurrentCharCode)
         dgCharEdit.Rows(m_nCurrentCharCode).Cells(3).Value = "$" & nCharCode.ToString("X3") & " *"
         CommitChange()
+        RedrawCurrentChar()
+    End Sub
+
+    ''' <summary>
+    ''' Renews the current character's list image, tells the screen designer and redraws.
+    ''' </summary>
+    Private Sub RedrawCurrentChar()
+        m_imgEditChar(m_nCurrentCharCode) = CreateCharImageFromCharData(GetCurrentCharCode(), m_imgEditChar(m_nCurrentCharCode))
+        dgCharEdit.Rows(m_nCurrentCharCode).Cells(0).Value = m_imgEditChar(m_nCurrentCharCode)
         SendChangeToScreenDesigner()
         pbChar.Refresh()
         dgCharEdit.Refresh()
@@ -475,13 +490,7 @@ Partial Public Class dlgCharEdit
         Dim nCharCode As Integer = GetCurrentCharCode()
         m_oCharSet.m_oChars(nCharCode).CopyFrom(If(sender Is UndoToolStripMenuItem, m_oUndoStack.Undo(), m_oUndoStack.Redo()))
         m_oCharSet.Edited = True
-        m_imgEditChar(m_nCurrentCharCode) = CreateCharImageFromCharData(nCharCode, m_imgEditChar(m_nCurrentCharCode))
-        dgCharEdit.Rows(m_nCurrentCharCode).Cells(0).Value = m_imgEditChar(m_nCurrentCharCode)
-        SendChangeToScreenDesigner()
-        pbChar.Refresh()
-        dgCharEdit.Refresh()
-        lblPreview.Refresh()
-        m_dlgScratchPad.pbScratch.Refresh()
+        RedrawCurrentChar()
     End Sub
 
     ''' <summary>

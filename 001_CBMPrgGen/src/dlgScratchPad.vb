@@ -79,27 +79,8 @@ Public Class dlgScratchPad
         For nX As Integer = 0 To 31
             For nY As Integer = 0 To 31
                 If m_nChars(nX, nY) >= 0 Then
-                    Dim byData() As Byte = m_oEditor.m_oCharSet.GetCharData(m_nChars(nX, nY))
-                    For nRow As Integer = 0 To 7
-                        If m_oEditor.m_bMulticolour Then
-                            ' Pairs 01, 10 and 11 take BK1, BK2 and colour 3; 00 shows the pad.
-                            For nPair As Integer = 0 To 3
-                                Dim br As Brush = Nothing
-                                Select Case (byData(nRow) >> (6 - nPair * 2)) And 3
-                                    Case 1 : br = m_oEditor.m_brBK1
-                                    Case 2 : br = m_oEditor.m_brBK2
-                                    Case 3 : br = m_oEditor.m_brCol3
-                                End Select
-                                If br IsNot Nothing Then e.Graphics.FillRectangle(br, nX * 8 + nPair * 2, nY * 8 + nRow, 2, 1)
-                            Next
-                        Else
-                            For nBit As Integer = 0 To 7
-                                If ((byData(nRow) >> (7 - nBit)) And 1) = 1 Then
-                                    e.Graphics.FillRectangle(m_oEditor.m_brBK1, nX * 8 + nBit, nY * 8 + nRow, 1, 1)
-                                End If
-                            Next
-                        End If
-                    Next
+                    ' Hires dots take BK1; multicolour pair 00 shows the pad.
+                    m_oEditor.DrawCharDots(e.Graphics, m_oEditor.m_oCharSet.GetCharData(m_nChars(nX, nY)), nX * 8, nY * 8, 1, m_oEditor.m_brBK1)
                 End If
             Next
         Next
