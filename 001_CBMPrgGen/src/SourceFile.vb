@@ -248,4 +248,14 @@ Public Class SourceFile
         ' The given collection itself is stored, not a copy.
         m_cBreakpoints = cBreakpoints
     End Sub
+
+    ''' <summary>
+    ''' The file's lines: the open window's text, else the file on disk; Nothing when neither is
+    ''' there.
+    ''' </summary>
+    Public Function GetLines() As String()
+        If m_frmProgram IsNot Nothing Then Return GetActiveText(m_frmProgram)
+        If IO.File.Exists(FullName) Then Return IO.File.ReadAllLines(FullName)
+        Return Nothing
+    End Function
 End Class

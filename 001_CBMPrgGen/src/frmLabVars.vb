@@ -17,14 +17,8 @@ Public Class frmLabVars
         For Each sf As SourceFile In frmMain.m_project.m_Source
             Select Case sf.FileType
                 Case sourceFileType.Assembly, sourceFileType.Assembly65816, sourceFileType.KickAssembler
-                    Dim aszLines() As String
-                    If sf.m_frmProgram IsNot Nothing Then
-                        aszLines = GetActiveText(sf.m_frmProgram)
-                    ElseIf IO.File.Exists(sf.FullName) Then
-                        aszLines = IO.File.ReadAllLines(sf.FullName)
-                    Else
-                        Continue For
-                    End If
+                    Dim aszLines() As String = sf.GetLines()
+                    If aszLines Is Nothing Then Continue For
                     Dim szFile As String = IO.Path.GetFileName(sf.FullName)
 
                     For nLine As Integer = 0 To aszLines.Length - 1

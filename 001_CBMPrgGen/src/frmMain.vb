@@ -385,11 +385,15 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' The screen's scale against the 96 dots per inch the editors are drawn for; 1.0 at 96 dpi.
+    ''' Measured on the first call and kept in m_dScaleFactor.
     ''' </summary>
     Public Function GetScaleFactor() As Double
-        Using g As Graphics = Me.CreateGraphics()
-            Return g.DpiX / 96.0
-        End Using
+        If m_dScaleFactor = 0 Then
+            Using g As Graphics = Me.CreateGraphics()
+                m_dScaleFactor = g.DpiX / 96.0
+            End Using
+        End If
+        Return m_dScaleFactor
     End Function
 
     Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -523,14 +527,8 @@ Partial Public Class frmMain
             Select Case sf.FileType
                 Case sourceFileType.BASIC, sourceFileType.PBASIC, sourceFileType.Assembly, sourceFileType.Assembly65816,
                      sourceFileType.KickAssembler, sourceFileType.Text
-                    Dim aszLines() As String
-                    If sf.m_frmProgram IsNot Nothing Then
-                        aszLines = sf.m_frmProgram.FastColoredTextBox1.Lines.ToArray()
-                    ElseIf IO.File.Exists(sf.FullName) Then
-                        aszLines = IO.File.ReadAllLines(sf.FullName)
-                    Else
-                        Continue For
-                    End If
+                    Dim aszLines() As String = sf.GetLines()
+                    If aszLines Is Nothing Then Continue For
                     For nLine As Integer = 0 To aszLines.Length - 1
                         Dim oMatch As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(aszLines(nLine), "(?i)(todo).*$")
                         If oMatch.Success Then

@@ -436,16 +436,10 @@ Partial Public Class frmProgram
         frmMain.m_Logger.LogOutput("", False)
         frmMain.m_Logger.LogOutput("*** Find """ & szFind & """ ***", False)
         For Each szFile As String In lFiles
-            Dim aszLines() As String
             Dim sf As SourceFile = frmMain.m_project.FindSourceFile(szFile)
             ' An open window holds the newest text.
-            If sf IsNot Nothing AndAlso sf.m_frmProgram IsNot Nothing Then
-                aszLines = sf.m_frmProgram.FastColoredTextBox1.Lines.ToArray
-            ElseIf File.Exists(szFile) Then
-                aszLines = File.ReadAllLines(szFile)
-            Else
-                Continue For
-            End If
+            Dim aszLines() As String = If(sf IsNot Nothing, sf.GetLines(), If(File.Exists(szFile), File.ReadAllLines(szFile), Nothing))
+            If aszLines Is Nothing Then Continue For
             For nLine As Integer = 0 To aszLines.Length - 1
                 If aszLines(nLine).IndexOf(szFind, StringComparison.OrdinalIgnoreCase) >= 0 Then
                     frmMain.m_Logger.LogOutput(szFile & "(" & (nLine + 1).ToString & "): " & Trim(aszLines(nLine)), False)
