@@ -100,21 +100,10 @@ Public Class dlgGenRaw
         End If
     End Sub
 
-    ''' <summary>
-    ''' An address is decimal, or hexadecimal after "$".
-    ''' </summary>
-    Private Function GetAddress(ByVal szAddress As String) As Integer
-        szAddress = Trim(szAddress)
-        If szAddress.StartsWith("$") Then
-            Return Convert.ToInt32(szAddress.Substring(1), 16)
-        End If
-        Return CInt(szAddress)
-    End Function
-
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         Try
-            m_nScreenAddress = GetAddress(txtScreenAddress.Text)
-            m_nColourAddress = GetAddress(txtColourAddress.Text)
+            m_nScreenAddress = StringToNum(txtScreenAddress.Text)
+            m_nColourAddress = StringToNum(txtColourAddress.Text)
         Catch ex As Exception
             MessageBox.Show("Invalid address.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub

@@ -94,7 +94,7 @@ Public Class frmBreakpoints
             Case "CYCLE"
                 eSource = cBreakpoint.BreakPointSource.BPCycle
             Case Else
-                nSourceVal = ToNumber(m.Groups(1).Value)
+                nSourceVal = StringToNum(m.Groups(1).Value)
         End Select
 
         Dim eType As cBreakpoint.BreakPointType
@@ -113,19 +113,14 @@ Public Class frmBreakpoints
                 eType = cBreakpoint.BreakPointType.EqualTo
         End Select
 
-        m_oParent.oEMU.AddBreakpoint(eSource, eType, ToNumber(m.Groups(3).Value), nSourceVal, True)
+        m_oParent.oEMU.AddBreakpoint(eSource, eType, StringToNum(m.Groups(3).Value), nSourceVal, True)
         BreakpointsChanged()
     End Sub
-
-    Private Function ToNumber(ByVal szValue As String) As Integer
-        If szValue.StartsWith("$") Then Return Convert.ToInt32(szValue.Substring(1), 16)
-        Return CInt(szValue)
-    End Function
 
     ''' <summary>
     ''' The list and the debugger's breakpoint marks are redrawn.
     ''' </summary>
-    Private Sub BreakpointsChanged()
+    Friend Sub BreakpointsChanged()
         m_oParent.m_cBreakpoints = m_oParent.oEMU.GetBreakPointList()
         ShowBreakpoints()
         m_oParent.fctbSource.Refresh()
