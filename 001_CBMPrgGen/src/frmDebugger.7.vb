@@ -216,22 +216,21 @@ Partial Public Class frmDebugger
     Private Sub ProgramStopped()
         m_bPrgRunning = False
         SetRunningState(False)
-        ShowState()
-        RerenderDisassemblyDisplay(Math.Max(0, (oEMU.PCReg And &HFFFF) - gnRenderAdjust), True)
+        ShowState(True)
     End Sub
 
     ''' <summary>
     ''' Registers, stack, watches, status, cycles, memory views and the listing after a step or a
-    ''' stop.
+    ''' stop; with bFollowPC the listing moves to the PC.
     ''' </summary>
-    Private Sub ShowState()
+    Private Sub ShowState(Optional ByVal bFollowPC As Boolean = False)
         txtRegisters.Text = oEMU.ShowRegisters()
         frmStack.txtStack.Text = oEMU.ShowStack(My.Settings.cfgDbgShowStackAsWords)
         frmWatches.txtWatchList.Text = oEMU.ShowWatchList(My.Settings.cfgDbgShowWatchAsWords)
         UpdateStatus()
         UpdateCycleCount()
         RefreshDebugMemory()
-        RerenderDisassemblyDisplay(False)
+        RerenderDisassemblyDisplay(bFollowPC)
         fctbSource.Refresh()
     End Sub
 
@@ -339,8 +338,11 @@ Partial Public Class frmDebugger
 
         nStartAddress = Math.Max(0, GetLineAddress(fctbSource.Lines(nFirst)))
         Dim nLastAddress As Integer = Math.Max(0, GetLineAddress(fctbSource.Lines(nLast)))
-        nEndAddress = nLastAddress + Math.Max(1, InstructionLength(nLastAddress)) - 1
-        If bFirstLineOnly Then nEndAddress = nStartAddress
+        If bFirstLineOnly Then
+            nEndAddress = nStartAddress
+        Else
+            nEndAddress = nLastAddress + Math.Max(1, InstructionLength(nLastAddress)) - 1
+        End If
 
         If m_b65816Mode Then
             nStartAddress += oEMU.DBReg * 65536
@@ -437,9 +439,7 @@ Partial Public Class frmDebugger
         Else
             oEMU.AddBreakpoint(cBreakpoint.BreakPointSource.BPPC, cBreakpoint.BreakPointType.EqualTo, nStartAddress, 0, True)
         End If
-        m_cBreakpoints = oEMU.GetBreakPointList()
-        frmBreakpoints.ShowBreakpoints()
-        fctbSource.Refresh()
+        frmBreakpoints.BreakpointsChanged()
         frmTranscript.Log("Breakpoint $" & nStartAddress.ToString("X4"))
     End Sub
 
