@@ -29,6 +29,8 @@ Partial Public Class Assembler65816
     Public Function Assemble(ByVal szSourceFile As String, ByVal bBuildingProject As Boolean) As Integer
         Dim szSource() As String = File.ReadAllLines(szSourceFile)
         Dim nErrors As Integer
+        ' The listing of pass 3 is only built when the full dump will show it.
+        Dim nDumpLevel As Integer = My.Settings.cfgAssyDumpLevel
 
         m_oExpression.m_oSymbolLookUp = AddressOf LookUpSymbolValue
         m_lMacroLines = New List(Of String)
@@ -41,7 +43,7 @@ Partial Public Class Assembler65816
 
         m_nPass = 1
         Do
-            nErrors = AssemblePass(szSourceFile, szSource, bBuildingProject)
+            nErrors = AssemblePass(szSourceFile, szSource, bBuildingProject, nDumpLevel > 1)
             If nErrors = -1 Or m_nPass = 3 Or (m_nPass = 1 And nErrors > 0) Then Exit Do
             m_nPass += 1
         Loop
@@ -55,8 +57,8 @@ Partial Public Class Assembler65816
             If szOverlap <> "" Then frmMain.m_Logger.LogWarning(szOverlap, szSourceFile, -1)
 
             If My.Settings.cfgGenVICEDump Then DumpVICEDebugInfo()
-            If My.Settings.cfgAssyDumpLevel = 1 Then ShowDisassembly()
-            If My.Settings.cfgAssyDumpLevel > 1 Then ShowFullDisassembly(szBinDump)
+            If nDumpLevel = 1 Then ShowDisassembly()
+            If nDumpLevel > 1 Then ShowFullDisassembly(szBinDump)
         End If
 
         Return nErrors
@@ -102,10 +104,10 @@ Partial Public Class Assembler65816
     End Property
 
     ''' <summary>
-    ''' One pass over the source and the files it includes. Returns the number of errors, or -1
-    ''' when the build was cancelled.
+    ''' One pass over the source and the files it includes; with bDumpListing, pass 3 lists each
+    ''' line for the assembly dump. Returns the number of errors, or -1 when the build was cancelled.
     ''' </summary>
-    Private Function AssemblePass(ByVal szSourceFile As String, ByVal szSource() As String, ByVal bBuildingProject As Boolean) As Integer
+    Private Function AssemblePass(ByVal szSourceFile As String, ByVal szSource() As String, ByVal bBuildingProject As Boolean, ByVal bDumpListing As Boolean) As Integer
         Dim nErrors As Integer = 0
         Dim bInMacroDefinition As Boolean = False
 
@@ -198,7 +200,7 @@ Partial Public Class Assembler65816
                 If m_nPass <> 2 Then frmMain.m_Logger.LogError(AssemblerFunction.GetErrorText(nError) & ": " & ReplaceTabCharsInErrMsg(szLine), m_oCurrentAssemblySource.FileName, GetErrorLine())
             End If
 
-            If m_nPass = 3 And Not szLine.StartsWith("##") Then DumpLine(szLine)
+            If bDumpListing And m_nPass = 3 And Not szLine.StartsWith("##") Then DumpLine(szLine)
 
             If Not m_bMacroExpanded Then m_oCurrentAssemblySource.CurrentLine += 1
         Loop
@@ -276,11 +278,15 @@ Partial Public Class Assembler65816
     End Function
 
     ''' <summary>
-    ''' True when the instruction has the addressing mode.
+    ''' The addressing modes the instruction table lists for the instruction (the mnemonic compared
+    ''' as FindInstruction does), so that GetAddressMode scans the table once.
     ''' </summary>
-    Private Function HasMode(ByVal szInstruction As String, ByVal eMode As Constants.Addressmode) As Boolean
-        Dim tFind As Constants.tInstFind
-        Return FindInstruction(szInstruction, eMode, tFind) = 0
+    Private Function GetInstructionModes(ByVal szInstruction As String) As HashSet(Of Byte)
+        Dim hsModes As New HashSet(Of Byte)
+        For Each oInst As cInstruction In cInsts
+            If oInst.GetMnemonic = szInstruction Then hsModes.Add(oInst.GetAddrMode)
+        Next
+        Return hsModes
     End Function
 
     ''' <summary>
@@ -325,6 +331,7 @@ Partial Public Class Assembler65816
         Dim bResolved As Boolean
         Dim nResult As Integer
         Dim nSize As Integer
+        Dim hsModes As HashSet(Of Byte) = GetInstructionModes(szInstruction)
 
         ' Blanks are dropped, except in a quoted character such as #" ".
         If szArg.IndexOf("'") = -1 And szArg.IndexOf("""") = -1 Then szArg = szArg.Replace(" ", "")
@@ -332,7 +339,7 @@ Partial Public Class Assembler65816
 
         ' No operand: implied, or the accumulator
         If szArg = "" Or szUpper = "A" Then
-            eMode = If(szArg = "" AndAlso HasMode(szInstruction, Constants.Addressmode.Implied_mode), Constants.Addressmode.Implied_mode, Constants.Addressmode.Accumulator_mode)
+            eMode = If(szArg = "" AndAlso hsModes.Contains(Constants.Addressmode.Implied_mode), Constants.Addressmode.Implied_mode, Constants.Addressmode.Accumulator_mode)
             Return 0
         End If
 
@@ -346,20 +353,20 @@ Partial Public Class Assembler65816
             Return ValidImmediateOperand(szArg.Substring(1), nOperandBytes, tOp)
         End If
 
-        If HasMode(szInstruction, Constants.Addressmode.Block_Move) Then
+        If hsModes.Contains(Constants.Addressmode.Block_Move) Then
             eMode = Constants.Addressmode.Block_Move
             Return ValidBlockMoveOperands(szArg, 2, tOp)
         End If
 
         ' Branches: 8-bit offset, BRL 16-bit, PER a 16-bit offset pushed on the stack
-        If HasMode(szInstruction, Constants.Addressmode.Relative_mode) Or HasMode(szInstruction, Constants.Addressmode.Immediate_16bit_mode) Or szInstruction = "PER" Then
+        If hsModes.Contains(Constants.Addressmode.Relative_mode) Or hsModes.Contains(Constants.Addressmode.Immediate_16bit_mode) Or szInstruction = "PER" Then
             nResult = ResolveOperand(szArg, szValue, nValue, bResolved, tOp)
             If nResult < 0 Or Not bResolved Then
-                eMode = If(HasMode(szInstruction, Constants.Addressmode.Relative_mode), Constants.Addressmode.Relative_mode,
+                eMode = If(hsModes.Contains(Constants.Addressmode.Relative_mode), Constants.Addressmode.Relative_mode,
                            If(szInstruction = "PER", Constants.Addressmode.Zero_page_Absolute_mode, Constants.Addressmode.Immediate_16bit_mode))
                 Return nResult
             End If
-            If HasMode(szInstruction, Constants.Addressmode.Relative_mode) Then
+            If hsModes.Contains(Constants.Addressmode.Relative_mode) Then
                 eMode = Constants.Addressmode.Relative_mode
                 Return ValidRelativeOperand(szValue, 1, tOp)
             ElseIf szInstruction = "PER" Then
@@ -381,7 +388,7 @@ Partial Public Class Assembler65816
             If szUpper.EndsWith("],Y") Then
                 eMode = Constants.Addressmode.Z_Indirect_Z_page_Y_mode
                 nSize = 1
-            ElseIf HasMode(szInstruction, Constants.Addressmode.Indirect_Z_page_mode) Then
+            ElseIf hsModes.Contains(Constants.Addressmode.Indirect_Z_page_mode) Then
                 eMode = Constants.Addressmode.Indirect_Z_page_mode
                 nSize = 1
             Else
@@ -413,7 +420,7 @@ Partial Public Class Assembler65816
                 Return ValidIndirectXorYOperand("(" & szValue & "),Y", 1, tOp)
             ElseIf szArg.EndsWith(")") Then
                 ' (dp), and (abs) for JMP
-                nSize = If(HasMode(szInstruction, Constants.Addressmode.Indirect_Z_page_Absolute_mode), 1, 2)
+                nSize = If(hsModes.Contains(Constants.Addressmode.Indirect_Z_page_Absolute_mode), 1, 2)
                 eMode = If(nSize = 1, Constants.Addressmode.Indirect_Z_page_Absolute_mode, Constants.Addressmode.Indirect_Absolute_mode)
                 nResult = ResolveOperand(szArg.Substring(1, szArg.Length - 2), szValue, nValue, bResolved, tOp)
                 If nResult < 0 Or Not bResolved Then Return nResult
@@ -434,11 +441,11 @@ Partial Public Class Assembler65816
             nResult = ResolveOperand(szExpr, szValue, nValue, bResolved, tOp)
             If nResult < 0 Then Return nResult
             If bX Then
-                nSize = GetAddressSize(szExpr, nValue, bResolved, HasMode(szInstruction, Constants.Addressmode.Zero_page_X_mode),
-                                       HasMode(szInstruction, Constants.Addressmode.Absolute_X_mode), HasMode(szInstruction, Constants.Addressmode.Absolute_Long_X_mode))
+                nSize = GetAddressSize(szExpr, nValue, bResolved, hsModes.Contains(Constants.Addressmode.Zero_page_X_mode),
+                                       hsModes.Contains(Constants.Addressmode.Absolute_X_mode), hsModes.Contains(Constants.Addressmode.Absolute_Long_X_mode))
                 eMode = If(nSize = 1, Constants.Addressmode.Zero_page_X_mode, If(nSize = 2, Constants.Addressmode.Absolute_X_mode, Constants.Addressmode.Absolute_Long_X_mode))
             Else
-                nSize = GetAddressSize(szExpr, nValue, bResolved, HasMode(szInstruction, Constants.Addressmode.Zero_page_Y_mode), True, False)
+                nSize = GetAddressSize(szExpr, nValue, bResolved, hsModes.Contains(Constants.Addressmode.Zero_page_Y_mode), True, False)
                 eMode = If(nSize = 1, Constants.Addressmode.Zero_page_Y_mode, Constants.Addressmode.Absolute_Y_mode)
             End If
             If Not bResolved Then Return nResult
@@ -449,8 +456,8 @@ Partial Public Class Assembler65816
         ' A plain address: direct page, absolute or long
         nResult = ResolveOperand(szArg, szValue, nValue, bResolved, tOp)
         If nResult < 0 Then Return nResult
-        nSize = GetAddressSize(szArg, nValue, bResolved, HasMode(szInstruction, Constants.Addressmode.Zero_page_mode),
-                               HasMode(szInstruction, Constants.Addressmode.Zero_page_Absolute_mode), HasMode(szInstruction, Constants.Addressmode.Absolute_Long_Addressing_mode))
+        nSize = GetAddressSize(szArg, nValue, bResolved, hsModes.Contains(Constants.Addressmode.Zero_page_mode),
+                               hsModes.Contains(Constants.Addressmode.Zero_page_Absolute_mode), hsModes.Contains(Constants.Addressmode.Absolute_Long_Addressing_mode))
         eMode = If(nSize = 1, Constants.Addressmode.Zero_page_mode, If(nSize = 2, Constants.Addressmode.Zero_page_Absolute_mode, Constants.Addressmode.Absolute_Long_Addressing_mode))
         If Not bResolved Then Return nResult
         Return ValidOperand(szValue, nSize, tOp)

@@ -35,6 +35,8 @@ Partial Public Class cAssembler
     Public Function Assemble(ByVal szSourceFile As String, ByVal bBuildingProject As Boolean) As Integer
         Dim szSource() As String = File.ReadAllLines(szSourceFile)
         Dim nErrors As Integer
+        ' The listing of pass 3 is only built when the dump will show it.
+        Dim bDumpListing As Boolean = My.Settings.cfgAssyDumpLevel > 0
 
         m_lMacroLines = New List(Of String)
         cLabels.Clear()
@@ -46,7 +48,7 @@ Partial Public Class cAssembler
 
         m_nPass = 1
         Do
-            nErrors = AssemblePass(szSourceFile, szSource, bBuildingProject)
+            nErrors = AssemblePass(szSourceFile, szSource, bBuildingProject, bDumpListing)
             If nErrors = -1 Or m_nPass = 3 Or (m_nPass = 1 And nErrors > 0) Then Exit Do
             m_nPass += 1
         Loop
@@ -57,7 +59,7 @@ Partial Public Class cAssembler
 
         If nErrors = 0 Then
             If My.Settings.cfgGenVICEDump Then DumpVICEDebugInfo()
-            If My.Settings.cfgAssyDumpLevel > 0 Then ShowFullDisassembly(szBinDump)
+            If bDumpListing Then ShowFullDisassembly(szBinDump)
         End If
 
         Return nErrors
@@ -94,10 +96,10 @@ Partial Public Class cAssembler
     End Property
 
     ''' <summary>
-    ''' One pass over the source and the files it includes. Returns the number of errors, or -1
-    ''' when the build was cancelled.
+    ''' One pass over the source and the files it includes; with bDumpListing, pass 3 lists each
+    ''' line for the assembly dump. Returns the number of errors, or -1 when the build was cancelled.
     ''' </summary>
-    Private Function AssemblePass(ByVal szSourceFile As String, ByVal szSource() As String, ByVal bBuildingProject As Boolean) As Integer
+    Private Function AssemblePass(ByVal szSourceFile As String, ByVal szSource() As String, ByVal bBuildingProject As Boolean, ByVal bDumpListing As Boolean) As Integer
         Dim nErrors As Integer = 0
         Dim bInMacroDefinition As Boolean = False
 
@@ -187,7 +189,7 @@ Partial Public Class cAssembler
                 If m_nPass <> 2 Then frmMain.m_Logger.LogError(AssemblerFunction.GetErrorText(nError) & ": " & Trim(szLine.Replace(vbTab, " ")), m_oCurrentAssemblySource.FileName, GetErrorLine())
             End If
 
-            If m_nPass = 3 And Not szLine.StartsWith("##") Then DumpLine(szLine)
+            If bDumpListing And m_nPass = 3 And Not szLine.StartsWith("##") Then DumpLine(szLine)
 
             If Not m_bMacroExpanded Then m_oCurrentAssemblySource.CurrentLine += 1
         Loop
@@ -939,6 +941,15 @@ Partial Public Class cAssembler
     End Sub
 
     ''' <summary>
+    ''' Appends the bytes a data directive worked out, as Push does each.
+    ''' </summary>
+    Private Sub PushBytes(ByVal lBytes As List(Of Byte))
+        For Each byData As Byte In lBytes
+            Push(byData, False)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The bytes of a quoted string: byte gives PETSCII, text screen codes, DCB the plain ASCII
     ''' codes. {name} and {name*n} insert control codes. Returns 0, or an error code.
     ''' </summary>
@@ -987,11 +998,11 @@ Partial Public Class cAssembler
     End Function
 
     ''' <summary>
-    ''' byte, text and DCB: values separated by commas, each one byte, and quoted strings (see
-    ''' GetStringBytes). For example byte 1,"AB",&lt;table.
+    ''' The bytes of a byte, text, DCB, null or ptext list, added to lBytes: values separated by
+    ''' commas, each one byte, and quoted strings (see GetStringBytes). For example
+    ''' byte 1,"AB",&lt;table. Returns 0, or the first error code.
     ''' </summary>
-    Private Function PushByteSequence(ByVal szSeq As String, ByVal bText As Boolean, ByVal bDCB As Boolean) As Integer
-        Dim lBytes As New List(Of Byte)
+    Private Function GetSequenceBytes(ByVal szSeq As String, ByVal bText As Boolean, ByVal bDCB As Boolean, ByVal lBytes As List(Of Byte)) As Integer
         Dim byValue As Byte
         Dim nError As Integer
 
@@ -1005,9 +1016,18 @@ Partial Public Class cAssembler
             If nError < 0 Then Return nError
         Next
 
-        For Each byData As Byte In lBytes
-            Push(byData, False)
-        Next
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' byte, text and DCB: the bytes of GetSequenceBytes.
+    ''' </summary>
+    Private Function PushByteSequence(ByVal szSeq As String, ByVal bText As Boolean, ByVal bDCB As Boolean) As Integer
+        Dim lBytes As New List(Of Byte)
+        Dim nError As Integer = GetSequenceBytes(szSeq, bText, bDCB, lBytes)
+
+        If nError < 0 Then Return nError
+        PushBytes(lBytes)
 
         Return AssemblyError.NoError
     End Function
@@ -1018,18 +1038,9 @@ Partial Public Class cAssembler
     ''' </summary>
     Private Function PushTextSequence(ByVal szSeq As String, ByVal eOption As TextPushOption) As Integer
         Dim lBytes As New List(Of Byte)
-        Dim byValue As Byte
-        Dim nError As Integer
+        Dim nError As Integer = GetSequenceBytes(szSeq, False, False, lBytes)
 
-        For Each szItem As String In MiscFunctions.GetIncParams(StripComments(szSeq))
-            If szItem.StartsWith("""") Or szItem.StartsWith("'") Then
-                nError = GetStringBytes(szItem, False, False, lBytes)
-            Else
-                nError = GetByteValue(szItem, byValue)
-                lBytes.Add(byValue)
-            End If
-            If nError < 0 Then Return nError
-        Next
+        If nError < 0 Then Return nError
 
         If eOption = TextPushOption.PrependSize Then
             If lBytes.Count > 255 Then Return ErrNo.BoundaryError
@@ -1038,9 +1049,7 @@ Partial Public Class cAssembler
             lBytes.Add(0)
         End If
 
-        For Each byData As Byte In lBytes
-            Push(byData, False)
-        Next
+        PushBytes(lBytes)
 
         Return AssemblyError.NoError
     End Function
@@ -1122,9 +1131,7 @@ Partial Public Class cAssembler
             If Not AssemblerFunction.GetCBMFloatBytes(dValue, lBytes) Then Return ErrNo.BoundaryError
         Next
 
-        For Each byData As Byte In lBytes
-            Push(byData, False)
-        Next
+        PushBytes(lBytes)
 
         Return AssemblyError.NoError
     End Function
@@ -1139,9 +1146,7 @@ Partial Public Class cAssembler
             If Not AssemblerFunction.GetBitPatternBytes(szItem, lBytes) Then Return AssemblyError.ArgumentError
         Next
 
-        For Each byData As Byte In lBytes
-            Push(byData, False)
-        Next
+        PushBytes(lBytes)
 
         Return AssemblyError.NoError
     End Function
