@@ -196,11 +196,11 @@ Public Class cGenerator
 
 #Region "Data"
 
-    Private Function GetColumnMode(ByVal oScreen As CBMScreen) As Constants.ScreenDesignerColumnMode
+    Friend Shared Function GetColumnMode(ByVal oScreen As CBMScreen) As Constants.ScreenDesignerColumnMode
         Return If(oScreen.ColCount = 80, Constants.ScreenDesignerColumnMode.Mode80Columns, Constants.ScreenDesignerColumnMode.Mode40Columns)
     End Function
 
-    Private Function GetCharacters(ByVal oScreen As CBMScreen) As List(Of Byte)
+    Friend Shared Function GetCharacters(ByVal oScreen As CBMScreen) As List(Of Byte)
         Dim lData As New List(Of Byte)
         For nY As Integer = 0 To oScreen.RowCount - 1
             For nX As Integer = 0 To oScreen.ColCount - 1
@@ -210,7 +210,7 @@ Public Class cGenerator
         Return lData
     End Function
 
-    Private Function GetColours(ByVal oScreen As CBMScreen, ByVal eColumnMode As Constants.ScreenDesignerColumnMode) As List(Of Byte)
+    Friend Shared Function GetColours(ByVal oScreen As CBMScreen, ByVal eColumnMode As Constants.ScreenDesignerColumnMode) As List(Of Byte)
         Dim lData As New List(Of Byte)
         For nY As Integer = 0 To oScreen.RowCount - 1
             For nX As Integer = 0 To oScreen.ColCount - 1
@@ -232,7 +232,7 @@ Public Class cGenerator
     ''' <summary>
     ''' Screen memory of the target as the settings give it.
     ''' </summary>
-    Private Function GetScreenAddress() As Integer
+    Public Shared Function GetScreenAddress() As Integer
         Select Case frmMain.m_project.TargetMachineType
             Case Constants.targetMachine.VIC20, Constants.targetMachine.VIC20_3K, Constants.targetMachine.VIC20_8K
                 Return My.Settings.cfgVideoV20ScreenAddress

@@ -115,6 +115,7 @@ Partial Public Class frmScreenDesigner
 
 
         lblScreenMode.Text = "Mode : Normal"
+        ShowModeColours()
         RefreshDGChars(False)
         lblScreen.Refresh()
         ' The Multicolour checkbox stays visible only on VIC-20 targets when the screen is in
@@ -163,6 +164,7 @@ Partial Public Class frmScreenDesigner
 
 
         lblScreenMode.Text = "Mode : Multi-colour"
+        ShowModeColours()
         RefreshDGChars(False)
         lblScreen.Refresh()
         chkMulticolour.Visible = True
@@ -212,6 +214,7 @@ Partial Public Class frmScreenDesigner
         ColoursToolStripMenuItem.Visible = False
 
         lblScreenMode.Text = "Mode : Extended Colour"
+        ShowModeColours()
         If e IsNot Nothing Then
             RefreshDGChars(False)
         End If

@@ -75,7 +75,7 @@ Partial Public Class frmScreenDesigner
         m_n10BK2Luminance = 7
         m_n11MCol3Luminance = 7
         m_nBorderLuminance = 7
-        m_nBaseAddress = My.Settings.cfgVideoC64ScreenAddress
+        m_nBaseAddress = cGenerator.GetScreenAddress()
         m_nColourAddress = 55296
         chkFlashing.Visible = False
         chkHoldFlash.Visible = False
@@ -92,7 +92,6 @@ Partial Public Class frmScreenDesigner
                 m_n01BK1 = Constants.SPColours.SPColourCyan
                 m_n10BK2 = Constants.SPColours.SPColourBlue
                 m_n11MCol3 = Constants.SPColours.SPColourBlack
-                m_nBaseAddress = My.Settings.cfgVideoV20ScreenAddress
                 m_nColourAddress = 38400
                 SetColourLabels()
                 SetSizeToolStripMenuItem.Visible = True
@@ -110,7 +109,6 @@ Partial Public Class frmScreenDesigner
                 m_nBorderColour = Constants.SPColours.SPColourWhite
                 m_n11MCol3 = Constants.SPColours.SPColourBlack
                 m_nBorderLuminance = 6
-                m_nBaseAddress = My.Settings.cfgVideoC16Plus4ScreenAddress
                 m_nColourAddress = m_nBaseAddress - 1024
                 chkFlashing.Visible = True
                 chkHoldFlash.Visible = True
@@ -121,7 +119,6 @@ Partial Public Class frmScreenDesigner
                 m_n00BackgroundColour = Constants.SPColours.SPColourBlack
                 m_nBorderColour = Constants.SPColours.SPColourBlack
                 m_n11MCol3 = Constants.SPColours.SPColourGreen
-                m_nBaseAddress = My.Settings.cfgVideoPETBV2ScreenAddress
                 m_nColourAddress = 0
             Case Constants.targetMachine.PETBV4
                 nColumns = 80
@@ -130,7 +127,6 @@ Partial Public Class frmScreenDesigner
                 m_n00BackgroundColour = Constants.SPColours.SPColourBlack
                 m_nBorderColour = Constants.SPColours.SPColourBlack
                 m_n11MCol3 = Constants.SPColours.SPColourGreen
-                m_nBaseAddress = My.Settings.cfgVideoPETBV4ScreenAddress
                 m_nColourAddress = 0
         End Select
         nDrawColumns = nColumns
@@ -183,6 +179,7 @@ Partial Public Class frmScreenDesigner
         Next
 
         UpdateScreenInfo()
+        SizeScreenArea()
         bLoading = False
         m_bInitialising = False
 
@@ -257,8 +254,8 @@ Partial Public Class frmScreenDesigner
     End Sub
 
     ''' <summary>
-    ''' Shows the current screen: its name and colours go into the fields and swatches, and the
-    ''' drawing area takes its size.
+    ''' Shows the current screen: its name and colours go into the fields and swatches, and its
+    ''' size into the cell counts (SizeScreenArea or UpdateScreenSize then sizes the drawing area).
     ''' </summary>
     Private Sub UpdateScreenInfo()
         Dim oScreen As CBMScreen = SDscreens.screens(m_nCurrentScreen)
@@ -298,7 +295,6 @@ Partial Public Class frmScreenDesigner
         lblBorder.BackColor = GetCellColour(m_nBorderColour, m_nBorderLuminance)
         pbKeyMap.BackColor = lblScreen.BackColor
 
-        SizeScreenArea()
         If m_szFileName <> "" Then
             Text = "Screen Editor [" & Path.GetFileName(m_szFileName) & "]"
         End If
@@ -599,17 +595,21 @@ Partial Public Class frmScreenDesigner
 
 #Region "Drawing surface"
 
+    ''' <summary>
+    ''' Extended colour mode shows its four background colours in place of the colour boxes.
+    ''' </summary>
+    Private Sub ShowModeColours()
+        Dim bECM As Boolean = (m_nScreenMode = Constants.ScreenMode.ExtendedColour)
+        gbExtendedColour.Visible = bECM
+        GroupBox2.Visible = Not bECM
+    End Sub
+
     Private Sub lblScreen_Paint(sender As Object, e As PaintEventArgs) Handles lblScreen.Paint
         If SDscreens Is Nothing Or m_oCharSet Is Nothing Then Exit Sub
 
         Dim oScreen As CBMScreen = SDscreens.screens(m_nCurrentScreen)
         Dim bECM As Boolean = (m_nScreenMode = Constants.ScreenMode.ExtendedColour)
         Dim bVIC As Boolean = IsVIC20()
-
-        If gbExtendedColour.Visible <> bECM Then
-            gbExtendedColour.Visible = bECM
-            GroupBox2.Visible = Not bECM
-        End If
 
         ' Every cell is drawn at 8 x 8 pixels into one image, which is then scaled to the cell size.
         Dim nWidth As Integer = oScreen.ColCount * 8
@@ -1141,6 +1141,7 @@ Partial Public Class frmScreenDesigner
         SDscreens.RemoveScreen(m_nCurrentScreen)
         m_nCurrentScreen = Math.Min(m_nCurrentScreen, SDscreens.Count)
         UpdateScreenInfo()
+        SizeScreenArea()
         tbScreen.Maximum = SDscreens.Count
         tbScreen.Value = m_nCurrentScreen
         m_oUndoStack.Clear()
@@ -1162,6 +1163,7 @@ Partial Public Class frmScreenDesigner
         SaveECMScreenColoursForCurrentScreen()
         ClearSelection()
         UpdateScreenInfo()
+        SizeScreenArea()
         tbScreen.Maximum = 1
         tbScreen.Value = 1
         m_oUndoStack.Clear()
@@ -1417,19 +1419,10 @@ Partial Public Class frmScreenDesigner
 
         For nScreen As Integer = nStart To Math.Min(nEnd, oScreens.Count)
             Dim oScreen As CBMScreen = oScreens.screens(nScreen)
-            Dim nColumnMode As Constants.ScreenDesignerColumnMode = If(oScreen.ColCount = 80, Constants.ScreenDesignerColumnMode.Mode80Columns, Constants.ScreenDesignerColumnMode.Mode40Columns)
-            Dim lChars As New List(Of Byte)
-            Dim lColours As New List(Of Byte)
-            For nY As Integer = 0 To oScreen.RowCount - 1
-                For nX As Integer = 0 To oScreen.ColCount - 1
-                    lChars.Add(CByte(oScreen.GetCharCode(nX, nY)))
-                    lColours.Add(oScreen.GetColourByte(nX, nY, nColumnMode))
-                Next
-            Next
             sbChars.Append("// screen " & nScreen.ToString & " characters: " & oScreen.Name & vbCrLf)
             sbColours.Append("// screen " & nScreen.ToString & " colours: " & oScreen.Name & vbCrLf)
-            AppendIncBinBytes(sbChars, lChars, oScreen.ColCount, oRLEOptions)
-            AppendIncBinBytes(sbColours, lColours, oScreen.ColCount, oRLEOptions)
+            AppendIncBinBytes(sbChars, cGenerator.GetCharacters(oScreen), oScreen.ColCount, oRLEOptions)
+            AppendIncBinBytes(sbColours, cGenerator.GetColours(oScreen, cGenerator.GetColumnMode(oScreen)), oScreen.ColCount, oRLEOptions)
         Next
         szChars = sbChars.ToString
         szColours = sbColours.ToString

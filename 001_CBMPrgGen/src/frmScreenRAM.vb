@@ -20,19 +20,11 @@ Public Class frmScreenRAM
         StartPosition = FormStartPosition.Manual
         Location = New Point(objParent.Location.X + 60, objParent.Location.Y + 60)
 
+        m_nAddress = cGenerator.GetScreenAddress()
         Select Case frmMain.m_project.TargetMachineType
             Case Constants.targetMachine.VIC20, Constants.targetMachine.VIC20_3K, Constants.targetMachine.VIC20_8K
-                m_nAddress = My.Settings.cfgVideoV20ScreenAddress
                 m_nColumns = 22
                 m_nRows = 23
-            Case Constants.targetMachine.C16, Constants.targetMachine.Plus4
-                m_nAddress = My.Settings.cfgVideoC16Plus4ScreenAddress
-            Case Constants.targetMachine.PETBV2
-                m_nAddress = My.Settings.cfgVideoPETBV2ScreenAddress
-            Case Constants.targetMachine.PETBV4
-                m_nAddress = My.Settings.cfgVideoPETBV4ScreenAddress
-            Case Else
-                m_nAddress = My.Settings.cfgVideoC64ScreenAddress
         End Select
 
         txtAddress.Dock = DockStyle.Top
