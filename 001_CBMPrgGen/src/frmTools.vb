@@ -9,6 +9,8 @@ Public Class frmTools
     Public m_oScreenDesigner As frmScreenDesigner
 
     Private m_oCharSet As CCharSet
+    ' The 256 characters of each set, 8 x 8 pixels each, built on first showing.
+    Private m_abmpSets(1) As Bitmap
 
     Private WithEvents pbChars As New PictureBox
     Private WithEvents optSet1 As New RadioButton
@@ -89,30 +91,41 @@ Public Class frmTools
         End If
     End Sub
 
+    ''' <summary>
+    ''' The character images go with the window (closed, or disposed by the screen editor while hidden).
+    ''' </summary>
+    Private Sub frmTools_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        For Each bmpSet As Bitmap In m_abmpSets
+            If bmpSet IsNot Nothing Then bmpSet.Dispose()
+        Next
+    End Sub
+
     Private Sub optSet1_CheckedChanged(sender As Object, e As EventArgs) Handles optSet1.CheckedChanged, optSet2.CheckedChanged
         pbChars.Refresh()
     End Sub
 
     Private Sub pbChars_Paint(sender As Object, e As PaintEventArgs) Handles pbChars.Paint
         If m_oCharSet Is Nothing Then Exit Sub
-        Using bmp As New Bitmap(16 * 8, 16 * 8)
+        Dim nSet As Integer = If(optSet2.Checked, 1, 0)
+        If m_abmpSets(nSet) Is Nothing Then
+            m_abmpSets(nSet) = New Bitmap(16 * 8, 16 * 8)
             For nCode As Integer = 0 To 255
                 Dim byData() As Byte = m_oCharSet.GetCharData(nCode, False, optSet2.Checked)
                 For nRow As Integer = 0 To 7
                     For nBit As Integer = 0 To 7
                         If (byData(nRow) And (128 >> nBit)) <> 0 Then
-                            bmp.SetPixel((nCode Mod 16) * 8 + nBit, (nCode \ 16) * 8 + nRow, Color.White)
+                            m_abmpSets(nSet).SetPixel((nCode Mod 16) * 8 + nBit, (nCode \ 16) * 8 + nRow, Color.White)
                         End If
                     Next
                 Next
             Next
-            e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
-            e.Graphics.PixelOffsetMode = Drawing2D.PixelOffsetMode.Half
-            For nCode As Integer = 0 To 255
-                e.Graphics.DrawImage(bmp, New Rectangle((nCode Mod 16) * CELL_SIZE + 1, (nCode \ 16) * CELL_SIZE + 1, 16, 16),
-                                     New Rectangle((nCode Mod 16) * 8, (nCode \ 16) * 8, 8, 8), GraphicsUnit.Pixel)
-            Next
-        End Using
+        End If
+        e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
+        e.Graphics.PixelOffsetMode = Drawing2D.PixelOffsetMode.Half
+        For nCode As Integer = 0 To 255
+            e.Graphics.DrawImage(m_abmpSets(nSet), New Rectangle((nCode Mod 16) * CELL_SIZE + 1, (nCode \ 16) * CELL_SIZE + 1, 16, 16),
+                                 New Rectangle((nCode Mod 16) * 8, (nCode \ 16) * 8, 8, 8), GraphicsUnit.Pixel)
+        Next
     End Sub
 
     Private Sub pbChars_MouseDown(sender As Object, e As MouseEventArgs) Handles pbChars.MouseDown
