@@ -358,19 +358,27 @@ Namespace FastColoredTextBoxNS
 
         ''' <summary>Folds lines iStartLine + 1 to iEndLine away under line iStartLine.</summary>
         Public Sub CollapseBlock(ByVal iStartLine As Integer, ByVal iEndLine As Integer)
+            HideBlock(iStartLine, iEndLine)
+            Recalc()
+        End Sub
+
+        ' CollapseBlock without the new layout, for callers that fold several blocks at once.
+        Private Sub HideBlock(ByVal iStartLine As Integer, ByVal iEndLine As Integer)
             For i As Integer = iStartLine + 1 To Math.Min(iEndLine, m_lLines.Count - 1)
                 m_lLines(i).m_bHidden = True
             Next
             m_lLines(iStartLine).m_bCollapsed = True
             If m_oSelection.Start.iLine > iStartLine AndAlso m_oSelection.Start.iLine <= iEndLine Then m_oSelection.SetPlaces(New Place(0, iStartLine), New Place(0, iStartLine))
-            Recalc()
         End Sub
 
         ''' <summary>Folds every block that a folding start marker opens.</summary>
         Public Sub CollapseAllFoldingBlocks()
             For i As Integer = 0 To m_lLines.Count - 1
-                If Not m_lLines(i).m_bHidden AndAlso FoldEnd(i) > i Then CollapseBlock(i, FoldEnd(i))
+                If m_lLines(i).m_bHidden Then Continue For
+                Dim iEnd As Integer = FoldEnd(i)
+                If iEnd > i Then HideBlock(i, iEnd)
             Next
+            Recalc()
         End Sub
 
         Public Sub ExpandAllFoldingBlocks()
@@ -570,7 +578,6 @@ Namespace FastColoredTextBoxNS
                     oLine.m_lStyles(k) = If(bSet, oLine.m_lStyles(k) Or nMask, oLine.m_lStyles(k) And Not nMask)
                 Next
             Next
-            Invalidate()
         End Sub
 
         Private ReadOnly Property TextLeft As Integer
@@ -845,11 +852,12 @@ Namespace FastColoredTextBoxNS
             ' a click on a folding marker folds or unfolds its block
             If e.Button = MouseButtons.Left AndAlso m_nGutter > 0 AndAlso e.X >= m_nGutter - 12 AndAlso e.X < m_nGutter Then
                 Dim iLine As Integer = PointToPlace(e.Location).iLine
+                Dim iEnd As Integer = FoldEnd(iLine)
                 If m_lLines(iLine).m_bCollapsed Then
                     ExpandBlock(iLine)
                     Return
-                ElseIf FoldEnd(iLine) > iLine Then
-                    CollapseBlock(iLine, FoldEnd(iLine))
+                ElseIf iEnd > iLine Then
+                    CollapseBlock(iLine, iEnd)
                     Return
                 End If
             End If
@@ -969,16 +977,22 @@ Namespace FastColoredTextBoxNS
                 i = j
             Loop
             Using oFore As New SolidBrush(ForeColor)
+                ' the TextStyle is looked up anew only where the style mask changes (mask 0 holds none)
+                Dim nLastMask As Integer = 0
+                Dim oStyle As TextStyle = Nothing
                 For i = oRow.nStart To nEnd - 1
                     Dim c As Char = oLine.m_szText(i)
                     If c = " "c Then Continue For
-                    Dim oStyle As TextStyle = Nothing
-                    For s As Integer = 0 To m_lStyles.Count - 1
-                        If (oLine.m_lStyles(i) And (1 << s)) <> 0 AndAlso TypeOf m_lStyles(s) Is TextStyle Then
-                            oStyle = DirectCast(m_lStyles(s), TextStyle)
-                            Exit For
-                        End If
-                    Next
+                    If oLine.m_lStyles(i) <> nLastMask Then
+                        nLastMask = oLine.m_lStyles(i)
+                        oStyle = Nothing
+                        For s As Integer = 0 To m_lStyles.Count - 1
+                            If (nLastMask And (1 << s)) <> 0 AndAlso TypeOf m_lStyles(s) Is TextStyle Then
+                                oStyle = DirectCast(m_lStyles(s), TextStyle)
+                                Exit For
+                            End If
+                        Next
+                    End If
                     Dim oBrush As Brush = If(oStyle Is Nothing OrElse oStyle.m_oForeBrush Is Nothing, oFore, oStyle.m_oForeBrush)
                     Dim oFont As Font = If(oStyle Is Nothing, m_oFont, FontFor(oStyle.m_eFontStyle))
                     g.DrawString(c, oFont, oBrush, nX + (i - oRow.nStart) * m_nCharWidth, nY + LineInterval \ 2, StringFormat.GenericTypographic)

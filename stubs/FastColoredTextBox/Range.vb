@@ -107,6 +107,7 @@ Namespace FastColoredTextBoxNS
 
         Public Sub SetStyle(ByVal oStyle As Style)
             m_oTB.ChangeStyleBits(FromPlace, ToPlace, m_oTB.StyleBit(oStyle), True)
+            m_oTB.Invalidate()
         End Sub
 
         Public Sub SetStyle(ByVal oStyle As Style, ByVal szRegexPattern As String)
@@ -125,6 +126,7 @@ Namespace FastColoredTextBoxNS
             For Each oMatch As Match In Regex.Matches(szText, szRegexPattern, eOptions)
                 m_oTB.ChangeStyleBits(PlaceAt(oMatch.Index, anOffsets), PlaceAt(oMatch.Index + oMatch.Length, anOffsets), nBit, True)
             Next
+            m_oTB.Invalidate()
         End Sub
 
         Public Sub ClearStyle(ByVal ParamArray aoStyles() As Style)
@@ -133,6 +135,7 @@ Namespace FastColoredTextBoxNS
                 nMask = nMask Or m_oTB.StyleBit(oStyle)
             Next
             m_oTB.ChangeStyleBits(FromPlace, ToPlace, nMask, False)
+            m_oTB.Invalidate()
         End Sub
 
         ''' <summary>

@@ -8,7 +8,11 @@ Namespace FastColoredTextBoxNS
     ''' run of characters that holds the style, then the text in the first TextStyle they hold.
     ''' </summary>
     Public MustInherit Class Style
-        Friend MustOverride Sub DrawBackground(ByVal g As Graphics, ByVal rcRun As Rectangle)
+        Friend m_oBackBrush As Brush
+
+        Friend Sub DrawBackground(ByVal g As Graphics, ByVal rcRun As Rectangle)
+            If m_oBackBrush IsNot Nothing Then g.FillRectangle(m_oBackBrush, rcRun)
+        End Sub
     End Class
 
     ''' <summary>
@@ -19,17 +23,12 @@ Namespace FastColoredTextBoxNS
         Inherits Style
 
         Friend m_oForeBrush As Brush
-        Friend m_oBackBrush As Brush
         Friend m_eFontStyle As FontStyle
 
         Public Sub New(ByVal oForeBrush As Brush, ByVal oBackgroundBrush As Brush, ByVal eFontStyle As FontStyle)
             m_oForeBrush = oForeBrush
             m_oBackBrush = oBackgroundBrush
             m_eFontStyle = eFontStyle
-        End Sub
-
-        Friend Overrides Sub DrawBackground(ByVal g As Graphics, ByVal rcRun As Rectangle)
-            If m_oBackBrush IsNot Nothing Then g.FillRectangle(m_oBackBrush, rcRun)
         End Sub
     End Class
 
@@ -39,14 +38,8 @@ Namespace FastColoredTextBoxNS
     Public Class MarkerStyle
         Inherits Style
 
-        Friend m_oBackBrush As Brush
-
         Public Sub New(ByVal oBackgroundBrush As Brush)
             m_oBackBrush = oBackgroundBrush
-        End Sub
-
-        Friend Overrides Sub DrawBackground(ByVal g As Graphics, ByVal rcRun As Rectangle)
-            If m_oBackBrush IsNot Nothing Then g.FillRectangle(m_oBackBrush, rcRun)
         End Sub
     End Class
 
