@@ -22,8 +22,7 @@ Public Class CTargetPrg
         Dim oCharTrans As New cCharTrans(frmMain.m_project.TargetMachineType)
         Dim lData As New List(Of Byte)
         Dim nLine As Integer = 0
-        Dim szImage As String = szDiskImage
-        If Not (szImage.StartsWith("\") Or szImage.StartsWith("/") Or szImage.Contains(":")) Then szImage = frmMain.m_project.Location & szImage
+        Dim szImage As String = MiscFunctions.GetProjectPath(szDiskImage)
         Dim szName As String = If(m_szName <> "", m_szName, Path.GetFileNameWithoutExtension(szFile))
 
         For Each szLine As String In File.ReadAllLines(szFile)
@@ -46,11 +45,7 @@ Public Class CTargetPrg
             lData.Add(13)
         Next
 
-        If File.Exists(szImage) Then
-            DiskModule.OpenDisk(szImage)
-        Else
-            DiskModule.CreateEmptyDisk(szImage, frmMain.m_project.Name)
-        End If
+        MiscFunctions.OpenOrCreateDisk(szImage)
 
         Return DiskModule.DiskImage.SaveFile(szName, lData.ToArray, 1)
     End Function

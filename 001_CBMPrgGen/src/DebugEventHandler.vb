@@ -110,20 +110,11 @@ Module DebugEventHandler
     ''' labels and breakpoints the assembler wrote beside it (.dup) as monitor commands.
     ''' </summary>
     Sub LaunchVICEDebugger(ByVal szPrg As String)
-        Dim cEmu As System.Collections.Specialized.StringCollection = GetEmulatorSettings(frmMain.m_project.TargetMachineType)
-        Dim szEmulator As String = cEmu(Constants.EmuSettings.EmuNameAndPath)
-        If Not IO.File.Exists(szEmulator) Then
-            MessageBox.Show("Please set the emulator of this target in the options.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Exit Sub
-        End If
-
+        Dim szEmulator As String = ""
+        Dim szParams As String = ""
         szPrg = HostPath(szPrg)
-        Dim szParams As String = cEmu(Constants.EmuSettings.EmuParams)
-        If szParams.Contains("%prg") Then
-            szParams = szParams.Replace("%prg", """" & szPrg & """")
-        Else
-            szParams = szParams & " """ & szPrg & """"
-        End If
+        If MiscFunctions.GetEmulatorCommand("""" & szPrg & """", szEmulator, szParams) Is Nothing Then Exit Sub
+
         Dim szMonCommands As String = szPrg.Replace(".prg", ".dup")
         If IO.File.Exists(szMonCommands) Then
             szParams = "-moncommands """ & szMonCommands & """ " & szParams
@@ -147,14 +138,6 @@ Module DebugEventHandler
         Dim szParams As String = Trim(My.Settings.cfgC64DebuggerParams & " -prg """ & HostPath(szPrg) & """")
         Process.Start(New ProcessStartInfo(szDebugger, szParams) With {.UseShellExecute = False, .WorkingDirectory = HostPath(frmMain.m_project.Location)})
     End Sub
-
-    ''' <summary>
-    ''' A path of the project (written with "\") as an outside program of this system takes it.
-    ''' </summary>
-    Private Function HostPath(ByVal szPath As String) As String
-        If IO.Path.DirectorySeparatorChar = "\"c Then Return szPath
-        Return szPath.Replace("\", IO.Path.DirectorySeparatorChar)
-    End Function
 
 End Module
 

@@ -9,7 +9,10 @@ Imports FastColoredTextBoxNS
 ''' </summary>
 Module EditEventHandler
 
-    Private Function CurrentEditor() As FastColoredTextBox
+    ''' <summary>
+    ''' The editor of the current source window; Nothing when no source window is open.
+    ''' </summary>
+    Friend Function CurrentEditor() As FastColoredTextBox
         If frmMain.m_project Is Nothing OrElse frmMain.m_project.CurrentSource Is Nothing Then Return Nothing
         Return frmMain.m_project.CurrentSource.FastColoredTextBox1
     End Function

@@ -818,7 +818,7 @@ Public Class frmProjectExplorer
             Dim szMinusLocation As String
             For Each file As String In System.IO.Directory.GetFiles(f)
                 If ShowFile(file) Then
-                    file = file.Replace("/", "\").Replace("\\", "\")
+                    file = Project.NormalisePath(file)
                     szFile2Add = N.Nodes.Add(System.IO.Path.GetFileName(file)).Text
                     ' Add appends, so Nodes(Count - 1) is always the node just added. Text is only
                     ' the display name. Name carries the full file path, and the open, rename,

@@ -50,7 +50,7 @@ Module GitHubLib
         Return m_szCommandResult
     End Function
     Public Sub GitSetRepository(szRepo As String)
-        m_szRepo = GitRepositoryPath(szRepo)
+        m_szRepo = HostPath(szRepo)
     End Sub
     Public Sub Main()
 
@@ -61,7 +61,7 @@ Module GitHubLib
     ''' </summary>
     Public Function gitInit(PathofRepo As String, szProjectName As String, szComment As String, szAuthor As String, BareGit As Boolean)
         Try
-            PathofRepo = GitRepositoryPath(PathofRepo)
+            PathofRepo = HostPath(PathofRepo)
             Dim repoPath As String = LibGit2Sharp.Repository.Init(PathofRepo, BareGit)
             Console.WriteLine(repoPath)
             m_szRepo = PathofRepo
@@ -471,7 +471,7 @@ Module GitHubLib
         Try
             ' The flag is set from IsValid even when the result is false, so opening a bad path
             ' clears it. m_szRepo changes only on success.
-            PathofRepo = GitRepositoryPath(PathofRepo)
+            PathofRepo = HostPath(PathofRepo)
             frmMain.m_project.HasGitRepository = LibGit2Sharp.Repository.IsValid(PathofRepo)
             If frmMain.m_project.HasGitRepository Then
                 m_szRepo = PathofRepo
@@ -551,14 +551,6 @@ Module GitHubLib
             LibGit2Sharp.Commands.Checkout(repo, foundBranch)
         End Using
     End Sub
-    ''' <summary>
-    ''' The repository's folder as libgit2 takes it: the project's paths are written with "\", which
-    ''' only Windows reads as a separator.
-    ''' </summary>
-    Private Function GitRepositoryPath(ByVal szPath As String) As String
-        If IO.Path.DirectorySeparatorChar = "\"c Then Return szPath
-        Return szPath.Replace("\", IO.Path.DirectorySeparatorChar)
-    End Function
     ''' <summary>
     ''' Git's answers go to the output panel, shown if it is hidden, and to the build log.
     ''' </summary>

@@ -62,24 +62,39 @@ Public Class Logger
     End Sub
 
     Public Sub LogError(ByVal szMessage As String, ByVal szFile As String, ByVal nLine As Integer)
-        AddEntry("Error", szMessage, szFile, nLine, My.Settings.cfgShowErrors)
+        AddEntry("Error", szMessage, szFile, nLine)
     End Sub
 
     Public Sub LogWarning(ByVal szMessage As String, ByVal szFile As String, ByVal nLine As Integer)
-        AddEntry("Warning", szMessage, szFile, nLine, My.Settings.cfgShowWarnings)
+        AddEntry("Warning", szMessage, szFile, nLine)
     End Sub
 
     Public Sub LogInfo(ByVal szMessage As String, ByVal szFile As String, ByVal nLine As Integer)
-        AddEntry("Info", szMessage, szFile, nLine, My.Settings.cfgShowInfo)
+        AddEntry("Info", szMessage, szFile, nLine)
     End Sub
+
+    ''' <summary>
+    ''' Whether the panel lists entries of a kind: errors with cfgShowErrors, warnings with
+    ''' cfgShowWarnings, information with cfgShowInfo.
+    ''' </summary>
+    Public Shared Function IsShown(ByVal szKind As String) As Boolean
+        Select Case szKind
+            Case "Error"
+                Return My.Settings.cfgShowErrors
+            Case "Warning"
+                Return My.Settings.cfgShowWarnings
+            Case Else
+                Return My.Settings.cfgShowInfo
+        End Select
+    End Function
 
     ''' <summary>
     ''' Every entry is kept; the panel lists only the kinds the settings show.
     ''' </summary>
-    Private Sub AddEntry(ByVal szKind As String, ByVal szMessage As String, ByVal szFile As String, ByVal nLine As Integer, ByVal bShow As Boolean)
+    Private Sub AddEntry(ByVal szKind As String, ByVal szMessage As String, ByVal szFile As String, ByVal nLine As Integer)
         m_lEntries.Add(New LogEntry(szKind, szMessage, szFile, nLine))
 
-        If bShow And frmMain.OutputPanelForm IsNot Nothing Then
+        If IsShown(szKind) And frmMain.OutputPanelForm IsNot Nothing Then
             frmMain.OutputPanelForm.AddError(szKind, szMessage, szFile, nLine)
         End If
     End Sub

@@ -147,8 +147,7 @@ Public Module MiscFunctions
                 szLine = Trim(szLine)
                 If szLine.StartsWith("-odir", StringComparison.OrdinalIgnoreCase) Then
                     Dim szDir As String = Trim(szLine.Remove(0, 5)).Replace("""", "")
-                    If Not (szDir.StartsWith("\") Or szDir.StartsWith("/") Or szDir.Contains(":")) Then szDir = frmMain.m_project.Location & szDir
-                    Return szDir
+                    Return GetProjectPath(szDir)
                 End If
             Next
         End If
@@ -162,6 +161,35 @@ Public Module MiscFunctions
     Private Function IsPath(ByVal szName As String) As Boolean
         Return szName.IndexOfAny(New Char() {"\"c, "/"c, ":"c}) >= 0
     End Function
+
+    ''' <summary>
+    ''' A name with a root ("\", "/" or a drive) as it is; any other lies in the project folder.
+    ''' </summary>
+    Friend Function GetProjectPath(ByVal szName As String) As String
+        If szName.StartsWith("\") Or szName.StartsWith("/") Or szName.Contains(":") Then Return szName
+        Return frmMain.m_project.Location & szName
+    End Function
+
+    ''' <summary>
+    ''' A path of the project (written with "\") as an outside program or library of this system
+    ''' takes it.
+    ''' </summary>
+    Friend Function HostPath(ByVal szPath As String) As String
+        If Path.DirectorySeparatorChar = "\"c Then Return szPath
+        Return szPath.Replace("\", Path.DirectorySeparatorChar)
+    End Function
+
+    ''' <summary>
+    ''' Opens a disk image in DiskModule, made empty (named after the project) when it does not
+    ''' exist yet.
+    ''' </summary>
+    Friend Sub OpenOrCreateDisk(ByVal szImage As String)
+        If File.Exists(szImage) Then
+            DiskModule.OpenDisk(szImage)
+        Else
+            DiskModule.CreateEmptyDisk(szImage, frmMain.m_project.Name)
+        End If
+    End Sub
 
     Public Sub SaveLastDirectory(ByVal szFile As String)
         If szFile = "" Then Exit Sub
@@ -233,11 +261,7 @@ Public Module MiscFunctions
         Dim szImage As String = frmMain.m_project.Location & frmMain.m_project.D64Name
 
         If File.Exists(szPrg) Then
-            If File.Exists(szImage) Then
-                DiskModule.OpenDisk(szImage)
-            Else
-                DiskModule.CreateEmptyDisk(szImage, frmMain.m_project.Name)
-            End If
+            OpenOrCreateDisk(szImage)
             DiskModule.DiskImage.CopyToDisk(Path.GetFileName(szPrg), szPrg)
         End If
 
@@ -255,22 +279,10 @@ Public Module MiscFunctions
     ''' the seconds set, when the settings ask for it.
     ''' </summary>
     Private Sub StartEmulator(ByVal szFile As String)
-        Dim cEmu As System.Collections.Specialized.StringCollection = DebugEventHandler.GetEmulatorSettings(frmMain.m_project.TargetMachineType)
-        Dim szEmulator As String = cEmu(Constants.EmuSettings.EmuNameAndPath)
-
-        If Not File.Exists(szEmulator) Then
-            MessageBox.Show("Please set the emulator of this target in the options.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Exit Sub
-        End If
-
-        Dim szParams As String = cEmu(Constants.EmuSettings.EmuParams)
-        If szFile = "" Then
-            szParams = szParams.Replace("%prg", "")
-        ElseIf szParams.Contains("%prg") Then
-            szParams = szParams.Replace("%prg", """" & szFile & """")
-        Else
-            szParams = szParams & " """ & szFile & """"
-        End If
+        Dim szEmulator As String = ""
+        Dim szParams As String = ""
+        Dim cEmu As System.Collections.Specialized.StringCollection = GetEmulatorCommand(If(szFile = "", "", """" & szFile & """"), szEmulator, szParams)
+        If cEmu Is Nothing Then Exit Sub
 
         If cEmu(Constants.EmuSettings.EmuCloseIfRunniing) = "true" Then
             For Each oRunning As Process In Process.GetProcessesByName(Path.GetFileNameWithoutExtension(szEmulator))
@@ -282,8 +294,60 @@ Public Module MiscFunctions
         Threading.Thread.Sleep(CInt(Val(cEmu(Constants.EmuSettings.EmuWaitBeforeLaunch)) * 1000))
 
         frmMain.m_Logger.LogOutput("Starting " & Path.GetFileName(szEmulator) & " " & Trim(szParams), False)
-        Process.Start(New ProcessStartInfo(szEmulator, Trim(szParams)) With {.UseShellExecute = False, .WorkingDirectory = frmMain.m_project.Location.Replace("\", Path.DirectorySeparatorChar)})
+        Process.Start(New ProcessStartInfo(szEmulator, Trim(szParams)) With {.UseShellExecute = False, .WorkingDirectory = HostPath(frmMain.m_project.Location)})
     End Sub
+
+    ''' <summary>
+    ''' The emulator settings of the project's target, with the emulator in szEmulator and in
+    ''' szParams its parameters with szArg (the quoted file, or "" for none) in place of %prg, else
+    ''' after them. Nothing, after asking for the emulator to be set, when it is not there.
+    ''' </summary>
+    Friend Function GetEmulatorCommand(ByVal szArg As String, ByRef szEmulator As String, ByRef szParams As String) As System.Collections.Specialized.StringCollection
+        Dim cEmu As System.Collections.Specialized.StringCollection = DebugEventHandler.GetEmulatorSettings(frmMain.m_project.TargetMachineType)
+        szEmulator = cEmu(Constants.EmuSettings.EmuNameAndPath)
+
+        If Not File.Exists(szEmulator) Then
+            MessageBox.Show("Please set the emulator of this target in the options.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return Nothing
+        End If
+
+        szParams = cEmu(Constants.EmuSettings.EmuParams)
+        If szParams.Contains("%prg") Then
+            szParams = szParams.Replace("%prg", szArg)
+        Else
+            szParams = szParams & " " & szArg
+        End If
+
+        Return cEmu
+    End Function
+
+#End Region
+
+#Region "Memory"
+
+    ''' <summary>
+    ''' One line of a memory view: the address ($ and four hex digits, six above $FFFF), nBytes bytes
+    ''' in hex, then the bytes as text (a dot for a byte that is not a printable character).
+    ''' </summary>
+    Friend Function FormatMemoryLine(ByVal abyMemory() As Byte, ByVal nAddress As Integer, ByVal nBytes As Integer) As String
+        Dim sbHex As New System.Text.StringBuilder
+        Dim sbText As New System.Text.StringBuilder
+        For nIdx As Integer = 0 To nBytes - 1
+            Dim byValue As Byte = abyMemory(nAddress + nIdx)
+            sbHex.Append(byValue.ToString("X2") & " ")
+            sbText.Append(If(byValue >= 32 And byValue < 127, ChrW(byValue), "."c))
+        Next
+        Return "$" & nAddress.ToString(If(nAddress > &HFFFF, "X6", "X4")) & "  " & sbHex.ToString & " " & sbText.ToString
+    End Function
+
+    ''' <summary>
+    ''' A typed address: "$" marks hex, else decimal. Throws when the text is neither.
+    ''' </summary>
+    Friend Function ParseAddress(ByVal szAddress As String) As Integer
+        szAddress = Trim(szAddress)
+        If szAddress.StartsWith("$") Then Return Convert.ToInt32(szAddress.Substring(1), 16)
+        Return Convert.ToInt32(szAddress, 10)
+    End Function
 
 #End Region
 

@@ -533,7 +533,7 @@ Partial Public Class Project
                 nFiles = xProject.Element("Files").Elements("File").Count
             End If
             Return "Name: " & GetValue(xProject, "Name", Path.GetFileNameWithoutExtension(szProjectFile)) & vbCrLf &
-                   "Target: " & GetTargetName(GetProjectTargetMachine(szProjectFile)) & vbCrLf &
+                   "Target: " & GetTargetName(GetTargetMachine(xProject)) & vbCrLf &
                    "Files: " & nFiles.ToString & vbCrLf &
                    "Location: " & Path.GetDirectoryName(szProjectFile) & vbCrLf &
                    "Last saved: " & File.GetLastWriteTime(szProjectFile).ToString
@@ -544,7 +544,17 @@ Partial Public Class Project
 
     Public Function GetProjectTargetMachine(ByVal szProjectFile As String) As Constants.targetMachine
         Try
-            Dim xProject As XElement = XDocument.Load(szProjectFile).Root
+            Return GetTargetMachine(XDocument.Load(szProjectFile).Root)
+        Catch ex As Exception
+            Return Constants.targetMachine.None
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The target a read project file names (C64 when it names none); None when it is no number.
+    ''' </summary>
+    Private Shared Function GetTargetMachine(ByVal xProject As XElement) As Constants.targetMachine
+        Try
             Return CType(CInt(GetValue(xProject, "TargetMachine", CStr(CInt(Constants.targetMachine.C64)))), Constants.targetMachine)
         Catch ex As Exception
             Return Constants.targetMachine.None
@@ -841,16 +851,9 @@ Partial Public Class Project
             End If
         Next
 
-        If sfTop IsNot Nothing Then
-            sfTop.m_frmProgram.Show(frmMain.DockPanel1)
-            m_frmCurrentSource = sfTop.m_frmProgram
-        End If
+        If sfTop IsNot Nothing Then OpenSourceFile(sfTop)
 
-        If m_frmCurrentSource IsNot Nothing Then
-            frmMain.UpdateMenus(CurrentScreenForType(m_frmCurrentSource.SourceType))
-        Else
-            frmMain.UpdateMenus(Constants.CurrentScreen.ProjectLoadedNoFile)
-        End If
+        MiscFunctions.UpdateGUIBasedOnActiveFile()
 
     End Sub
 

@@ -112,18 +112,9 @@ Public Class cPrgGenerator
         ' The program's name: the GenerateTo directive's, else the one the build gives it.
         Dim szPrg As String
         If frmMain.m_szGenerateTo <> "" Then
-            szPrg = frmMain.m_szGenerateTo
-            If Not (szPrg.StartsWith("\") Or szPrg.StartsWith("/") Or szPrg.Contains(":")) Then szPrg = frmMain.m_project.Location & szPrg
-        ElseIf bBuildingProject Then
-            If frmMain.m_project.BatchMode Then
-                szPrg = MiscFunctions.GetOutputPrgName(If(szPrgName <> "", szPrgName, frmMain.m_project.GetPrgName(szFile)))
-            ElseIf frmMain.m_project.MixedProject Then
-                szPrg = frmMain.m_project.Location & My.Settings.cfgAsmObjName
-            Else
-                szPrg = MiscFunctions.GetOutputPrgName(frmMain.m_project.ExeName)
-            End If
+            szPrg = MiscFunctions.GetProjectPath(frmMain.m_szGenerateTo)
         Else
-            szPrg = MiscFunctions.GetAutoPrgName
+            szPrg = GetBuildPrgName(bBuildingProject, szFile, szPrgName, My.Settings.cfgAsmObjName)
         End If
 
         SaveProgram(byImage, nLoadAddress, bIncludeStartAddress, szPrg, destination, bBuildingProject, bSuperCPU, lLabels, lTransitions)
@@ -206,7 +197,7 @@ Public Class cPrgGenerator
     Public Sub GeneratePrgFromBASIC(ByVal bBuildingProject As Boolean, ByVal szFile As String, ByVal destination As Constants.BuildDestination, ByVal szPrgName As String)
         Dim oBasic As New CBasic(frmMain.m_project.TargetMachineType)
         Dim oCharTrans As New cCharTrans(frmMain.m_project.TargetMachineType)
-        Dim nLoadAddress As Integer = GetBASICStartAddress(frmMain.m_project.TargetMachineType)
+        Dim nLoadAddress As Integer = frmMain.m_project.StartAddress
         Dim lProgram As New List(Of Byte)
         Dim szCurrentFile As String = szFile
         Dim nFileLine As Integer = 0
@@ -277,45 +268,10 @@ Public Class cPrgGenerator
         frmMain.m_Logger.LogOutput("$" & nLoadAddress.ToString("X4") & " - $" & (nLoadAddress + lProgram.Count - 1).ToString("X4") &
                                    " (" & lProgram.Count.ToString & " bytes)", False)
 
-        Dim szPrg As String
-        If bBuildingProject Then
-            If frmMain.m_project.BatchMode Then
-                szPrg = MiscFunctions.GetOutputPrgName(If(szPrgName <> "", szPrgName, frmMain.m_project.GetPrgName(szFile)))
-            ElseIf frmMain.m_project.MixedProject Then
-                szPrg = frmMain.m_project.Location & My.Settings.cfgBASICObjName
-            Else
-                szPrg = MiscFunctions.GetOutputPrgName(frmMain.m_project.ExeName)
-            End If
-        Else
-            szPrg = MiscFunctions.GetAutoPrgName
-        End If
+        Dim szPrg As String = GetBuildPrgName(bBuildingProject, szFile, szPrgName, My.Settings.cfgBASICObjName)
 
         SaveProgram(lProgram.ToArray, nLoadAddress, True, szPrg, destination, bBuildingProject, False, New List(Of cLabel), Nothing)
     End Sub
-
-    ''' <summary>
-    ''' Where BASIC programs start on the target: $0801 on the C64, $1001 on the unexpanded VIC-20
-    ''' and the C16/Plus/4, $0401 with 3K and on the PET, $1201 with 8K or more, $1C01 on the C128,
-    ''' $2001 on the Mega65, $1000 on the Commander X16.
-    ''' </summary>
-    Public Shared Function GetBASICStartAddress(ByVal eTarget As Constants.targetMachine) As Integer
-        Select Case eTarget
-            Case Constants.targetMachine.VIC20, Constants.targetMachine.C16, Constants.targetMachine.Plus4
-                Return &H1001
-            Case Constants.targetMachine.VIC20_3K, Constants.targetMachine.PETBV2, Constants.targetMachine.PETBV4
-                Return &H401
-            Case Constants.targetMachine.VIC20_8K
-                Return &H1201
-            Case Constants.targetMachine.C128
-                Return &H1C01
-            Case Constants.targetMachine.Mega65
-                Return &H2001
-            Case Constants.targetMachine.X16
-                Return &H1000
-            Case Else
-                Return &H801
-        End Select
-    End Function
 
     ''' <summary>
     ''' The text of a line after its number. Outside quotes the keywords become tokens wherever they
@@ -443,6 +399,24 @@ Public Class cPrgGenerator
 #Region "Output"
 
     ''' <summary>
+    ''' The file a build writes its program to. A project build in batch mode: the program name
+    ''' given, else the file's, in the output folder; a mixed project: the object file szObjName in
+    ''' the project folder; else the project's program. A build of the file being edited: its
+    ''' auto-launch program.
+    ''' </summary>
+    Private Function GetBuildPrgName(ByVal bBuildingProject As Boolean, ByVal szFile As String, ByVal szPrgName As String, ByVal szObjName As String) As String
+        If Not bBuildingProject Then
+            Return MiscFunctions.GetAutoPrgName
+        ElseIf frmMain.m_project.BatchMode Then
+            Return MiscFunctions.GetOutputPrgName(If(szPrgName <> "", szPrgName, frmMain.m_project.GetPrgName(szFile)))
+        ElseIf frmMain.m_project.MixedProject Then
+            Return frmMain.m_project.Location & szObjName
+        Else
+            Return MiscFunctions.GetOutputPrgName(frmMain.m_project.ExeName)
+        End If
+    End Function
+
+    ''' <summary>
     ''' Writes a program (with its two load address bytes unless bIncludeStartAddress is off) and
     ''' takes it where the build asks: into memory, a PC64 .P00 file, the disk image, the debugger
     ''' (with a .dbg file of its labels, breakpoints and watches) or the emulator. A project with
@@ -512,13 +486,7 @@ Public Class cPrgGenerator
     ''' Puts the program on the project's disk image, which is made when it does not exist yet.
     ''' </summary>
     Private Sub CopyToDiskImage(ByVal szPrg As String)
-        Dim szImage As String = frmMain.m_project.Location & frmMain.m_project.D64Name
-
-        If File.Exists(szImage) Then
-            DiskModule.OpenDisk(szImage)
-        Else
-            DiskModule.CreateEmptyDisk(szImage, frmMain.m_project.Name)
-        End If
+        MiscFunctions.OpenOrCreateDisk(frmMain.m_project.Location & frmMain.m_project.D64Name)
         DiskModule.DiskImage.CopyToDisk(Path.GetFileName(szPrg), szPrg)
         frmMain.m_Logger.LogOutput("Copied " & Path.GetFileName(szPrg) & " to disk image " & frmMain.m_project.D64Name, False)
     End Sub

@@ -68,14 +68,7 @@ Public Class frmDBGMemory
         For nLine As Integer = 0 To LINES_SHOWN - 1
             Dim nAddress As Integer = m_nStartAddress + nLine * BYTES_PER_LINE
             If nAddress + BYTES_PER_LINE > abyMemory.Length Then Exit For
-            Dim sbText As New System.Text.StringBuilder
-            sbView.Append("$" & nAddress.ToString(If(nAddress > &HFFFF, "X6", "X4")) & "  ")
-            For i As Integer = 0 To BYTES_PER_LINE - 1
-                Dim byValue As Byte = abyMemory(nAddress + i)
-                sbView.Append(byValue.ToString("X2") & " ")
-                sbText.Append(If(byValue >= 32 And byValue < 127, ChrW(byValue), "."c))
-            Next
-            sbView.AppendLine(" " & sbText.ToString)
+            sbView.AppendLine(MiscFunctions.FormatMemoryLine(abyMemory, nAddress, BYTES_PER_LINE))
         Next
         txtMemory.Text = sbView.ToString
         txtAddress.Text = "$" & m_nStartAddress.ToString("X4")
@@ -91,13 +84,8 @@ Public Class frmDBGMemory
     ''' </summary>
     Private Sub txtAddress_KeyDown(sender As Object, e As KeyEventArgs) Handles txtAddress.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
-        Dim szAddress As String = Trim(txtAddress.Text)
         Try
-            If szAddress.StartsWith("$") Then
-                ShowFrom(Convert.ToInt32(szAddress.Substring(1), 16))
-            Else
-                ShowFrom(Convert.ToInt32(szAddress, 10))
-            End If
+            ShowFrom(MiscFunctions.ParseAddress(txtAddress.Text))
         Catch ex As Exception
             RefreshView()
         End Try

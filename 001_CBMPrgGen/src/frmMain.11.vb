@@ -8,14 +8,6 @@ Imports System.Text
 Partial Public Class frmMain
 
     ''' <summary>
-    ''' The editor of the current source window; Nothing when no source window is open.
-    ''' </summary>
-    Private Function CurrentEditor() As FastColoredTextBoxNS.FastColoredTextBox
-        If m_project Is Nothing OrElse m_project.CurrentSource Is Nothing Then Return Nothing
-        Return m_project.CurrentSource.FastColoredTextBox1
-    End Function
-
-    ''' <summary>
     ''' The comment start of the current source: REM for BASIC, a semicolon for assembly.
     ''' </summary>
     Private Function CommentPrefix() As String

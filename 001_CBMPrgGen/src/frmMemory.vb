@@ -21,31 +21,12 @@ Public Class frmMemory
         If frmMain.m_frmMemory Is Me Then frmMain.m_frmMemory = Nothing
     End Sub
 
-    ''' <summary>
-    ''' One line: the address, the bytes in hex, then the bytes as text (a dot for a byte that is
-    ''' not a printable character).
-    ''' </summary>
-    Private Function FormatLine(ByVal nAddress As Integer) As String
-        Dim sbHex As New System.Text.StringBuilder
-        Dim sbText As New System.Text.StringBuilder
-        For nIdx As Integer = 0 To BYTES_PER_LINE - 1
-            Dim byValue As Byte = frmMain.m_oMemory.m_byRAM(nAddress + nIdx)
-            sbHex.Append(byValue.ToString("X2") & " ")
-            If byValue >= 32 And byValue < 127 Then
-                sbText.Append(ChrW(byValue))
-            Else
-                sbText.Append(".")
-            End If
-        Next
-        Return "$" & nAddress.ToString("X4") & "  " & sbHex.ToString & " " & sbText.ToString
-    End Function
-
     Private Sub ShowMemory()
         Dim nTop As Integer = lstMemory.TopIndex
         lstMemory.BeginUpdate()
         lstMemory.Items.Clear()
         For nAddress As Integer = 0 To 65535 Step BYTES_PER_LINE
-            lstMemory.Items.Add(FormatLine(nAddress))
+            lstMemory.Items.Add(MiscFunctions.FormatMemoryLine(frmMain.m_oMemory.m_byRAM, nAddress, BYTES_PER_LINE))
         Next
         If nTop >= 0 And nTop < lstMemory.Items.Count Then lstMemory.TopIndex = nTop
         lstMemory.EndUpdate()
@@ -86,14 +67,9 @@ Public Class frmMemory
     End Function
 
     Private Sub btnGoto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGoto.Click
-        Dim szAddress As String = Trim(txtAddress.Text)
         Try
             ' "$" marks hex, as in the find and set dialogs.
-            If szAddress.StartsWith("$") Then
-                GotoAddress(Convert.ToInt32(szAddress.Substring(1), 16))
-            Else
-                GotoAddress(Convert.ToInt32(szAddress, 10))
-            End If
+            GotoAddress(MiscFunctions.ParseAddress(txtAddress.Text))
         Catch ex As Exception
             MessageBox.Show("Enter a valid address (0-65535)", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

@@ -49,14 +49,7 @@ Public Class frmOutputPanel
         If frmMain.m_Logger Is Nothing Then Exit Sub
         txtOutput.Text = frmMain.m_Logger.OutputText
         For Each oEntry As Logger.LogEntry In frmMain.m_Logger.Entries
-            Select Case oEntry.szKind
-                Case "Error"
-                    If Not My.Settings.cfgShowErrors Then Continue For
-                Case "Warning"
-                    If Not My.Settings.cfgShowWarnings Then Continue For
-                Case Else
-                    If Not My.Settings.cfgShowInfo Then Continue For
-            End Select
+            If Not Logger.IsShown(oEntry.szKind) Then Continue For
             AddError(oEntry.szKind, oEntry.szMessage, oEntry.szFile, oEntry.nLine)
         Next
     End Sub
