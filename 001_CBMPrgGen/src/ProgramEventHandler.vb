@@ -112,7 +112,7 @@ Module ProgramEventHandler
                 .Location & "asminfo.txt"}
             If .ExeName <> "" Then
                 aszFiles.Add(.Location & .ExeName)
-                aszFiles.Add(.Location & .OutputBinDir & .ExeName)
+                aszFiles.Add(MiscFunctions.GetOutputPrgName(.ExeName))
             End If
             frmMain.m_Logger.LogOutput("", False)
             For Each szFile As String In aszFiles.Distinct

@@ -85,13 +85,8 @@ Public Class frmScreenRAM
 
     Private Sub txtAddress_KeyDown(sender As Object, e As KeyEventArgs) Handles txtAddress.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
-        Dim szAddress As String = Trim(txtAddress.Text)
         Try
-            If szAddress.StartsWith("$") Then
-                m_nAddress = Convert.ToInt32(szAddress.Substring(1), 16) And &HFFFF
-            Else
-                m_nAddress = Convert.ToInt32(szAddress, 10) And &HFFFF
-            End If
+            m_nAddress = ParseAddress(txtAddress.Text) And &HFFFF
         Catch ex As Exception
         End Try
         RefreshView()
