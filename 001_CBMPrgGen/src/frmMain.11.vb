@@ -8,13 +8,15 @@ Imports System.Text
 Partial Public Class frmMain
 
     ''' <summary>
-    ''' The comment start of the current source: REM for BASIC, a semicolon for assembly.
+    ''' The comment start of the current source: REM for BASIC, // for Kick Assembler, a semicolon for
+    ''' other assembly.
     ''' </summary>
     Private Function CommentPrefix() As String
         Select Case m_eCurrentMode
             Case CurrentScreen.EditingBASICFile, CurrentScreen.EditingpBASICFile
                 Return "REM "
             Case Else
+                If m_project.CurrentSource IsNot Nothing AndAlso m_project.CurrentSource.SourceType = sourceFileType.KickAssembler Then Return "// "
                 Return "; "
         End Select
     End Function
