@@ -465,7 +465,10 @@ Partial Public Class frmMain
         If dlg.ShowDialog(Me) = DialogResult.OK Then
             If m_project.ProjectLoaded Then
                 For Each sf As SourceFile In m_project.m_Source
-                    If sf.m_frmProgram IsNot Nothing Then sf.m_frmProgram.UpdateFCTBStyles()
+                    If sf.m_frmProgram IsNot Nothing Then
+                        sf.m_frmProgram.UpdateFCTBStyles()
+                        sf.m_frmProgram.HighlightSyntax(New FastColoredTextBoxNS.TextChangedEventArgs(sf.m_frmProgram.FastColoredTextBox1.Range))
+                    End If
                 Next
                 m_project.DocMapUpdateColours()
             End If

@@ -124,10 +124,29 @@ Partial Public Class frmProgram
 #Region "Editor events"
 
     ''' <summary>
-    ''' Colours the changed text in the file's dialect; any edit once the window has loaded marks
+    ''' Colours the changed text (HighlightSyntax); any edit once the window has loaded marks
     ''' the file unsaved (an asterisk in the caption) and its program out of date.
     ''' </summary>
     Private Sub FastColoredTextBox1_TextChanged(sender As Object, e As TextChangedEventArgs) Handles FastColoredTextBox1.TextChanged
+
+        HighlightSyntax(e)
+
+        If m_bLoading Then Exit Sub
+
+        FileSaved = False
+        FileEdited = True
+        PrgNeedsRebuild = True
+        If Not Me.Text.EndsWith("*") Then Me.Text &= "*"
+        ' A window with no file yet (an import) has no project entry.
+        Dim sf As SourceFile = If(Fullname = "", Nothing, frmMain.m_project.FindSourceFile(Fullname))
+        If sf IsNot Nothing Then sf.FileSaved = False
+    End Sub
+
+    ''' <summary>
+    ''' Colours the text of the range in the file's dialect; the options dialog has the whole text
+    ''' coloured again in the new styles.
+    ''' </summary>
+    Friend Sub HighlightSyntax(ByVal e As TextChangedEventArgs)
 
         Select Case m_nSourceType
             Case Constants.sourceFileType.BASIC, Constants.sourceFileType.PBASIC
@@ -155,16 +174,6 @@ Partial Public Class frmProgram
             Case Constants.sourceFileType.SEQ
                 CBMSEQSyntaxHighlight(e)
         End Select
-
-        If m_bLoading Then Exit Sub
-
-        FileSaved = False
-        FileEdited = True
-        PrgNeedsRebuild = True
-        If Not Me.Text.EndsWith("*") Then Me.Text &= "*"
-        ' A window with no file yet (an import) has no project entry.
-        Dim sf As SourceFile = If(Fullname = "", Nothing, frmMain.m_project.FindSourceFile(Fullname))
-        If sf IsNot Nothing Then sf.FileSaved = False
     End Sub
 
     ''' <summary>

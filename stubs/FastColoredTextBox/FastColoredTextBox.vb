@@ -348,6 +348,13 @@ Namespace FastColoredTextBoxNS
             ReplaceText(oEdit.pFrom, oEdit.pTo, oEdit.szText, m_lUndo)
         End Sub
 
+        ''' <summary>The whole text.</summary>
+        Public ReadOnly Property Range As Range
+            Get
+                Return New Range(Me, 0, 0, m_lLines(m_lLines.Count - 1).Count, m_lLines.Count - 1)
+            End Get
+        End Property
+
         ''' <summary>The whole lines shown in the window.</summary>
         Public ReadOnly Property VisibleRange As Range
             Get

@@ -217,7 +217,7 @@ Namespace FastColoredTextBoxNS
 
         Private ReadOnly m_oRange As Range
 
-        Friend Sub New(ByVal oRange As Range)
+        Public Sub New(ByVal oRange As Range)
             m_oRange = oRange
         End Sub
 
