@@ -49,6 +49,7 @@ Partial Public Class Project
                 frmMain.m_Logger.ClearErrorLog()
 
                 SaveProject(True)
+                If Not RunPreBuildEvents() Then Exit Sub
 
                 cAssySourceFiles.Clear()
                 cBASICFiles.Clear()
@@ -245,7 +246,7 @@ Partial Public Class Project
                     End If
 
                 End If 'bAbortBuild = False
-
+                RunPostBuildEvents()
 
 
             Else

@@ -117,6 +117,62 @@ Partial Public Class Project
         End If
     End Sub
 
+    ''' <summary>
+    ''' The macros a build event line can name, with their values for this project.
+    ''' </summary>
+    Public Function BuildEventMacros() As Dictionary(Of String, String)
+        Return New Dictionary(Of String, String) From {
+            {"$(ProjectName)", Name}, {"$(ProjectDir)", Location}, {"$(OutputDir)", Location & OutputBinDir},
+            {"$(OutputFile)", ExeName}, {"$(DiskImage)", D64Name}, {"$(TargetMachine)", TargetMachineName}}
+    End Function
+
+    ''' <summary>
+    ''' Runs each line of a build event, its macros expanded, through the system's command shell
+    ''' (cmd on Windows, sh elsewhere) in the project folder, with its output in the Output panel.
+    ''' Returns False at the first line that fails.
+    ''' </summary>
+    Private Function RunBuildEvents(ByVal szEvents As String) As Boolean
+        Dim bWindows As Boolean = Path.DirectorySeparatorChar = "\"c
+        For Each szLine As String In szEvents.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            For Each kvp As KeyValuePair(Of String, String) In BuildEventMacros()
+                szLine = szLine.Replace(kvp.Key, HostPath(kvp.Value))
+            Next
+            frmMain.m_Logger.LogOutput("> " & szLine, False)
+            Dim szArgs As String = If(bWindows, "/c " & szLine, "-c """ & szLine.Replace("\", "\\").Replace("""", "\""") & """")
+            Dim p As Process = Process.Start(New ProcessStartInfo(If(bWindows, "cmd.exe", "/bin/sh"), szArgs) With {
+                .WorkingDirectory = HostPath(Location), .UseShellExecute = False, .CreateNoWindow = True,
+                .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Dim tError As Threading.Tasks.Task(Of String) = p.StandardError.ReadToEndAsync()
+            Dim szOutput As String = p.StandardOutput.ReadToEnd() & tError.Result
+            p.WaitForExit()
+            If szOutput <> "" Then frmMain.m_Logger.LogOutput(szOutput.TrimEnd(), False)
+            If p.ExitCode <> 0 Then
+                frmMain.m_Logger.LogOutput("*** Build event failed with exit code " & p.ExitCode & " ***", True)
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Runs the pre-build lines when they are enabled. False when one fails: the build stops.
+    ''' </summary>
+    Private Function RunPreBuildEvents() As Boolean
+        If Not PreBuildEventsEnabled OrElse RunBuildEvents(PreBuildEvents) Then Return True
+        frmMain.m_Logger.LogOutput("*** Pre-build event failed. Build stopped. ***", True)
+        ToolBarConstruction.ShowMainToolStrip(False)
+        BuildingProject = False
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Runs the post-build lines at the end of a build when they are enabled: always, or only when
+    ''' the build logged no error.
+    ''' </summary>
+    Private Sub RunPostBuildEvents()
+        If PostBuildEventsEnabled And (PostBuildAlways Or Not frmMain.m_Logger.Entries.Any(Function(e) e.szKind = "Error")) Then RunBuildEvents(PostBuildEvents)
+    End Sub
+
 
     ''' <summary>
     ''' This returns the breakpoints of one file in their stored order. The result is empty when the
@@ -234,6 +290,7 @@ Partial Public Class Project
                 Call frmMain.m_Logger.LogOutput("*** Build Started at " & Now.ToShortTimeString & " ***", False)
                 Call frmMain.m_Logger.ClearErrorLog()
                 SaveProject(True)
+                If Not RunPreBuildEvents() Then Exit Sub
 
                 'Clear the file lists.
                 cSEQFiles.Clear()
@@ -584,7 +641,7 @@ Partial Public Class Project
                     End If
 
                 End If
-
+                RunPostBuildEvents()
 
             Else
 

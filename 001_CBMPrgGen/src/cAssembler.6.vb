@@ -35,8 +35,9 @@ Partial Public Class cAssembler
     Public Function Assemble(ByVal szSourceFile As String, ByVal bBuildingProject As Boolean) As Integer
         Dim szSource() As String = File.ReadAllLines(szSourceFile)
         Dim nErrors As Integer
-        ' The listing of pass 3 is only built when the dump will show it.
-        Dim bDumpListing As Boolean = My.Settings.cfgAssyDumpLevel > 0
+        ' The listing of pass 3 is only built when the dump will show it: the full dump always, the
+        ' disassembly when Options > Assembler shows it after building.
+        Dim bDumpListing As Boolean = My.Settings.cfgAssyDumpLevel > 1 Or (My.Settings.cfgAssyDumpLevel = 1 And My.Settings.cfgShowDisAss)
 
         m_lMacroLines = New List(Of String)
         cLabels.Clear()
@@ -1186,13 +1187,13 @@ Partial Public Class cAssembler
     Public Sub ShowFullDisassembly(ByVal sbDump As StringBuilder)
         If frmMain.m_project.BatchMode = False Or frmMain.m_project.BuildingProject = False Then
             Dim frm As New frmDisAss(True, False) With {.m_szBuffer = sbDump.ToString, .cLabels = cLabels, .CMacros = m_cMacros}
-            frm.ShowDialog()
+            frm.Show()
         Else
             Dim szDumpFilename As String = frmMain.m_project.Location & "dump.dmp"
             File.AppendAllText(szDumpFilename, sbDump.ToString)
             If frmMain.m_project.LastFileToBuild Then
                 Dim frm As New frmDisAss(True, False) With {.m_szBuffer = File.ReadAllText(szDumpFilename), .cLabels = cLabels, .CMacros = m_cMacros}
-                frm.ShowDialog()
+                frm.Show()
                 File.Delete(szDumpFilename)
             End If
         End If

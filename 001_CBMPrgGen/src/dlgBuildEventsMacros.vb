@@ -4,14 +4,9 @@
 Public Class dlgBuildEventsMacros
 
     Private Sub dlgBuildEventsMacros_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        With frmMain.m_project
-            AddMacro("$(ProjectName)", .Name)
-            AddMacro("$(ProjectDir)", .Location)
-            AddMacro("$(OutputDir)", .Location & .OutputBinDir)
-            AddMacro("$(OutputFile)", .ExeName)
-            AddMacro("$(DiskImage)", .D64Name)
-            AddMacro("$(TargetMachine)", .TargetMachineName)
-        End With
+        For Each kvp As KeyValuePair(Of String, String) In frmMain.m_project.BuildEventMacros()
+            AddMacro(kvp.Key, kvp.Value)
+        Next
     End Sub
 
     Private Sub AddMacro(ByVal szMacro As String, ByVal szValue As String)

@@ -1,0 +1,76 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports CBMPrgGen
+Imports Xunit
+
+''' <summary>
+''' Jobs 11 and 12 as the Build menu runs them: the listing window after a build, and the
+''' project's pre- and post-build events.
+''' </summary>
+Public Class BuildTests
+
+    ''' <summary>
+    ''' The text of the listing windows the build opened, which are then closed.
+    ''' </summary>
+    Private Function ShownListing() As String
+        Dim szText As String = ""
+        For Each frm As frmDisAss In Application.OpenForms.OfType(Of frmDisAss)().ToList()
+            szText &= frm.FastColoredTextBox1.Text
+            frm.Close()
+        Next
+        Return szText
+    End Function
+
+    ''' <summary>
+    ''' A build of a 6502 and of a 65816 source, with the dump settings at their declared defaults
+    ''' (a user.config of an earlier run may hold others), shows the listing window.
+    ''' </summary>
+    <Fact>
+    Public Sub ABuildShowsTheListingAtTheDefaultSettings()
+        Dim aszNames() As String = {"cfgAssyDumpLevel", "cfgShowDisAss"}
+        Dim aoSaved() As Object = aszNames.Select(Function(sz) CBMPrgGen.My.Settings(sz)).ToArray()
+        Try
+            For Each szName As String In aszNames
+                With CBMPrgGen.My.Settings.Properties(szName)
+                    CBMPrgGen.My.Settings(szName) = Convert.ChangeType(.DefaultValue, .PropertyType)
+                End With
+            Next
+            Build(NewProject(Constants.targetMachine.C64, "main.asm", String.Join(vbCrLf, "*=$c000", "start   lda #5", "        rts")))
+            Dim szListing As String = ShownListing()
+            Assert.Contains("C000   A9 05", szListing)
+            Assert.Contains("start   lda #5", szListing)
+
+            Build(NewProject(Constants.targetMachine.C64, "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", "        lda #$12", "        rtl")))
+            Assert.Contains("2000   A9 12      LDA #$12", ShownListing())
+        Finally
+            For n As Integer = 0 To aszNames.Length - 1
+                CBMPrgGen.My.Settings(aszNames(n)) = aoSaved(n)
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The pre-build line runs before the assembly and the post-build line after it, each writing a
+    ''' file named through a macro; a failing pre-build line stops the build before it assembles.
+    ''' </summary>
+    <Fact>
+    Public Sub ABuildRunsItsPreAndPostBuildEvents()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "main.asm", String.Join(vbCrLf, "*=$c000", "        rts"))
+        Dim szFolder As String = oProject.Location.Replace("\", Path.DirectorySeparatorChar)
+        Dim szPrg As String = MiscFunctions.GetOutputPrgName(oProject.ExeName)
+        oProject.PreBuildEventsEnabled = True
+        oProject.PreBuildEvents = "echo pre > ""$(ProjectDir)$(ProjectName).pre"""
+        oProject.PostBuildEventsEnabled = True
+        oProject.PostBuildEvents = "ls ""$(OutputFile)"" > $(TargetMachine).post"
+        Build(oProject)
+        ShownListing()
+        Assert.True(File.Exists(Path.Combine(szFolder, "test.pre")))
+        Assert.Equal("test.prg", File.ReadAllText(Path.Combine(szFolder, "C64.post")).Trim())
+
+        File.Delete(szPrg)
+        oProject.PreBuildEvents = "exit 3"
+        Assert.Null(Build(oProject))
+        Assert.Contains("*** Pre-build event failed. Build stopped. ***", Main.m_Logger.OutputText)
+    End Sub
+
+End Class
