@@ -298,13 +298,13 @@ Partial Public Class Project
                 cBuildOrder.Clear()
 
                 cBuildOrderBasic.Clear()
-                ' With DetermineBuildOrder = 0 the list is rebuilt from every included assembly
-                ' file. It is then reordered by CreateBuildListFromSource further down.
+                ' With DetermineBuildOrder = 0 the list is rebuilt from every included assembly and Kick
+                ' Assembler file, as in the batch build. It is then reordered by CreateBuildListFromSource.
                 If frmMain.m_project.DetermineBuildOrder = 0 Then
                     m_cBuildList.Clear()
                     For Each sf As SourceFile In m_Source
                         If sf.IncludeInBuild = True And (sf.FileType = Constants.eFileType.AssyFile Or sf.FileType =
-                                                        Constants.eFileType.SuperAssembler) Then
+                                                        Constants.eFileType.SuperAssembler Or sf.FileType = Constants.sourceFileType.KickAssembler) Then
                             m_cBuildList.Add(sf.FullName)
                         End If
                     Next

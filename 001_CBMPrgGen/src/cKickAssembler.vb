@@ -64,12 +64,15 @@ Public Class cKickAssembler
             '***********************************************************
             'If we're generating a debugging info, then add the necessary params to the command line assembly
 
+            ' -cfgFile goes on the line only when the project names a config file: the project
+            ' folder alone, with its closing backslash, would escape the quote after it.
+            Dim szConfig As String = If(IO.File.Exists(m_szConfigFile), "-cfgFile """ & m_szConfigFile & """ ", "")
             If frmMain.m_project.KickGenDebugInfo Then
                 ' -asminfo "errors|files" requests the error and file lists read back from
                 ' asminfo.txt below. -debugdump is added only when debug info is enabled.
-                szAssemblyCmd = String.Format("-jar ""{1}"" -asminfo ""errors|files"" -debugdump -cfgFile ""{2}"" ""{3}""", m_szJavaExe, m_szKickass, m_szConfigFile, szFile)
+                szAssemblyCmd = String.Format("-jar ""{1}"" -asminfo ""errors|files"" -debugdump {2}""{3}""", m_szJavaExe, m_szKickass, szConfig, szFile)
             Else
-                szAssemblyCmd = String.Format("-jar ""{1}"" -asminfo ""errors|files"" -cfgFile ""{2}"" ""{3}""", m_szJavaExe, m_szKickass, m_szConfigFile, szFile)
+                szAssemblyCmd = String.Format("-jar ""{1}"" -asminfo ""errors|files"" {2}""{3}""", m_szJavaExe, m_szKickass, szConfig, szFile)
             End If
             ' java.exe in the Java folder is started with the command as its arguments.
             Dim p = Process.Start(New ProcessStartInfo(IO.Path.Combine(m_szJavaExe, "java.exe"), szAssemblyCmd) With {.CreateNoWindow = True, .UseShellExecute = False, .RedirectStandardOutput = True})

@@ -73,4 +73,37 @@ Public Class BuildTests
         Assert.Contains("*** Pre-build event failed. Build stopped. ***", Main.m_Logger.OutputText)
     End Sub
 
+    ''' <summary>
+    ''' Job 24: a Kick Assembler project of two files, with Options > Kick Assembler pointed at the
+    ''' stand-in and no config file, builds as Build > Project does: each file reaches the
+    ''' assembler, and the error the stand-in writes to asminfo.txt comes back into the Errors list.
+    ''' </summary>
+    <Fact>
+    Public Sub AKickAssemblerProjectBuildsEachFileAndReadsItsErrors()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "*=$0810", "        lda #5", "        rts"),
+            "lib.asm", String.Join(vbCrLf, "*=$c000", "        nop", "        .error ""bad value"""))
+        oProject.UsingKick = True
+        For Each sf As SourceFile In oProject.m_Source
+            sf.FileType = Constants.sourceFileType.KickAssembler
+        Next
+        Dim szKick As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "tools", "kick"))
+        Dim aszSaved() As String = {CBMPrgGen.My.Settings.cfgKickJavaBinLocation, CBMPrgGen.My.Settings.cfgKickJarLocation}
+        Try
+            CBMPrgGen.My.Settings.cfgKickJavaBinLocation = szKick
+            CBMPrgGen.My.Settings.cfgKickJarLocation = Path.Combine(szKick, "java.exe")
+            oProject.BuildToFile()
+        Finally
+            CBMPrgGen.My.Settings.cfgKickJavaBinLocation = aszSaved(0)
+            CBMPrgGen.My.Settings.cfgKickJarLocation = aszSaved(1)
+        End Try
+
+        Assert.Contains("Assembling main.asm (Kick Assembler)", Main.m_Logger.OutputText)
+        Assert.Contains("Assembling lib.asm (Kick Assembler)", Main.m_Logger.OutputText)
+        Dim oError As Logger.LogEntry = Assert.Single(Main.m_Logger.Entries, Function(e) e.szKind = "Error")
+        Assert.Equal("bad value", oError.szMessage)
+        Assert.Equal(3, oError.nLine)
+        Assert.Equal("lib.asm", Path.GetFileName(oError.szFile.Replace("\", "/")))
+    End Sub
+
 End Class
