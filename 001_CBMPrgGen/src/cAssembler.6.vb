@@ -1187,13 +1187,13 @@ Partial Public Class cAssembler
     Public Sub ShowFullDisassembly(ByVal sbDump As StringBuilder)
         If frmMain.m_project.BatchMode = False Or frmMain.m_project.BuildingProject = False Then
             Dim frm As New frmDisAss(True, False) With {.m_szBuffer = sbDump.ToString, .cLabels = cLabels, .CMacros = m_cMacros}
-            frm.Show()
+            frm.ShowDialog()
         Else
             Dim szDumpFilename As String = frmMain.m_project.Location & "dump.dmp"
             File.AppendAllText(szDumpFilename, sbDump.ToString)
             If frmMain.m_project.LastFileToBuild Then
                 Dim frm As New frmDisAss(True, False) With {.m_szBuffer = File.ReadAllText(szDumpFilename), .cLabels = cLabels, .CMacros = m_cMacros}
-                frm.Show()
+                frm.ShowDialog()
                 File.Delete(szDumpFilename)
             End If
         End If

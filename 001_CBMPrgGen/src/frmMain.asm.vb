@@ -277,14 +277,14 @@ Partial Public Class Assembler65816
     End Function
     Public Sub ShowFullDisassembly(sbDump As Text.StringBuilder)
 
-        ' The window appears at once unless this is a batch project build. In that case dumps
+        ' The dialog appears at once unless this is a batch project build. In that case dumps
         ' collect in dump.dmp and are shown once after the last file, then the file is deleted.
         If frmMain.m_project.BatchMode = False Or frmMain.m_project.BuildingProject = False Then
             Dim frm As frmDisAss
             frm = New frmDisAss(True, True) With {
                 .m_szBuffer = sbDump.ToString
             }
-            frm.Show()
+            frm.ShowDialog()
         Else
             Dim szDumpFilename As String = frmMain.m_project.Location & "dump.dmp"
             ' Appends, so each file of the build adds its own section.
@@ -294,7 +294,7 @@ Partial Public Class Assembler65816
                 frm = New frmDisAss(True, True) With {
                     .m_szBuffer = File.ReadAllText(szDumpFilename)
                 }
-                frm.Show()
+                frm.ShowDialog()
                 If File.Exists(szDumpFilename) Then
                     File.Delete(szDumpFilename)
                 End If
@@ -446,7 +446,7 @@ Partial Public Class Assembler65816
             frm = New frmDisAss(False, True) With {
                 .m_szBuffer = sbDump.ToString
             }
-            frm.Show()
+            frm.ShowDialog()
 
         End If
 

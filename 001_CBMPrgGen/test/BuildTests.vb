@@ -10,43 +10,48 @@ Imports Xunit
 Public Class BuildTests
 
     ''' <summary>
-    ''' The text of the listing windows the build opened, which are then closed.
+    ''' Builds a project of one source with the dump settings at their declared defaults (the tests
+    ''' keep the listing away otherwise) and returns the text of the listing dialog the build
+    ''' showed, which a timer closes while the dialog waits.
     ''' </summary>
-    Private Function ShownListing() As String
+    Private Function BuildAndReadListing(ByVal szSource As String) As String
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "main.asm", szSource)
+        Dim aszNames() As String = {"cfgAssyDumpLevel", "cfgShowDisAss"}
+        Dim aoSaved() As Object = aszNames.Select(Function(sz) CBMPrgGen.My.Settings(sz)).ToArray()
         Dim szText As String = ""
-        For Each frm As frmDisAss In Application.OpenForms.OfType(Of frmDisAss)().ToList()
-            szText &= frm.FastColoredTextBox1.Text
-            frm.Close()
-        Next
+        Using tmr As New Timer With {.Interval = 50}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm As frmDisAss In Application.OpenForms.OfType(Of frmDisAss)().ToList()
+                                         szText &= frm.FastColoredTextBox1.Text
+                                         frm.Close()
+                                     Next
+                                 End Sub
+            Try
+                For Each szName As String In aszNames
+                    With CBMPrgGen.My.Settings.Properties(szName)
+                        CBMPrgGen.My.Settings(szName) = Convert.ChangeType(.DefaultValue, .PropertyType)
+                    End With
+                Next
+                tmr.Start()
+                Build(oProject)
+            Finally
+                For n As Integer = 0 To aszNames.Length - 1
+                    CBMPrgGen.My.Settings(aszNames(n)) = aoSaved(n)
+                Next
+            End Try
+        End Using
         Return szText
     End Function
 
     ''' <summary>
-    ''' A build of a 6502 and of a 65816 source, with the dump settings at their declared defaults
-    ''' (a user.config of an earlier run may hold others), shows the listing window.
+    ''' A build of a 6502 and of a 65816 source at the default settings shows the listing.
     ''' </summary>
     <Fact>
     Public Sub ABuildShowsTheListingAtTheDefaultSettings()
-        Dim aszNames() As String = {"cfgAssyDumpLevel", "cfgShowDisAss"}
-        Dim aoSaved() As Object = aszNames.Select(Function(sz) CBMPrgGen.My.Settings(sz)).ToArray()
-        Try
-            For Each szName As String In aszNames
-                With CBMPrgGen.My.Settings.Properties(szName)
-                    CBMPrgGen.My.Settings(szName) = Convert.ChangeType(.DefaultValue, .PropertyType)
-                End With
-            Next
-            Build(NewProject(Constants.targetMachine.C64, "main.asm", String.Join(vbCrLf, "*=$c000", "start   lda #5", "        rts")))
-            Dim szListing As String = ShownListing()
-            Assert.Contains("C000   A9 05", szListing)
-            Assert.Contains("start   lda #5", szListing)
-
-            Build(NewProject(Constants.targetMachine.C64, "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", "        lda #$12", "        rtl")))
-            Assert.Contains("2000   A9 12      LDA #$12", ShownListing())
-        Finally
-            For n As Integer = 0 To aszNames.Length - 1
-                CBMPrgGen.My.Settings(aszNames(n)) = aoSaved(n)
-            Next
-        End Try
+        Dim szListing As String = BuildAndReadListing(String.Join(vbCrLf, "*=$c000", "start   lda #5", "        rts"))
+        Assert.Contains("C000   A9 05", szListing)
+        Assert.Contains("start   lda #5", szListing)
+        Assert.Contains("2000   A9 12      LDA #$12", BuildAndReadListing(String.Join(vbCrLf, "supercpu", "*=$2000", "        lda #$12", "        rtl")))
     End Sub
 
     ''' <summary>
@@ -63,7 +68,6 @@ Public Class BuildTests
         oProject.PostBuildEventsEnabled = True
         oProject.PostBuildEvents = "ls ""$(OutputFile)"" > $(TargetMachine).post"
         Build(oProject)
-        ShownListing()
         Assert.True(File.Exists(Path.Combine(szFolder, "test.pre")))
         Assert.Equal("test.prg", File.ReadAllText(Path.Combine(szFolder, "C64.post")).Trim())
 

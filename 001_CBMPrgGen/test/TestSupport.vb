@@ -23,8 +23,12 @@ Friend Module TestSupport
     ''' </summary>
     Friend Function NewProject(ByVal eTarget As Constants.targetMachine, ParamArray aszSources() As String) As Project
         Static bDefaults As Boolean
-        ' The settings' defaults apply, whatever an earlier run saved.
-        If Not bDefaults Then CBMPrgGen.My.Settings.Reset()
+        ' The settings' defaults apply, whatever an earlier run saved, but builds show no listing
+        ' dialog (as the console's builds keep it away): a test that wants it sets the level.
+        If Not bDefaults Then
+            CBMPrgGen.My.Settings.Reset()
+            CBMPrgGen.My.Settings.cfgAssyDumpLevel = 0
+        End If
         bDefaults = True
 
         Dim szFolder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
