@@ -262,8 +262,10 @@ Module FileEventHandler
 
         Dim szFile As String = Project.NormalisePath(dlg.FileName)
 
-        ' The old file keeps its place in the project, closed.
+        ' The old file keeps its place in the project, closed; the window stays the current source.
+        Dim bCurrent As Boolean = frm Is frmMain.m_project.CurrentSource
         If frm.Fullname <> "" Then frmMain.m_project.MarkFileAsClosed(frm.Fullname)
+        If bCurrent Then frmMain.m_project.CurrentSource = frm
 
         frm.Fullname = szFile
         frm.Text = Path.GetFileName(szFile)

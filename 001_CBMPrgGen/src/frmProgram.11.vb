@@ -178,7 +178,7 @@ Partial Public Class frmProgram
 
     ''' <summary>
     ''' With automatic line numbers on, a new BASIC line gets the number of the line above plus
-    ''' the line increment.
+    ''' the increment set in Options (cfgAutoLineNumberInc).
     ''' </summary>
     Private Sub FastColoredTextBox1_KeyUp(sender As Object, e As KeyEventArgs) Handles FastColoredTextBox1.KeyUp
         If e.KeyCode = Keys.Enter AndAlso m_nSourceType = Constants.sourceFileType.BASIC AndAlso My.Settings.cfgAutoLineNumber Then
@@ -186,7 +186,7 @@ Partial Public Class frmProgram
             If nLine > 0 AndAlso Trim(FastColoredTextBox1.Lines(nLine)) = "" Then
                 Dim mPrev As Match = Regex.Match(FastColoredTextBox1.Lines(nLine - 1), "^\s*(\d+)")
                 If mPrev.Success Then
-                    m_nAutolineNumberStart = CInt(mPrev.Groups(1).Value) + My.Settings.cfgLineInc
+                    m_nAutolineNumberStart = CInt(mPrev.Groups(1).Value) + My.Settings.cfgAutoLineNumberInc
                     FastColoredTextBox1.InsertText(m_nAutolineNumberStart.ToString & " ")
                 End If
             End If

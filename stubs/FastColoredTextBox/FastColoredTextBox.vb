@@ -735,6 +735,13 @@ Namespace FastColoredTextBoxNS
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ''' <summary>
+        ''' A printable character is typed into the text, not taken as a mnemonic of the form's menus.
+        ''' </summary>
+        Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+            Return (charCode >= " "c AndAlso charCode <> ChrW(127)) OrElse MyBase.IsInputChar(charCode)
+        End Function
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.Handled Then Return
