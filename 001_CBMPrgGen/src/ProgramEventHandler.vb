@@ -29,8 +29,8 @@ Module ProgramEventHandler
     End Sub
 
     ''' <summary>
-    ''' Saves the file being edited and builds it alone: BASIC is tokenised, assembly is
-    ''' pre-processed and assembled. Other kinds of file are not built.
+    ''' Saves the file being edited and builds it alone: BASIC is tokenised (pBASIC once made into
+    ''' BASIC), assembly is pre-processed and assembled. Other kinds of file are not built.
     ''' </summary>
     Private Sub GenerateCurrentFile(ByVal destination As Constants.BuildDestination)
 
@@ -65,9 +65,11 @@ Module ProgramEventHandler
 
         Try
             Select Case frm.SourceType
-                Case Constants.sourceFileType.BASIC
+                Case Constants.sourceFileType.BASIC, Constants.sourceFileType.PBASIC
+                    ' pBASIC is built from the numbered BASIC made from it.
+                    Dim szBASIC As String = If(frm.SourceType = Constants.sourceFileType.PBASIC, PBasicEventHandler.GenerateBASIC(frm), szFile)
                     Dim cPrgGen As New cPrgGenerator(New List(Of String), cFiles)
-                    cPrgGen.GeneratePrgFromBASIC(False, szFile, destination, frmMain.m_project.GetPrgName(szFile))
+                    If szBASIC <> "" Then cPrgGen.GeneratePrgFromBASIC(False, szBASIC, destination, frmMain.m_project.GetPrgName(szFile))
 
                 Case Constants.sourceFileType.Assembly, Constants.sourceFileType.Assembly65816, Constants.sourceFileType.KickAssembler
                     Dim clsPreProcess As New cPreProcessor
