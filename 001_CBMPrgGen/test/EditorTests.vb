@@ -14,9 +14,9 @@ Public Class EditorTests
     Private Const WM_CHAR As Integer = &H102
 
     ''' <summary>
-    ''' Types into an editor as the message loop hands it keys: the editor must claim each one as
-    ''' its input (one it leaves is offered to the main window's menu mnemonics first), then gets
-    ''' it. A carriage return is the Enter key, anything else a character.
+    ''' Types into an editor as the message loop hands it keys: the editor must claim each character
+    ''' and key press as its input (one it leaves is offered to the main window's menu mnemonics
+    ''' first), then gets it. A carriage return is the Enter key, anything else a character.
     ''' </summary>
     Private Sub TypeKeys(ByVal oControl As Control, ByVal szKeys As String)
         For Each c As Char In szKeys
@@ -31,7 +31,8 @@ Public Class EditorTests
 
     ''' <summary>
     ''' A BASIC file opened from the project: typed letters (menu mnemonics among them) reach the
-    ''' text, Edit > Comment puts "!-" in front of the line and Edit > Indent four spaces (the tab), and Save writes the text.
+    ''' text, Edit > Comment puts "!-" in front of the line, Edit > Indent four spaces (the tab),
+    ''' and Save writes the text.
     ''' </summary>
     <Fact>
     Public Sub TypesCommentsAndIndentsAnOpenedFile()
