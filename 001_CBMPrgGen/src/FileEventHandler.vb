@@ -69,7 +69,8 @@ Module FileEventHandler
     End Function
 
     ''' <summary>
-    ''' Asks for the name of a new file, creates it empty in the project and opens it.
+    ''' Asks for the name of a new file, creates it in the project (empty, or a new sheet for a
+    ''' sprite or character file) and opens it.
     ''' </summary>
     Public Sub AddNewFile(Optional ByVal nType As sourceFileType = sourceFileType.None)
 
@@ -83,17 +84,29 @@ Module FileEventHandler
         If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         Dim szFile As String = Project.NormalisePath(dlg.FileName)
+        ' With no type given, the extension chosen decides it; 65816 sources keep their own type.
+        If nType = sourceFileType.None Or nType = sourceFileType.Other Then
+            nType = frmMain.m_project.GetFileTypeFromName(szFile)
+        End If
         Try
-            File.WriteAllText(szFile, "")
+            ' A sprite sheet or character set is written as its editor writes a new one, so that
+            ' the editor can read it.
+            Select Case nType
+                Case sourceFileType.SpriteData
+                    Dim oSprites As New CSprites
+                    oSprites.AddSprite(oSprites.NewSprite())
+                    oSprites.SaveSprites(szFile, Nothing)
+                Case sourceFileType.CharData
+                    Dim oCharSet As New CCharSet
+                    oCharSet.SaveCharSetAsXML(szFile)
+                Case Else
+                    File.WriteAllText(szFile, "")
+            End Select
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
 
-        ' With no type given, the extension chosen decides it; 65816 sources keep their own type.
-        If nType = sourceFileType.None Or nType = sourceFileType.Other Then
-            nType = frmMain.m_project.GetFileTypeFromName(szFile)
-        End If
         AddAndOpen(szFile, nType)
 
     End Sub
@@ -148,7 +161,8 @@ Module FileEventHandler
 
         Select Case nType
             Case sourceFileType.BASIC, sourceFileType.PBASIC, sourceFileType.Assembly, sourceFileType.Assembly65816,
-                 sourceFileType.KickAssembler, sourceFileType.Text, sourceFileType.SEQ, sourceFileType.Other
+                 sourceFileType.KickAssembler, sourceFileType.Text, sourceFileType.SEQ, sourceFileType.Other,
+                 sourceFileType.SpriteData, sourceFileType.CharData
                 frmMain.OpenFileFromProjectView(szFile)
         End Select
 

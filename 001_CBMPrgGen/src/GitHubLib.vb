@@ -508,7 +508,7 @@ Module GitHubLib
             sb.Replace("{author}", szAuthor)
             sb.Replace("{comment}", szComment)
             sb.Replace("{project}", szProject)
-            System.IO.File.WriteAllText(szPath + "\" + szProject + ".gitignore", sb.ToString & vbCrLf)
+            System.IO.File.WriteAllText(szPath + "\" + Constants.gszGitIgnore, sb.ToString & vbCrLf)
         Catch ex As Exception
         End Try
 

@@ -14,7 +14,8 @@ Public Class PatchDetails
     Public Sub New(PatchDetails As String) ' this is all files that are patched (could be just a single patch though)
 
 
-        Dim mLines As String() = PatchDetails.Split(vbLf)
+        ' CRs are dropped as GitWorkingFile drops them, so the lines of a CRLF file compare equal.
+        Dim mLines As String() = Replace(PatchDetails, vbCr, "").Split(vbLf)
         Dim x As Integer = 0
         Dim EndLoop As Boolean = False
         While x < mLines.Length

@@ -207,9 +207,10 @@ Partial Public Class Project
     End Function
 
     ''' <summary>
-    ''' A new, empty project for the given target, written at once to its file.
+    ''' A new, empty project for the given target, written at once to its file. False, with the
+    ''' project left unloaded, when the file cannot be written.
     ''' </summary>
-    Public Sub NewProject(ByVal szProjectFile As String, ByVal eTarget As Constants.targetMachine)
+    Public Function NewProject(ByVal szProjectFile As String, ByVal eTarget As Constants.targetMachine) As Boolean
         szProjectFile = NormalisePath(szProjectFile)
         m_szName = Path.GetFileNameWithoutExtension(szProjectFile)
         m_Location = szProjectFile.Substring(0, szProjectFile.LastIndexOf("\") + 1)
@@ -223,9 +224,13 @@ Partial Public Class Project
         m_lFolders.Clear()
         m_bProjectLoaded = True
         ProjectNeedsRebuilding = True
-        SaveProject(False)
+        If Not SaveProject(False) Then
+            m_bProjectLoaded = False
+            Return False
+        End If
         CreateProjectWatcher()
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' Reads a project file. Returns False, with a message, when the file cannot be read. The
@@ -339,11 +344,12 @@ Partial Public Class Project
 
     ''' <summary>
     ''' Writes the project file. With bSaveFiles every changed editor window of the project is saved
-    ''' first, so a build reads what the user sees.
+    ''' first, so a build reads what the user sees. False, after a message, when the file cannot
+    ''' be written.
     ''' </summary>
-    Public Sub SaveProject(ByVal bSaveFiles As Boolean)
+    Public Function SaveProject(ByVal bSaveFiles As Boolean) As Boolean
 
-        If Not m_bProjectLoaded Then Exit Sub
+        If Not m_bProjectLoaded Then Return False
 
         If bSaveFiles Then
             For Each sf As SourceFile In m_Source
@@ -440,9 +446,11 @@ Partial Public Class Project
             xDoc.Save(m_Location & m_szName & Constants.gszProjectExtension)
         Catch ex As Exception
             MessageBox.Show("The project cannot be saved." & vbCrLf & ex.Message, My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
+        Return True
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Closes the project and its windows. With bAskToSave each changed window offers to be saved

@@ -61,7 +61,7 @@ Module ProjectEventHandler
         frmMain.UpdateMenus(CurrentScreen.NoProjectLoaded)
 
         Dim szProjectFile As String = Project.NormalisePath(dlg.FileName)
-        frmMain.m_project.NewProject(szProjectFile, CType(My.Settings.cfgDefaultTargetSource, targetMachine))
+        If Not frmMain.m_project.NewProject(szProjectFile, CType(My.Settings.cfgDefaultTargetSource, targetMachine)) Then Exit Sub
         frmMain.m_project.LoadingProject = True
         ShowProject(szProjectFile)
 

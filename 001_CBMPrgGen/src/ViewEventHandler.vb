@@ -1,8 +1,8 @@
 Module ViewEventHandler
 
     ''' <summary>
-    ''' Only one start page is kept; asking again brings the existing one forward instead of opening
-    ''' a second.
+    ''' Only one start page is kept; asking again brings the existing one forward, its recent
+    ''' projects listed anew, instead of opening a second.
     ''' </summary>
     Public Sub ShowStartPage()
 
@@ -10,10 +10,12 @@ Module ViewEventHandler
             If frmMain.StartForm Is Nothing Then
                 frmMain.StartForm = New frmStartPage
                 frmMain.StartForm.ShowHint = WeifenLuo.WinFormsUI.Docking.DockState.Document
-                frmMain.StartForm.Show(frmMain.DockPanel1)
             Else
-                frmMain.StartForm.BringToFront()
+                ' Projects opened since the page loaded join its list.
+                frmMain.StartForm.ShowRecentProjects()
             End If
+            ' Showing it again selects its tab in front of the editors.
+            frmMain.StartForm.Show(frmMain.DockPanel1)
         Catch ex As Exception
 
         End Try

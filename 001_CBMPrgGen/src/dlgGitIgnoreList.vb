@@ -5,7 +5,7 @@
 Public Class dlgGitIgnoreList
 
     Private Function IgnoreListFile() As String
-        Return frmMain.m_project.Location & frmMain.m_project.Name & ".gitignore"
+        Return frmMain.m_project.Location & Constants.gszGitIgnore
     End Function
 
     Private Sub dlgGitIgnoreList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

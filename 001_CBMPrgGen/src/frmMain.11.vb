@@ -550,9 +550,11 @@ Partial Public Class frmMain
         Dim fctb As FastColoredTextBoxNS.FastColoredTextBox = CurrentEditor()
         If fctb Is Nothing OrElse fctb.SelectionLength = 0 Then Exit Sub
         Dim sbList As New StringBuilder
+        Dim nLine As Integer = My.Settings.cfgLineNumber
         For Each szLine As String In fctb.SelectedText.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             If m_eCurrentMode = CurrentScreen.EditingBASICFile Then
-                sbList.Append("DATA """ & Trim(szLine) & """" & vbCrLf)
+                sbList.Append(nLine.ToString & " DATA """ & Trim(szLine) & """" & vbCrLf)
+                nLine += My.Settings.cfgLineInc
             Else
                 sbList.Append(" TEXT """ & Trim(szLine) & """" & vbCrLf)
             End If
@@ -564,16 +566,20 @@ Partial Public Class frmMain
         Dim fctb As FastColoredTextBoxNS.FastColoredTextBox = CurrentEditor()
         If fctb Is Nothing OrElse fctb.SelectionLength = 0 Then Exit Sub
         Dim sbTable As New StringBuilder
+        Dim nLine As Integer = My.Settings.cfgLineNumber
         For Each szLine As String In fctb.SelectedText.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             ' An 8-bit hash: the sum of the character codes, low byte.
             Dim nHash As Integer = 0
             For Each c As Char In Trim(szLine)
                 nHash = (nHash + AscW(c)) And &HFF
             Next
-            sbTable.Append(CommentPrefix() & Trim(szLine) & vbCrLf)
             If m_eCurrentMode = CurrentScreen.EditingBASICFile Then
-                sbTable.Append("DATA " & nHash.ToString & vbCrLf)
+                ' BASIC lines are numbered as the data generator numbers them.
+                sbTable.Append(nLine.ToString & " " & CommentPrefix() & Trim(szLine) & vbCrLf)
+                sbTable.Append((nLine + My.Settings.cfgLineInc).ToString & " DATA " & nHash.ToString & vbCrLf)
+                nLine += 2 * My.Settings.cfgLineInc
             Else
+                sbTable.Append(CommentPrefix() & Trim(szLine) & vbCrLf)
                 sbTable.Append(" BYTE $" & nHash.ToString("X2") & vbCrLf)
             End If
         Next

@@ -18,20 +18,20 @@ Public Class frmStartPage
     ToolBarConstruction.ShowMainToolStrip(False)
   End Sub
 
-  Private Sub frmStartPage_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+  ''' <summary>
+  ''' Lists the recent projects (cfgMRUList) in the Recent Projects group, in place of any rows
+  ''' listed before.
+  ''' </summary>
+  Public Sub ShowRecentProjects()
     Dim index As Integer = 0
     Dim nRec As Integer = 5
     Dim sproj As String = ""
     Dim fi As IO.FileInfo
-    Dim m As String
 
-    'create a new tool tip
-    spToolTip = New ToolTip
-    spToolTip.AutoPopDelay = 3000
-    spToolTip.InitialDelay = 500
-    spToolTip.ReshowDelay = 500
-    spToolTip.ShowAlways = True
-    spToolTip.IsBalloon = True
+    For Each oRow As Control In gpRecent.Controls.Cast(Of Control)().Where(Function(o) o IsNot lblRecent).ToList()
+      gpRecent.Controls.Remove(oRow)
+      oRow.Dispose()
+    Next
 
     'font
     Dim strFont As String = "Verdana"
@@ -107,6 +107,21 @@ Public Class frmStartPage
         End If
       Next
     End If
+  End Sub
+
+  Private Sub frmStartPage_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Dim m As String
+    Dim strFont As String = "Verdana"
+
+    'create a new tool tip
+    spToolTip = New ToolTip
+    spToolTip.AutoPopDelay = 3000
+    spToolTip.InitialDelay = 500
+    spToolTip.ReshowDelay = 500
+    spToolTip.ShowAlways = True
+    spToolTip.IsBalloon = True
+
+    ShowRecentProjects()
 
     'add info text
     Dim fn As Font = New Font(strFont, 10)
