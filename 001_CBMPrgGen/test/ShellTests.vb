@@ -1,0 +1,96 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports CBMPrgGen
+Imports Xunit
+
+''' <summary>
+''' The shell around the editors: the start page, the git commands and the list tools of the
+''' Tools menu.
+''' </summary>
+Public Class ShellTests
+
+    ''' <summary>
+    ''' View > Start Page, asked for again while an editor is in front, brings the start page's tab
+    ''' forward with a project opened after the page loaded in its recent list.
+    ''' </summary>
+    <Fact>
+    Public Sub StartPageListsAProjectOpenedAfterItLoaded()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "prog.bas", "10 print")
+        Dim szProjectFile As String = oProject.Location & oProject.Name & Constants.gszProjectExtension
+        If Main.mruList Is Nothing Then Main.mruList = New MRUMenu(Main.RecentProjectsToolStripMenuItem)
+        ViewEventHandler.ShowStartPage()
+        Dim frmStart As frmStartPage = Main.StartForm
+        Try
+            ProjectEventHandler.OpenProject(szProjectFile)
+            Main.OpenFileFromProjectView(Main.m_project.Location & "prog.bas")
+            Assert.NotSame(frmStart, Main.DockPanel1.ActiveDocument)
+
+            ViewEventHandler.ShowStartPage()
+
+            Assert.Same(frmStart, Main.StartForm)
+            Assert.Same(frmStart, Main.DockPanel1.ActiveDocument)
+            Assert.Contains(szProjectFile, frmStart.gpRecent.Controls.OfType(Of LinkLabel)().Select(Function(l) CStr(l.Tag)))
+        Finally
+            frmStart.Close()
+            Main.m_project.CloseProject(False)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Git on a repository made for the project: the ignore list that init writes keeps a listed
+    ''' file out of Add All, and after a commit the diff of a CRLF source shows only the changed
+    ''' line.
+    ''' </summary>
+    <Fact>
+    Public Sub GitIgnoresListedFilesAndDiffsOnlyTheChangedLine()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "prog.bas", "10 print 1" & vbCrLf & "20 print 2" & vbCrLf & "30 end" & vbCrLf)
+        Dim szFolder As String = MiscFunctions.HostPath(oProject.Location)
+        File.WriteAllText(Path.Combine(szFolder, "prog.obj"), "x")
+
+        Assert.StartsWith("Created repo", GitHubLib.gitInit(oProject.Location, oProject.Name, "first", "me", False))
+        GitHubLib.gitAddAll()
+        Assert.Equal("Changes committed", GitHubLib.gitCommit("first", "me", "me@example.com"))
+        Using repo As New LibGit2Sharp.Repository(szFolder)
+            Assert.NotNull(repo.Index("prog.bas"))
+            Assert.Null(repo.Index("prog.obj"))
+        End Using
+
+        File.WriteAllText(Path.Combine(szFolder, "prog.bas"), "10 print 1" & vbCrLf & "20 print 3" & vbCrLf & "30 end" & vbCrLf)
+        Dim aszChanged() As String = GitHubLib.gitDiff("prog.bas").Split({vbCrLf, vbLf}, StringSplitOptions.None).Where(Function(s) s.StartsWith("-") Or s.StartsWith("+")).ToArray()
+        Assert.Equal({"-20 print 2", "+20 print 3"}, aszChanged)
+    End Sub
+
+    ''' <summary>
+    ''' Tools > Create List and Create Hash Table on the lines selected in a BASIC source give
+    ''' BASIC lines numbered from cfgLineNumber by cfgLineInc.
+    ''' </summary>
+    <Fact>
+    Public Sub ListToolsNumberTheirBASICLines()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "prog.bas", "alpha" & vbCrLf & "beta")
+        Dim szSource As String = oProject.Location & "prog.bas"
+        Dim n As Integer = CBMPrgGen.My.Settings.cfgLineNumber
+        Dim nInc As Integer = CBMPrgGen.My.Settings.cfgLineInc
+        Try
+            Assert.Equal({n & " DATA ""alpha""", (n + nInc) & " DATA ""beta"""}, ToolLines(szSource, Main.CreateListToolStripMenuItem))
+            Assert.Equal({n & " REM alpha", (n + nInc) & " DATA 6", (n + 2 * nInc) & " REM beta", (n + 3 * nInc) & " DATA 156"},
+                         ToolLines(szSource, Main.CreateHashTableToolStripMenuItem))
+        Finally
+            For Each frm As frmProgram In Application.OpenForms.OfType(Of frmProgram)().ToList()
+                frm.FileSaved = True
+                frm.Close()
+            Next
+            oProject.CloseProject(False)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The lines of the window that a Tools item makes from the whole of a source.
+    ''' </summary>
+    Private Function ToolLines(ByVal szSource As String, ByVal mnuTool As ToolStripMenuItem) As String()
+        Main.OpenFileFromProjectView(szSource)
+        Main.m_project.CurrentSource.FastColoredTextBox1.SelectAll()
+        mnuTool.PerformClick()
+        Return Main.m_project.CurrentSource.FastColoredTextBox1.Text.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+End Class
