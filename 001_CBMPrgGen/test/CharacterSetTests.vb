@@ -1,0 +1,65 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CBMPrgGen
+Imports Xunit
+
+''' <summary>
+''' Tools > Character Editor: a character drawn dot by dot, transformed, saved and opened again.
+''' </summary>
+Public Class CharacterSetTests
+
+    ''' <summary>
+    ''' A left click on the drawing (16 pixels a dot), as the mouse gives it.
+    ''' </summary>
+    Private Sub ClickDot(ByVal ctl As Control, ByVal nX As Integer, ByVal nY As Integer)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, nX * 16 + 8, nY * 16 + 8, 0)
+        For Each szEvent As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(szEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Dots at (0,0), (1,0), (0,1) give $C0,$80. Flipped left-right: $03,$01; shifted down a row:
+    ''' 0,$03,$01; rotated 90 degrees clockwise, column c of row r goes to column 7-r of row c:
+    ''' (6,1) to (6,6), (7,1) to (6,7), (7,2) to (5,7), so rows 6 and 7 are $02 and $06. Saved to
+    ''' the set's file and opened in a new editor, the character comes back the same.
+    ''' </summary>
+    <Fact>
+    Public Sub DrawsTransformsSavesAndLoadsACharacter()
+        NewProject(Constants.targetMachine.C64)
+        Main.m_oColourGen = New ColourGen
+        Dim szFile As String = Path.Combine(Main.m_project.Location, "chars.cst")
+        File.WriteAllText(szFile, String.Join(vbCrLf, "<?xml version=""1.0"" encoding=""utf-8""?>", "<charset>",
+            "  <FileVersion>2</FileVersion>", "  <Uppercase>True</Uppercase>", "</charset>"))
+
+        FileEventHandler.OpenDataEditor(Constants.sourceFileType.CharData, szFile)
+        Dim dlg As dlgCharEdit = Main.m_frmCharacterEditor
+        Try
+            dlg.btnClear.PerformClick()
+            ClickDot(dlg.pbChar, 0, 0)
+            ClickDot(dlg.pbChar, 1, 0)
+            ClickDot(dlg.pbChar, 0, 1)
+            Assert.Equal("192,128,0,0,0,0,0,0", dlg.txtRaw.Text)
+            dlg.btnFlipLR.PerformClick()
+            Assert.Equal("3,1,0,0,0,0,0,0", dlg.txtRaw.Text)
+            dlg.btnShftDown.PerformClick()
+            Assert.Equal("0,3,1,0,0,0,0,0", dlg.txtRaw.Text)
+            dlg.btnRotate.PerformClick()
+            Assert.Equal("0,0,0,0,0,0,2,6", dlg.txtRaw.Text)
+            dlg.SaveToolStripMenuItem2.PerformClick()
+        Finally
+            dlg.Close()
+        End Try
+
+        FileEventHandler.OpenDataEditor(Constants.sourceFileType.CharData, szFile)
+        dlg = Main.m_frmCharacterEditor
+        Try
+            dlg.pbChar.Refresh()
+            Assert.Equal("0,0,0,0,0,0,2,6", dlg.txtRaw.Text)
+        Finally
+            dlg.Close()
+        End Try
+    End Sub
+
+End Class
