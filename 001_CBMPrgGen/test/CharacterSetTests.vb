@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Windows.Forms
 Imports CBMPrgGen
 Imports Xunit
 
@@ -10,20 +8,10 @@ Imports Xunit
 Public Class CharacterSetTests
 
     ''' <summary>
-    ''' A left click on the drawing (16 pixels a dot), as the mouse gives it.
-    ''' </summary>
-    Private Sub ClickDot(ByVal ctl As Control, ByVal nX As Integer, ByVal nY As Integer)
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, nX * 16 + 8, nY * 16 + 8, 0)
-        For Each szEvent As String In {"OnMouseDown", "OnMouseUp"}
-            GetType(Control).GetMethod(szEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
-        Next
-    End Sub
-
-    ''' <summary>
-    ''' Dots at (0,0), (1,0), (0,1) give $C0,$80. Flipped left-right: $03,$01; shifted down a row:
-    ''' 0,$03,$01; rotated 90 degrees clockwise, column c of row r goes to column 7-r of row c:
-    ''' (6,1) to (6,6), (7,1) to (6,7), (7,2) to (5,7), so rows 6 and 7 are $02 and $06. Saved to
-    ''' the set's file and opened in a new editor, the character comes back the same.
+    ''' Dots (16 pixels each) at (0,0), (1,0), (0,1) give $C0,$80. Flipped left-right: $03,$01;
+    ''' shifted down a row: 0,$03,$01; rotated 90 degrees clockwise, column c of row r goes to
+    ''' column 7-r of row c: (6,1) to (6,6), (7,1) to (6,7), (7,2) to (5,7), so rows 6 and 7 are $02
+    ''' and $06. Saved to the set's file and opened in a new editor, the character comes back.
     ''' </summary>
     <Fact>
     Public Sub DrawsTransformsSavesAndLoadsACharacter()
@@ -37,9 +25,9 @@ Public Class CharacterSetTests
         Dim dlg As dlgCharEdit = Main.m_frmCharacterEditor
         Try
             dlg.btnClear.PerformClick()
-            ClickDot(dlg.pbChar, 0, 0)
-            ClickDot(dlg.pbChar, 1, 0)
-            ClickDot(dlg.pbChar, 0, 1)
+            PressMouse(dlg.pbChar, 8, 8, True)
+            PressMouse(dlg.pbChar, 24, 8, True)
+            PressMouse(dlg.pbChar, 8, 24, True)
             Assert.Equal("192,128,0,0,0,0,0,0", dlg.txtRaw.Text)
             dlg.btnFlipLR.PerformClick()
             Assert.Equal("3,1,0,0,0,0,0,0", dlg.txtRaw.Text)

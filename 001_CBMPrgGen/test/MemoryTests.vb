@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports CBMPrgGen
 Imports Xunit
@@ -7,21 +8,6 @@ Imports Xunit
 ''' Tools > Memory Viewer (set, go to, find) and Tools > Hex Editor (a byte typed over, saved).
 ''' </summary>
 Public Class MemoryTests
-
-    ''' <summary>
-    ''' Fills in the first dialog of type T that the next click shows modally, from a timer that
-    ''' ticks inside the dialog's own message loop.
-    ''' </summary>
-    Private Sub AnswerDialog(Of T As Form)(ByVal fill As Action(Of T))
-        Dim tmr As New Timer With {.Interval = 50}
-        AddHandler tmr.Tick, Sub()
-                                 Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
-                                 If dlg Is Nothing Then Return
-                                 tmr.Stop()
-                                 fill(dlg)
-                             End Sub
-        tmr.Start()
-    End Sub
 
     ''' <summary>
     ''' Set writes $C010-$C012 (hex and decimal values) and selects their line; Go to $1000 selects
@@ -35,7 +21,7 @@ Public Class MemoryTests
         Main.MemoryViewerToolStripMenuItem.PerformClick()
         Dim frm As frmMemory = Main.m_frmMemory
         Try
-            AnswerDialog(Of dlgSetMemory)(Sub(dlg)
+            AnswerModal(Of dlgSetMemory)(Sub(dlg)
                                               dlg.txtStartAddr.Text = "$C010"
                                               dlg.txtValue.Text = "$A9 5 141"
                                               dlg.OK_Button.PerformClick()
@@ -49,7 +35,7 @@ Public Class MemoryTests
             Assert.Equal(&H100, frm.lstMemory.SelectedIndex)
 
             Dim szFrom As String = ""
-            AnswerDialog(Of dlgFindMemory)(Sub(dlg)
+            AnswerModal(Of dlgFindMemory)(Sub(dlg)
                                                szFrom = dlg.txtStartAddr.Text
                                                dlg.txtFind.Text = "5,$8D"
                                                dlg.btnFind.PerformClick()
@@ -82,3 +68,47 @@ Public Class MemoryTests
     End Sub
 
 End Class
+
+''' <summary>
+''' What a user does in the windows that tests cannot click: answering a modal dialog (filled in
+''' from a timer that ticks inside the dialog's own message loop, so the call that shows it goes on)
+''' and pressing the mouse on a control.
+''' </summary>
+Friend Module UserInput
+
+    ''' <summary>
+    ''' Runs fill on the first visible form of type T (that bMatch accepts) that the next call shows.
+    ''' </summary>
+    Friend Sub AnswerModal(Of T As Form)(ByVal fill As Action(Of T), Optional ByVal bMatch As Func(Of T, Boolean) = Nothing)
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (bMatch Is Nothing OrElse bMatch(f)))
+                                 If dlg Is Nothing Then Return
+                                 tmr.Stop()
+                                 fill(dlg)
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Chooses szFile in the open or save file dialog that the next call shows (Mono's own dialog
+    ''' form: its editable box is the file name).
+    ''' </summary>
+    Friend Sub AnswerFileDialog(ByVal szFile As String)
+        AnswerModal(Of Form)(Sub(dlg)
+                                 dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = szFile
+                                 dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+                             End Sub, Function(f) f.Modal AndAlso f.GetType().FullName.StartsWith("System.Windows.Forms."))
+    End Sub
+
+    ''' <summary>
+    ''' A left button press (and its release, with bUp) at a point of a control.
+    ''' </summary>
+    Friend Sub PressMouse(ByVal ctl As Control, ByVal nX As Integer, ByVal nY As Integer, Optional ByVal bUp As Boolean = False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, nX, nY, 0)
+        For Each szEvent As String In If(bUp, {"OnMouseDown", "OnMouseUp"}, {"OnMouseDown"})
+            GetType(Control).GetMethod(szEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
+        Next
+    End Sub
+
+End Module
