@@ -12,7 +12,7 @@ Public Class MemoryTests
     ''' <summary>
     ''' Set writes $C010-$C012 (hex and decimal values) and selects their line; Go to $1000 selects
     ''' line $100; Find "5,$8D" from there finds $C011 and selects line $C01 again. The hex editor
-    ''' opens an 18-byte file, takes $AB typed over offset $11 and saves it.
+    ''' opens an 18-byte file through its Open button, takes $AB typed over offset $11 and saves it.
     ''' </summary>
     <Fact>
     Public Sub ViewerSetsGoesToAndFindsAndHexEditorSavesAByte()
@@ -52,9 +52,12 @@ Public Class MemoryTests
         Dim szFile As String = Path.Combine(Main.m_project.Location, "data.bin")
         Dim abyData() As Byte = Enumerable.Range(0, 18).Select(Function(n) CByte(n)).ToArray()
         File.WriteAllBytes(szFile, abyData)
-        Dim frmHex As New frmBinaryEditor(szFile)
-        frmHex.Show(Main)
+        Main.HexEditorToolStripMenuItem.PerformClick()
+        Dim frmHex As frmBinaryEditor = Main.m_frmBinaryEditor
         Try
+            AnswerFileDialog(szFile)
+            frmHex.btnOpen.PerformClick()
+            Assert.EndsWith("data.bin  18 bytes", frmHex.lblFile.Text)
             frmHex.dgBytes.CurrentCell = frmHex.dgBytes(2, 1)
             frmHex.dgBytes.BeginEdit(True)
             frmHex.dgBytes.EditingControl.Text = "ab"
@@ -77,9 +80,10 @@ End Class
 Friend Module UserInput
 
     ''' <summary>
-    ''' Runs fill on the first visible form of type T (that bMatch accepts) that the next call shows.
+    ''' Runs fill on the first visible form of type T (that bMatch accepts) that the next call shows;
+    ''' the timer returned can be stopped where the form may not come.
     ''' </summary>
-    Friend Sub AnswerModal(Of T As Form)(ByVal fill As Action(Of T), Optional ByVal bMatch As Func(Of T, Boolean) = Nothing)
+    Friend Function AnswerModal(Of T As Form)(ByVal fill As Action(Of T), Optional ByVal bMatch As Func(Of T, Boolean) = Nothing) As Timer
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (bMatch Is Nothing OrElse bMatch(f)))
@@ -88,7 +92,8 @@ Friend Module UserInput
                                  fill(dlg)
                              End Sub
         tmr.Start()
-    End Sub
+        Return tmr
+    End Function
 
     ''' <summary>
     ''' Chooses szFile in the open or save file dialog that the next call shows (Mono's own dialog
