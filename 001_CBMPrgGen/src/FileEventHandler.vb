@@ -61,7 +61,9 @@ Module FileEventHandler
                     frmMain.ScreenEditorToolStripMenuItem.PerformClick()
                 End If
             Case sourceFileType.SIDSettings
+                Dim bOpen As Boolean = frmMain.m_bDisplayingSIDTool
                 frmMain.SIDToolStripMenuItem.PerformClick()
+                If szFile <> "" And Not bOpen Then frmMain.m_frmSIDTool.LoadSIDFile(szFile)
             Case Else
                 Return False
         End Select

@@ -394,6 +394,102 @@ Partial Public Class dlgSIDToolBase
 
 #End Region
 
+#Region "Settings files"
+
+    ''' <summary>
+    ''' Writes the settings to the tool's file; the first save asks for its name. The file joins the
+    ''' project, where opening it brings it back into this tool.
+    ''' </summary>
+    Private Sub SaveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveToolStripMenuItem.Click
+        If m_szDataFileName = "" Then
+            Dim dlg As New SaveFileDialog
+            dlg.InitialDirectory = frmMain.m_project.Location
+            dlg.Filter = "SID Settings (*.stf)|*.stf"
+            If dlg.ShowDialog() <> DialogResult.OK Then Return
+            m_szDataFileName = dlg.FileName
+        End If
+        SaveSIDFile(m_szDataFileName)
+        If frmMain.m_project.ProjectLoaded Then
+            frmMain.m_project.AddFile(m_szDataFileName, frmMain.m_project.Location, Constants.sourceFileType.SIDSettings)
+            frmMain.m_project.ShowInProjectTree()
+        End If
+    End Sub
+
+    Private Sub LoadToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LoadToolStripMenuItem.Click
+        Dim dlg As New OpenFileDialog
+        dlg.InitialDirectory = frmMain.m_project.Location
+        dlg.Filter = "SID Settings (*.stf)|*.stf"
+        If dlg.ShowDialog() <> DialogResult.OK Then Return
+        LoadSIDFile(dlg.FileName)
+    End Sub
+
+    ''' <summary>
+    ''' The three voices and the filter, as m_cSID holds them, as XML.
+    ''' </summary>
+    Public Sub SaveSIDFile(ByVal szFileName As String)
+        Using oWriter As New IO.StreamWriter(szFileName)
+            Dim oXml As New Xml.Serialization.XmlSerializer(GetType(SIDSettings))
+            oXml.Serialize(oWriter, m_cSID)
+        End Using
+        m_szDataFileName = szFileName
+        m_bSettingsChanged = False
+    End Sub
+
+    ''' <summary>
+    ''' Reads a file SaveSIDFile wrote into the controls, then writes every register from them.
+    ''' </summary>
+    Public Sub LoadSIDFile(ByVal szFileName As String)
+        Dim oSID As SIDSettings
+        Try
+            Using oReader As New IO.StreamReader(szFileName)
+                oSID = CType(New Xml.Serialization.XmlSerializer(GetType(SIDSettings)).Deserialize(oReader), SIDSettings)
+            End Using
+        Catch ex As Exception
+            MessageBox.Show("The SID settings file " & szFileName & " cannot be read.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End Try
+
+        ' Each control writes m_cSID as it changes, so the values are read from the file's copy.
+        Dim udVoices(,) As NumericUpDown = {{udV1Attack, udV1Decay, udV1Sustain, udV1Release, udV1PulseHi, udV1PulseLo},
+                                            {udV2Attack, udV2Decay, udV2Sustain, udV2Release, udV2PulseHi, udV2PulseLo},
+                                            {udV3Attack, udV3Decay, udV3Sustain, udV3Release, udV3PulseHi, udV3PulseLo}}
+        Dim chkVoices(,) As CheckBox = {{chkV1Noise, chkV1Pulse, chkV1Saw, chkV1Tri, chkV1Ring, chkV1Sync, chkV1Output},
+                                        {chkV2Noise, chkV2Pulse, chkV2Saw, chkV2Tri, chkV2Ring, chkV2Sync, chkV2Output},
+                                        {chkV3Noise, chkV3Pulse, chkV3Saw, chkV3Tri, chkV3Ring, chkV3Sync, chkV3Output}}
+        Dim cboNotes(,) As ComboBox = {{cboV1Note, cboV1Octave}, {cboV2Note, cboV2Octave}, {cboV3Note, cboV3Octave}}
+        Dim nBits() As Integer = {128, 64, 32, 16, 4, 2, 1}
+        For nVoice As Integer = 0 To 2
+            With oSID.Voices(nVoice + 1)
+                Dim nValues() As Integer = {.byAD >> 4, .byAD And 15, .bySR >> 4, .bySR And 15, .byPulseHi, .byPulseLo}
+                For i As Integer = 0 To 5
+                    udVoices(nVoice, i).Value = nValues(i)
+                Next
+                For i As Integer = 0 To 6
+                    chkVoices(nVoice, i).Checked = (.byControl And nBits(i)) <> 0
+                Next
+                cboNotes(nVoice, 0).SelectedIndex = cboNotes(nVoice, 0).Items.IndexOf(.szNote)
+                cboNotes(nVoice, 1).SelectedIndex = .byOctave
+            End With
+        Next
+
+        ' Resonance and routing: external 8, voices 1 to 3 4, 2 and 1; mode: voice 3 off 128, high,
+        ' band and low pass 64, 32 and 16.
+        tbFilter.Value = oSID.byFilterHi * 8 + oSID.byFilterLo
+        udResonance.Value = oSID.byResonance >> 4
+        udVolume.Value = oSID.byModeVolume And 15
+        Dim chkFilter() As CheckBox = {chkFiltExt, chkFilterV1, chkFilterV2, chkFilterV3, chkCutOffV3, chkFiltHighPass, chkFiltBandPass, chkFiltLowPass}
+        Dim nFilterBits() As Integer = {8, 4, 2, 1, 128, 64, 32, 16}
+        For i As Integer = 0 To 7
+            chkFilter(i).Checked = (If(i < 4, oSID.byResonance, oSID.byModeVolume) And nFilterBits(i)) <> 0
+        Next
+
+        WriteAllRegisters()
+        m_szDataFileName = szFileName
+        m_bSettingsChanged = False
+    End Sub
+
+#End Region
+
 #Region "Generate"
 
     ''' <summary>

@@ -50,6 +50,19 @@ Partial Public Class dlgSpriteEdit
                 szEOL = "; "
             End If
 
+            ' The DATA lines take the open source's kind; without one, the destination picked in
+            ' the dialog, as the headers do.
+            Dim nDataType As sourceFileType
+            If oCurrentSource IsNot Nothing Then
+                nDataType = oCurrentSource.SourceType
+            ElseIf dlg.GenDestination = SpriteGenDestination.ToBASICListing Then
+                nDataType = sourceFileType.BASIC
+            ElseIf dlg.GenDestination = SpriteGenDestination.TopBASICListing Then
+                nDataType = sourceFileType.PBASIC
+            Else
+                nDataType = If(frmMain.m_project.UsingKick, sourceFileType.KickAssembler, sourceFileType.Assembly)
+            End If
+
 
             With m_oSprites
 
@@ -164,7 +177,7 @@ Partial Public Class dlgSpriteEdit
 
                             'Add data
                             If My.MySettings.Default.cfgGenData Then
-                                szDescription = m_oSprites.GetSpriteDataString(oCurrentSource.SourceType, bDecimal, nCurSpriteNumber, nCurrentLine, nInc, nBytesInc, bPadSprite)
+                                szDescription = m_oSprites.GetSpriteDataString(nDataType, bDecimal, nCurSpriteNumber, nCurrentLine, nInc, nBytesInc, bPadSprite)
                                 ' With numeric DATA a sprite's 63 bytes take Int(63 / nBytesInc) +
                                 ' 1 numbered lines. With 8 values per line that is 7 + 1 = 8
                                 ' lines, so a step of 10 moves the line number on by 80.
@@ -298,7 +311,7 @@ Partial Public Class dlgSpriteEdit
 
                         'Add data
                         If My.MySettings.Default.cfgGenData Then
-                            szDescription = m_oSprites.GetSpriteDataString(oCurrentSource.SourceType, bDecimal, nCurSpriteNumber, nCurrentLine, nInc, nBytesInc, bPadSprite)
+                            szDescription = m_oSprites.GetSpriteDataString(nDataType, bDecimal, nCurSpriteNumber, nCurrentLine, nInc, nBytesInc, bPadSprite)
                             nCurrentLine = nCurrentLine + (Int(63 / nBytesInc) + 1) * nInc
                         Else
                             szDescription = m_oSprites.GetSpriteDataString(nCurSpriteNumber, nCurrentLine, nInc, szDataONChar, szDataOFFChar)

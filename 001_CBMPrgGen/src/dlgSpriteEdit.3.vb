@@ -56,6 +56,10 @@ Partial Public Class dlgSpriteEdit
 
     Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
 
+        If frmMain.m_project.CurrentSource Is Nothing Then
+            MessageBox.Show("Open the listing to export the sprites to first.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
         Export(Constants.exportOptions.exportToListing)
 
     End Sub

@@ -169,15 +169,27 @@ Partial Public Class frmMain
         Return dlg.FileName
     End Function
 
+    Private Sub BASICFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BASICFileToolStripMenuItem.Click, tsbtnImportBASIC.Click
+
+        Dim szFile As String = AskImportFile("Import BASIC File", "Program Files (*.prg)|*.prg|Disk Images (*.d64;*.d71;*.d81)|*.d64;*.d71;*.d81|All Files (*.*)|*.*")
+        If szFile = "" Then Exit Sub
+        ImportBASICFile(szFile)
+
+    End Sub
+
     ''' <summary>
     ''' A tokenised BASIC program (.prg) as BASIC text for the project's target. Keywords come
     ''' from the target's token table; two-byte tokens are read through their prefix byte. Text in
-    ''' quotes and after REM is written as characters, with control codes in braces.
+    ''' quotes and after REM is written as characters, with control codes in braces. From a disk
+    ''' image, the program picked from its directory is imported.
     ''' </summary>
-    Private Sub BASICFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BASICFileToolStripMenuItem.Click, tsbtnImportBASIC.Click
+    Friend Sub ImportBASICFile(ByVal szFile As String)
 
-        Dim szFile As String = AskImportFile("Import BASIC File", "Program Files (*.prg)|*.prg|All Files (*.*)|*.*")
-        If szFile = "" Then Exit Sub
+        If {".d64", ".d71", ".d81"}.Contains(Path.GetExtension(szFile).ToLower) Then
+            Dim dlg As New dlgD64Image(szFile)
+            If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+            szFile = dlg.GetImportFileName()
+        End If
 
         Dim byPrg() As Byte = File.ReadAllBytes(szFile)
         Dim oBasic As New CBasic(CInt(m_project.TargetMachineType))
