@@ -1,0 +1,126 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CBMPrgGen
+Imports Xunit
+
+''' <summary>
+''' The tools' files: sprite DATA with no listing open, SID settings files, and a BASIC program
+''' taken from a disk image.
+''' </summary>
+Public Class ToolFileTests
+
+    ''' <summary>
+    ''' Answers the dialog of type T when it shows, from a timer of the dialog's own message loop.
+    ''' </summary>
+    Private Sub WhenShown(Of T As Form)(ByVal oAnswer As Action(Of T))
+        Dim oTimer As New Timer With {.Interval = 50}
+        AddHandler oTimer.Tick, Sub()
+                                    Dim frm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                    If frm Is Nothing OrElse Not frm.Visible Then Return
+                                    oTimer.Stop()
+                                    oAnswer(frm)
+                                End Sub
+        oTimer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' The registers the SID tool wrote to its chip.
+    ''' </summary>
+    Private Function Registers(ByVal oTool As dlgSIDToolBase) As Byte()
+        Return CType(oTool.m_Sid.GetType().GetField("m_byRegisters", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oTool.m_Sid), Byte()).Clone()
+    End Function
+
+    ''' <summary>
+    ''' File > Export > To Preview with no listing open: the data lines follow the destination
+    ''' picked in the dialog (numbered BASIC), after the sprite's REM line.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportsSpritesToPreviewWithNoListingOpen()
+        NewProject(Constants.targetMachine.C64)
+        Main.m_project.CurrentSource = Nothing
+        ' The editor takes its colours from the generator the main window's Load makes.
+        Main.m_oColourGen = New ColourGen
+        Main.SpriteEditorToolStripMenuItem.PerformClick()
+        Dim oEditor As dlgSpriteEdit = Main.m_frmSpriteEditor
+        Try
+            WhenShown(Of dlgSpriteDataGen)(Sub(dlg) dlg.AcceptButton.PerformClick())
+            oEditor.ToolStripMenuItem9.PerformClick()
+
+            Dim oPreview As frmPreview = Application.OpenForms.OfType(Of frmPreview)().Single()
+            Dim aszLines() As String = oPreview.txtPreview.Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            oPreview.Close()
+            Assert.StartsWith("1000 REM ", aszLines(0))
+            Assert.Equal("1010 DATA 0,0,0", aszLines(1))
+            Assert.Equal("1210 DATA 0,0,0", aszLines(21))
+            Assert.Equal(22, aszLines.Length)
+        Finally
+            oEditor.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Settings > Save writes the SID tool's settings; opening the .stf from the project, as the
+    ''' explorer does, brings the tool up with the same registers written.
+    ''' </summary>
+    <Fact>
+    Public Sub SavesAndLoadsSIDSettings()
+        NewProject(Constants.targetMachine.C64)
+        Dim szFile As String = Main.m_project.Location & "sound.stf"
+        Main.SIDToolStripMenuItem.PerformClick()
+        Dim oTool As dlgSIDToolBase = Main.m_frmSIDTool
+        oTool.cboV1Note.SelectedIndex = 5
+        oTool.cboV2Octave.SelectedIndex = 2
+        oTool.udV1PulseHi.Value = 8
+        oTool.udV2Attack.Value = 9
+        oTool.chkV3Saw.Checked = True
+        oTool.chkV1Output.Checked = True
+        oTool.udResonance.Value = 12
+        oTool.chkFilterV2.Checked = True
+        oTool.chkFiltLowPass.Checked = True
+        oTool.udVolume.Value = 7
+        oTool.tbFilter.Value = 700
+        oTool.btnPlay.PerformClick()
+        oTool.SaveSIDFile(szFile)
+        Dim abySaved() As Byte = Registers(oTool)
+        oTool.Close()
+
+        Assert.True(FileEventHandler.OpenDataEditor(Constants.sourceFileType.SIDSettings, szFile))
+        Try
+            Assert.Equal(abySaved, Registers(Main.m_frmSIDTool))
+            Assert.Equal(700, Main.m_frmSIDTool.tbFilter.Value)
+        Finally
+            Main.m_frmSIDTool.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' File > Import > BASIC File on a disk image: the program picked in dlgD64Image comes in as
+    ''' its listing.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsABASICProgramFromADiskImage()
+        NewProject(Constants.targetMachine.C64)
+        Dim szImage As String = Main.m_project.Location & "disk.d64"
+        Dim szPrg As String = Main.m_project.Location & "hello.prg"
+        ' 10 PRINT "HI" at $0801.
+        File.WriteAllBytes(szPrg, Bytes("01 08 0B 08 0A 00 99 20 22 48 49 22 00 00 00"))
+        Assert.True(CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "TESTDISK"))
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        Assert.True(CBMPrgGen.DiskModule.DiskImage.CopyToDisk("HELLO.prg", szPrg))
+
+        WhenShown(Of dlgD64Image)(Sub(dlg)
+                                      dlg.lstD64.SelectedIndex = 0
+                                      dlg.OK_Button.PerformClick()
+                                  End Sub)
+        Main.ImportBASICFile(szImage)
+
+        Dim frm As frmProgram = Main.m_project.CurrentSource
+        Try
+            Assert.Equal("10 print ""hi""", frm.FastColoredTextBox1.Text.Trim())
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+End Class
