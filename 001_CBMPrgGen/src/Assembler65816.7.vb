@@ -231,7 +231,7 @@ Partial Public Class Assembler65816
 
         ' A breakpoint set on this line (CurrentLine runs one ahead of nSourceLine) gets the address
         ' of the line's first byte.
-        If Not frmMain.m_project.BuildingProject AndAlso frmMain.m_cBreakpoints IsNot Nothing Then
+        If frmMain.m_cBreakpoints IsNot Nothing Then
             For Each bp As cBreakpoint In frmMain.m_cBreakpoints
                 If m_oCurrentAssemblySource.CurrentLine = bp.nSourceLine + 1 Then
                     bp.nValue = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize

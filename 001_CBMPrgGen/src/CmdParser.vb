@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class CmdParser
     Private m_szCmdResult As String
-    Public m_oParser As ExpressionParser = New ExpressionParser()
+    Public m_oParser As ExpressionParser = New ExpressionParser() With {.m_oSymbolLookUp = AddressOf LookUpBuildSymbol}
     Private nZork As Integer = 0
     ''' <summary>
     ''' Output base for "?", PETSCII and CHARCODE. It starts as hexadecimal and changes only through
@@ -307,6 +307,32 @@ Public Class CmdParser
                 End If
         End Select
         Return szBase
+    End Function
+
+    ''' <summary>
+    ''' Gives "?" the labels and variables of the last build (frmMain.m_cLabels and m_cVars), by
+    ''' name in any case, since the command comes upper-cased. A variable's value is worked out
+    ''' from its numbers, e.g. "$D020".
+    ''' </summary>
+    Private Function LookUpBuildSymbol(ByVal szName As String, ByRef dValue As Double) As Boolean
+        If frmMain.m_cLabels IsNot Nothing Then
+            For Each oLabel As cLabel In frmMain.m_cLabels
+                If String.Equals(oLabel.GetLabel, szName, StringComparison.OrdinalIgnoreCase) Then
+                    dValue = oLabel.GetAddress
+                    Return True
+                End If
+            Next
+        End If
+        If frmMain.m_cVars IsNot Nothing Then
+            For Each oVar As cAsmVar In frmMain.m_cVars
+                If String.Equals(oVar.GetVarname, szName, StringComparison.OrdinalIgnoreCase) Then
+                    Dim oValue As New ExpressionParser()
+                    dValue = oValue.ParseExpression(oVar.Value)
+                    Return oValue.GetLastParserError = ExpressionParser.PARSER_ERROR.NoError
+                End If
+            Next
+        End If
+        Return False
     End Function
 
     Public Function CmdResult() As String

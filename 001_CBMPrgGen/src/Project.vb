@@ -172,7 +172,7 @@ Partial Public Class Project
                         If bFirstPass Then
                             bp.nSourceLine = bpSource.nSourceLine + nCount
                         Else
-                            bp.nSourceLine = bpSource.nSourceLine + nOffset + nCount + 4
+                            bp.nSourceLine = bpSource.nSourceLine + nOffset + nCount
                         End If
 
                         cBPTemp.Add(bp)

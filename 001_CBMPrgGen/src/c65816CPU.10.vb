@@ -825,10 +825,11 @@ Partial Public Class c65816CPU
     End Sub
 
     ''' <summary>
-    ''' Every call also turns on bit 5 of the status register.
+    ''' In emulation mode every call also turns on bit 5 of the status register, the 6502's unused
+    ''' bit; in native mode that bit is the accumulator width (M) and stays as it is.
     ''' </summary>
     Private Sub SetNZFlags(ByVal nVal As Integer)
-        m_SRReg = m_SRReg Or &H20
+        If m_b6502EmulationMode Then m_SRReg = m_SRReg Or &H20
         ' Only the low byte decides Z, so an unmasked value such as $100 still sets it.
         If (nVal And &HFF) = 0 Then
             SetZeroFlag()

@@ -139,27 +139,24 @@ Partial Public Class cAssembler
         Dim tOp As Constants.tOperand
         Dim tEntry As Constants.tInstFind
 
-        If frmMain.m_project.BuildingProject = False Then
+        If frmMain.m_cBreakpoints IsNot Nothing Then
+            For Each bp As cBreakpoint In frmMain.m_cBreakpoints
+                ' CurrentLine runs one ahead of nSourceLine. The breakpoint gets the address
+                ' the next emitted byte will take, which is the start plus the size so far.
+                ' This happens before the empty-line and start-address checks, so a breakpoint
+                ' on a comment or blank line still gets that address.
+                If m_oCurrentAssemblySource.CurrentLine = bp.nSourceLine + 1 Then
+                    If m_bProcessedIncAsm = True Then
+                        bp.nValue = m_cPrograms.Item(2).m_nStartAddress + m_cPrograms.Item(2).m_nSize
+                        bp.nValue += m_nBreakpointOffset
 
-            If frmMain.m_cBreakpoints IsNot Nothing Then
-                For Each bp As cBreakpoint In frmMain.m_cBreakpoints
-                    ' CurrentLine runs one ahead of nSourceLine. The breakpoint gets the address
-                    ' the next emitted byte will take, which is the start plus the size so far.
-                    ' This happens before the empty-line and start-address checks, so a breakpoint
-                    ' on a comment or blank line still gets that address.
-                    If m_oCurrentAssemblySource.CurrentLine = bp.nSourceLine + 1 Then
-                        If m_bProcessedIncAsm = True Then
-                            bp.nValue = m_cPrograms.Item(2).m_nStartAddress + m_cPrograms.Item(2).m_nSize
-                            bp.nValue += m_nBreakpointOffset
-
-                        Else
-                            bp.nValue = m_cPrograms.Item(m_nCurrentPrg).m_nStartAddress + m_cPrograms.Item(m_nCurrentPrg).m_nSize
-                        End If
-
-                        Exit For
+                    Else
+                        bp.nValue = m_cPrograms.Item(m_nCurrentPrg).m_nStartAddress + m_cPrograms.Item(m_nCurrentPrg).m_nSize
                     End If
-                Next
-            End If
+
+                    Exit For
+                End If
+            Next
         End If
 
         Dim bArg As Boolean = False

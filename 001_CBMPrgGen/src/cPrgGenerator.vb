@@ -46,10 +46,11 @@ Public Class cPrgGenerator
 
         frmMain.m_bAssemblingFragment = bFragment
         frmMain.m_szGenerateTo = ""
-        If bBuildingProject Then
+        ' A batch build assembles each file alone, so it takes that file's breakpoints.
+        If bBuildingProject And Not frmMain.m_project.BatchMode Then
             frmMain.m_cBreakpoints = frmMain.m_project.GetBreakPoints()
         ElseIf m_cAsmFiles.Count > 0 Then
-            frmMain.m_cBreakpoints = frmMain.m_project.GetBreakPoints(m_cAsmFiles(0))
+            frmMain.m_cBreakpoints = frmMain.m_project.GetBreakPoints(If(bBuildingProject, szFile, m_cAsmFiles(0)))
         End If
 
         ' The temporary file is named by the sources it was made from.
