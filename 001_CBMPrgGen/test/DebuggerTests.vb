@@ -18,7 +18,7 @@ Public Class DebuggerTests
     End Function
 
     ''' <summary>
-    ''' Toggles a breakpoint on a line of a file's editor breakpoints, as the editor's menu does.
+    ''' Sets a breakpoint on a line (counted from 0) of a file, as the editor's Toggle Breakpoint does.
     ''' </summary>
     Private Sub SetBreakpoint(ByVal oProject As Project, ByVal szFile As String, ByVal nLine As Integer)
         oProject.FindSourceFile(szFile).m_cBreakpoints.Add(New cBreakpoint With {
@@ -64,7 +64,7 @@ Public Class DebuggerTests
             Dim nSteps As Integer = 0
             Do While oCPU.ExecuteInstruction(True)
                 ' From rep #$30 (ending at $2004) on, bit 5 of native mode is the accumulator
-                ' width and stays clear; a set one would make sta throw.
+                ' width and stays clear; checked at each step, before a set one makes sta throw.
                 If oCPU.PCReg >= &H2004 Then Assert.Equal(0, oCPU.SRReg And &H20)
                 nSteps += 1
                 Assert.True(nSteps < 20, "no stop at the breakpoint")
