@@ -19,27 +19,22 @@ Public Class BuildTests
         Dim aszNames() As String = {"cfgAssyDumpLevel", "cfgShowDisAss"}
         Dim aoSaved() As Object = aszNames.Select(Function(sz) CBMPrgGen.My.Settings(sz)).ToArray()
         Dim szText As String = ""
-        Using tmr As New Timer With {.Interval = 50}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As frmDisAss In Application.OpenForms.OfType(Of frmDisAss)().ToList()
-                                         szText &= frm.FastColoredTextBox1.Text
-                                         frm.Close()
-                                     Next
-                                 End Sub
-            Try
-                For Each szName As String In aszNames
-                    With CBMPrgGen.My.Settings.Properties(szName)
-                        CBMPrgGen.My.Settings(szName) = Convert.ChangeType(.DefaultValue, .PropertyType)
-                    End With
-                Next
-                tmr.Start()
-                Build(oProject)
-            Finally
-                For n As Integer = 0 To aszNames.Length - 1
-                    CBMPrgGen.My.Settings(aszNames(n)) = aoSaved(n)
-                Next
-            End Try
-        End Using
+        Try
+            For Each szName As String In aszNames
+                With CBMPrgGen.My.Settings.Properties(szName)
+                    CBMPrgGen.My.Settings(szName) = Convert.ChangeType(.DefaultValue, .PropertyType)
+                End With
+            Next
+            AnswerModal(Of frmDisAss)(Sub(frm)
+                                          szText = frm.FastColoredTextBox1.Text
+                                          frm.Close()
+                                      End Sub)
+            Build(oProject)
+        Finally
+            For n As Integer = 0 To aszNames.Length - 1
+                CBMPrgGen.My.Settings(aszNames(n)) = aoSaved(n)
+            Next
+        End Try
         Return szText
     End Function
 

@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports CBMPrgGen
 Imports Xunit
 
@@ -62,5 +64,51 @@ Friend Module TestSupport
     Friend Function Bytes(ByVal szHex As String) As Byte()
         Return szHex.Split(" "c).Select(Function(s) Convert.ToByte(s, 16)).ToArray()
     End Function
+
+End Module
+
+''' <summary>
+''' What a user does in the windows that tests cannot click: answering a modal dialog (filled in
+''' from a timer that ticks inside the dialog's own message loop, so the call that shows it goes on)
+''' and pressing the mouse on a control.
+''' </summary>
+Friend Module UserInput
+
+    ''' <summary>
+    ''' Runs fill on the first visible form of type T (that bMatch accepts) that the next call shows;
+    ''' the timer returned can be stopped where the form may not come.
+    ''' </summary>
+    Friend Function AnswerModal(Of T As Form)(ByVal fill As Action(Of T), Optional ByVal bMatch As Func(Of T, Boolean) = Nothing) As Timer
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (bMatch Is Nothing OrElse bMatch(f)))
+                                 If dlg Is Nothing Then Return
+                                 tmr.Stop()
+                                 fill(dlg)
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    ''' <summary>
+    ''' Chooses szFile in the open or save file dialog that the next call shows (Mono's own dialog
+    ''' form: its editable box is the file name).
+    ''' </summary>
+    Friend Sub AnswerFileDialog(ByVal szFile As String)
+        AnswerModal(Of Form)(Sub(dlg)
+                                 dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = szFile
+                                 dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+                             End Sub, Function(f) f.Modal AndAlso f.GetType().FullName.StartsWith("System.Windows.Forms."))
+    End Sub
+
+    ''' <summary>
+    ''' A left button press (and its release, with bUp) at a point of a control.
+    ''' </summary>
+    Friend Sub PressMouse(ByVal ctl As Control, ByVal nX As Integer, ByVal nY As Integer, Optional ByVal bUp As Boolean = False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, nX, nY, 0)
+        For Each szEvent As String In If(bUp, {"OnMouseDown", "OnMouseUp"}, {"OnMouseDown"})
+            GetType(Control).GetMethod(szEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
+        Next
+    End Sub
 
 End Module

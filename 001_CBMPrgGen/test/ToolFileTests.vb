@@ -11,20 +11,6 @@ Imports Xunit
 Public Class ToolFileTests
 
     ''' <summary>
-    ''' Answers the dialog of type T when it shows, from a timer of the dialog's own message loop.
-    ''' </summary>
-    Private Sub WhenShown(Of T As Form)(ByVal oAnswer As Action(Of T))
-        Dim oTimer As New Timer With {.Interval = 50}
-        AddHandler oTimer.Tick, Sub()
-                                    Dim frm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                    If frm Is Nothing OrElse Not frm.Visible Then Return
-                                    oTimer.Stop()
-                                    oAnswer(frm)
-                                End Sub
-        oTimer.Start()
-    End Sub
-
-    ''' <summary>
     ''' The registers the SID tool wrote to its chip.
     ''' </summary>
     Private Function Registers(ByVal oTool As dlgSIDToolBase) As Byte()
@@ -44,7 +30,7 @@ Public Class ToolFileTests
         Main.SpriteEditorToolStripMenuItem.PerformClick()
         Dim oEditor As dlgSpriteEdit = Main.m_frmSpriteEditor
         Try
-            WhenShown(Of dlgSpriteDataGen)(Sub(dlg) dlg.AcceptButton.PerformClick())
+            AnswerModal(Of dlgSpriteDataGen)(Sub(dlg) dlg.AcceptButton.PerformClick())
             oEditor.ToolStripMenuItem9.PerformClick()
 
             Dim oPreview As frmPreview = Application.OpenForms.OfType(Of frmPreview)().Single()
@@ -109,7 +95,7 @@ Public Class ToolFileTests
         Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
         Assert.True(CBMPrgGen.DiskModule.DiskImage.CopyToDisk("HELLO.prg", szPrg))
 
-        WhenShown(Of dlgD64Image)(Sub(dlg)
+        AnswerModal(Of dlgD64Image)(Sub(dlg)
                                       dlg.lstD64.SelectedIndex = 0
                                       dlg.OK_Button.PerformClick()
                                   End Sub)

@@ -18,7 +18,7 @@ Public Class ToolsTests
     <Fact>
     Public Sub DataGeneratorWritesTheValuesAsByteLines()
         Dim szLines() As String = ToolLines("data.asm", "", Main.DataGeneratorToolStripMenuItem,
-            Sub() Answer(Of dlgFunction)(Sub(dlg)
+            Sub() AnswerModal(Of dlgFunction)(Sub(dlg)
                                              dlg.txtFunction.Text = "x*x"
                                              dlg.txtXFrom.Text = "2"
                                              dlg.txtXTo.Text = "12"
@@ -57,10 +57,10 @@ Public Class ToolsTests
     <Fact>
     Public Sub StringFormatterCutsTheSelectionIntoPrintLines()
         Dim szLines() As String = ToolLines("prog.bas", "say ""hi"" to the world", Main.StringFormatterToolStripMenuItem,
-            Sub() Answer(Of Form)(Sub(dlg)
-                                      dlg.Controls.OfType(Of TextBox)().Single().Text = "8"
-                                      dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                                  End Sub))
+            Sub() AnswerModal(Of Form)(Sub(dlg)
+                                           dlg.Controls.OfType(Of TextBox)().Single().Text = "8"
+                                           dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                       End Sub, Function(f) f.Modal))
         Assert.Equal({"1000 PRINT ""say 'hi'""", "1010 PRINT "" to the """, "1020 PRINT ""world"""}, szLines)
     End Sub
 
@@ -73,14 +73,14 @@ Public Class ToolsTests
         Dim oProject As Project = NewProject(Constants.targetMachine.C64)
         File.WriteAllBytes(oProject.Location & "a.bin", {1, 2})
         File.WriteAllBytes(oProject.Location & "b.bin", {3, 4, 5})
-        Answer(Of Form)(Sub(dlgOpen)
-                            FileName(dlgOpen).Text = """a.bin"" ""b.bin"""
-                            Answer(Of Form)(Sub(dlgSave)
-                                                FileName(dlgSave).Text = "ab.bin"
-                                                dlgSave.AcceptButton.PerformClick()
-                                            End Sub, "Combined file")
-                            dlgOpen.AcceptButton.PerformClick()
-                        End Sub, "Files to combine")
+        AnswerModal(Of Form)(Sub(dlgOpen)
+                                 FileName(dlgOpen).Text = """a.bin"" ""b.bin"""
+                                 AnswerModal(Of Form)(Sub(dlgSave)
+                                                          FileName(dlgSave).Text = "ab.bin"
+                                                          dlgSave.AcceptButton.PerformClick()
+                                                      End Sub, Function(f) f.Modal AndAlso f.Text = "Combined file")
+                                 dlgOpen.AcceptButton.PerformClick()
+                             End Sub, Function(f) f.Modal AndAlso f.Text = "Files to combine")
         Main.CombineFilesToolStripMenuItem.PerformClick()
         Assert.Equal({1, 2, 3, 4, 5}, File.ReadAllBytes(oProject.Location & "ab.bin").Select(Function(by) CInt(by)).ToArray())
     End Sub
@@ -104,20 +104,6 @@ Public Class ToolsTests
             Next
         End Try
     End Function
-
-    ''' <summary>
-    ''' Runs answer on the first visible modal form of type T (with the title given) that shows.
-    ''' </summary>
-    Private Sub Answer(Of T As Form)(ByVal answer As Action(Of T), Optional ByVal szTitle As String = Nothing)
-        Dim tmr As New Timer With {.Interval = 50}
-        AddHandler tmr.Tick, Sub()
-                                 Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso (szTitle Is Nothing OrElse f.Text = szTitle))
-                                 If dlg Is Nothing Then Return
-                                 tmr.Stop()
-                                 answer(dlg)
-                             End Sub
-        tmr.Start()
-    End Sub
 
     ''' <summary>
     ''' The file name box of Mono's file dialog (its editable combo box).
