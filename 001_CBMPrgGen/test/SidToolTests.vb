@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports CBMPrgGen
@@ -42,7 +41,7 @@ Public Class SidToolTests
 
             Dim dExpected As New Dictionary(Of Integer, Integer) From {
                 {7, &H31}, {8, &H1C}, {9, 0}, {10, 8}, {11, 65}, {12, &H12}, {13, &HC5}, {21, 4}, {22, 87}, {23, &HA2}, {24, &H1F}}
-            Dim abyChip() As Byte = CType(dlg.m_Sid.GetType().GetField("m_byRegisters", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg.m_Sid), Byte())
+            Dim abyChip() As Byte = SIDRegisters(dlg)
             Assert.Equal(dExpected, dExpected.Keys.ToDictionary(Function(n) n, Function(n) CInt(abyChip(n))))
 
             dlg.chkGenV1.Checked = False

@@ -61,6 +61,13 @@ Friend Module TestSupport
         Return File.ReadAllBytes(szPrg)
     End Function
 
+    ''' <summary>
+    ''' The registers the SID tool wrote to its chip.
+    ''' </summary>
+    Friend Function SIDRegisters(ByVal oTool As dlgSIDToolBase) As Byte()
+        Return CType(oTool.m_Sid.GetType().GetField("m_byRegisters", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oTool.m_Sid), Byte()).Clone()
+    End Function
+
     Friend Function Bytes(ByVal szHex As String) As Byte()
         Return szHex.Split(" "c).Select(Function(s) Convert.ToByte(s, 16)).ToArray()
     End Function

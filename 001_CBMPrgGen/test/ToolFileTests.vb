@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports CBMPrgGen
 Imports Xunit
@@ -9,13 +8,6 @@ Imports Xunit
 ''' taken from a disk image.
 ''' </summary>
 Public Class ToolFileTests
-
-    ''' <summary>
-    ''' The registers the SID tool wrote to its chip.
-    ''' </summary>
-    Private Function Registers(ByVal oTool As dlgSIDToolBase) As Byte()
-        Return CType(oTool.m_Sid.GetType().GetField("m_byRegisters", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oTool.m_Sid), Byte()).Clone()
-    End Function
 
     ''' <summary>
     ''' File > Export > To Preview with no listing open: the data lines follow the destination
@@ -68,12 +60,12 @@ Public Class ToolFileTests
         oTool.tbFilter.Value = 700
         oTool.btnPlay.PerformClick()
         oTool.SaveSIDFile(szFile)
-        Dim abySaved() As Byte = Registers(oTool)
+        Dim abySaved() As Byte = SIDRegisters(oTool)
         oTool.Close()
 
         Assert.True(FileEventHandler.OpenDataEditor(Constants.sourceFileType.SIDSettings, szFile))
         Try
-            Assert.Equal(abySaved, Registers(Main.m_frmSIDTool))
+            Assert.Equal(abySaved, SIDRegisters(Main.m_frmSIDTool))
             Assert.Equal(700, Main.m_frmSIDTool.tbFilter.Value)
         Finally
             Main.m_frmSIDTool.Close()
