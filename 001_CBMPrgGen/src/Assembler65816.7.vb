@@ -29,8 +29,8 @@ Partial Public Class Assembler65816
     Public Function Assemble(ByVal szSourceFile As String, ByVal bBuildingProject As Boolean) As Integer
         Dim szSource() As String = File.ReadAllLines(szSourceFile)
         Dim nErrors As Integer
-        ' The listing of pass 3 is only built when the full dump will show it.
-        Dim nDumpLevel As Integer = My.Settings.cfgAssyDumpLevel
+        ' The listing of pass 3 is only built when the dump will show it, as in cAssembler.Assemble.
+        Dim bDumpListing As Boolean = My.Settings.cfgAssyDumpLevel > 1 Or (My.Settings.cfgAssyDumpLevel = 1 And My.Settings.cfgShowDisAss)
 
         m_oExpression.m_oSymbolLookUp = AddressOf LookUpSymbolValue
         m_lMacroLines = New List(Of String)
@@ -43,7 +43,7 @@ Partial Public Class Assembler65816
 
         m_nPass = 1
         Do
-            nErrors = AssemblePass(szSourceFile, szSource, bBuildingProject, nDumpLevel > 1)
+            nErrors = AssemblePass(szSourceFile, szSource, bBuildingProject, bDumpListing)
             If nErrors = -1 Or m_nPass = 3 Or (m_nPass = 1 And nErrors > 0) Then Exit Do
             m_nPass += 1
         Loop
@@ -57,8 +57,7 @@ Partial Public Class Assembler65816
             If szOverlap <> "" Then frmMain.m_Logger.LogWarning(szOverlap, szSourceFile, -1)
 
             If My.Settings.cfgGenVICEDump Then DumpVICEDebugInfo()
-            If nDumpLevel = 1 Then ShowDisassembly()
-            If nDumpLevel > 1 Then ShowFullDisassembly(szBinDump)
+            If bDumpListing Then ShowFullDisassembly(szBinDump)
         End If
 
         Return nErrors

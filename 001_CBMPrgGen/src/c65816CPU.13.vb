@@ -1058,8 +1058,8 @@ Partial Public Class c65816CPU
     End Sub
 
     ''' <summary>
-    ''' Both directions truncate A, X and Y to their low 8 bits and set bit 8 of SP. Carry is set on
-    ''' the way into emulation and cleared on the way out.
+    ''' Both directions truncate A, X and Y to their low 8 bits and set bit 8 of SP. Carry is left as
+    ''' XCEImplied swapped it.
     ''' </summary>
     Private Sub ChangeEmulationMode(ByVal bNativeIntoEMUMode As Boolean)
 
@@ -1070,7 +1070,6 @@ Partial Public Class c65816CPU
             ' Or only sets bit 8, so higher bits stay, e.g. $2050 becomes $2150. SP is forced into
             ' page one only when it was already below $200.
             m_SPReg = m_SPReg Or &H100
-            SetCarryFlag()
         Else
             m_AReg = m_AReg And &HFF
             m_XReg = m_XReg And &HFF
@@ -1078,8 +1077,6 @@ Partial Public Class c65816CPU
             ' m_nStackBase is written only on this path. StackBase() below does not read it.
             m_nStackBase = &H1FF
             m_SPReg = m_SPReg Or &H100
-
-            ClearCarryFlag()
         End If
     End Sub
 

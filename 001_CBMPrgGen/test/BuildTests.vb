@@ -39,14 +39,18 @@ Public Class BuildTests
     End Function
 
     ''' <summary>
-    ''' A build of a 6502 and of a 65816 source at the default settings shows the listing.
+    ''' A build of a 6502 and of a 65816 source at the default settings shows the listing; the 65816
+    ''' one lists a 16-bit immediate with its three bytes, as assembled.
     ''' </summary>
     <Fact>
     Public Sub ABuildShowsTheListingAtTheDefaultSettings()
         Dim szListing As String = BuildAndReadListing(String.Join(vbCrLf, "*=$c000", "start   lda #5", "        rts"))
         Assert.Contains("C000   A9 05", szListing)
         Assert.Contains("start   lda #5", szListing)
-        Assert.Contains("2000   A9 12      LDA #$12", BuildAndReadListing(String.Join(vbCrLf, "supercpu", "*=$2000", "        lda #$12", "        rtl")))
+        szListing = BuildAndReadListing(String.Join(vbCrLf, "supercpu", "*=$2000", "        rep #$30", "        longa on", "        lda #$1234", "        sta $7e2000"))
+        Assert.Contains("002002   A9 34 12", szListing)
+        Assert.Contains("lda #$1234", szListing)
+        Assert.Contains("002005   8F 00 20 7E", szListing)
     End Sub
 
     ''' <summary>

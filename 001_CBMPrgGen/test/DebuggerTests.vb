@@ -82,6 +82,30 @@ Public Class DebuggerTests
     End Sub
 
     ''' <summary>
+    ''' XCE swaps carry and the emulation bit as the debugger steps it: clc / xce goes native with
+    ''' carry set, and sec / xce goes back to emulation with carry clear.
+    ''' </summary>
+    <Fact>
+    Public Sub XCESwapsCarryAndTheEmulationBit()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " rep #$30", " sec", " xce", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = frm.oEMU
+            Dim anStatus As New List(Of Integer)
+            For n As Integer = 1 To 5
+                oCPU.ExecuteInstruction(True)
+                anStatus.Add(oCPU.SRReg)
+            Next
+            Assert.Equal(&H31, anStatus(1))
+            Assert.Equal(&H1, anStatus(2))
+            Assert.Equal(0, anStatus(4) And &H1)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' After a build the console's "?" evaluates the build's labels and variables (the command
     ''' comes upper-cased) alongside numbers; a name the build does not hold stays unknown.
     ''' </summary>
