@@ -66,6 +66,7 @@ Module GitHubLib
             Console.WriteLine(repoPath)
             m_szRepo = PathofRepo
             frmMain.m_project.HasGitRepository = True
+            frmMain.ToolStripStatusLabelGit.Text = "Git Repo : Yes"
             GenerateIgnoreList(m_szRepo, szProjectName, szComment, szAuthor)
             Return "Created repo : " & repoPath
         Catch ex As Exception

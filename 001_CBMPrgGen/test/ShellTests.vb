@@ -39,7 +39,7 @@ Public Class ShellTests
     ''' <summary>
     ''' Git on a repository made for the project: the ignore list that init writes keeps a listed
     ''' file out of Add All, and after a commit the diff of a CRLF source shows only the changed
-    ''' line.
+    ''' line. Git > Init shows the repository in the status bar at once.
     ''' </summary>
     <Fact>
     Public Sub GitIgnoresListedFilesAndDiffsOnlyTheChangedLine()
@@ -47,7 +47,8 @@ Public Class ShellTests
         Dim szFolder As String = MiscFunctions.HostPath(oProject.Location)
         File.WriteAllText(Path.Combine(szFolder, "prog.obj"), "x")
 
-        Assert.StartsWith("Created repo", GitHubLib.gitInit(oProject.Location, oProject.Name, "first", "me", False))
+        Main.InitToolStripMenuItem.PerformClick()
+        Assert.Equal("Git Repo : Yes", Main.ToolStripStatusLabelGit.Text)
         GitHubLib.gitAddAll()
         Assert.Equal("Changes committed", GitHubLib.gitCommit("first", "me", "me@example.com"))
         Using repo As New LibGit2Sharp.Repository(szFolder)
