@@ -115,17 +115,15 @@ Public Class BasicV2Tools
 
                     If bLookForCodeLine Then
 
-                        ' The ON branch rewrites the whole line through szLine and stores it
-                        ' directly in szSrc(y). bError then ends the character scan, so
-                        ' szUpdatedLine, which holds only the text before ON, does not overwrite
-                        ' it below.
                         If szWholeLine.StartsWith("on", True, Nothing) Then
 
                             'Locate all line numbers after on
                             nOnPos = 0
                             Dim strLineNums(100) As String
-                            ' Targets are read from the end of the line backwards, so the ON
-                            ' target list must be the last thing on the line.
+                            ' The targets are read backwards from the end of the ON statement, which
+                            ' runs up to the next colon; the scan goes on after it.
+                            Dim nColon As Integer = InStr(szWholeLine & ":", ":")
+                            szLine = Left(szWholeLine, nColon - 1)
                             OSLineCnt = GetONLineNumbers(szLine, nOnPos, strLineNums)
 
                             ctr = 0
@@ -148,8 +146,9 @@ Public Class BasicV2Tools
                                 szLine = szThen
                             Loop Until strLineNums(ctr) = ""
 
-                            szSrc(y) = szThen
-                            bError = True
+                            szUpdatedLine += szThen
+                            szWholeLine = Mid(szWholeLine, nColon)
+                            szLine = szSrc(y)
 
                         ElseIf szWholeLine.StartsWith("goto", True, Nothing) Then
 
@@ -251,9 +250,6 @@ Public Class BasicV2Tools
                             End If
                         End If
                     End If
-                    ' Set only by the ON branch, which has already stored the finished line.
-                    If bError Then Exit Do
-
                     szUpdatedLine += Left(szWholeLine, 1)
                     If szWholeLine.Length > 0 Then
                         szWholeLine = Right(szWholeLine, szWholeLine.Length - 1)

@@ -220,6 +220,15 @@ Partial Public Class frmMain
                     End If
                     sbText.Append(szKeyword)
                     If szKeyword.ToUpper = "REM" Then bRem = True
+                ElseIf byCode = 32 And My.Settings.cfgImportConvertSpaces AndAlso p + 1 < byPrg.Length AndAlso byPrg(p + 1) = 32 Then
+                    ' A run of spaces becomes one {space*n} code, which the build reads back to n spaces.
+                    Dim nSpaces As Integer = 0
+                    While p < byPrg.Length AndAlso byPrg(p) = 32
+                        nSpaces += 1
+                        p += 1
+                    End While
+                    sbText.Append("{space*" & nSpaces & "}")
+                    Continue While
                 Else
                     sbText.Append(oBasic.GetScreenCodeString(byCode))
                 End If

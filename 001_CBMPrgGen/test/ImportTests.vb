@@ -55,4 +55,27 @@ Public Class ImportTests
             Bytes("01 A9 FF 10")))
     End Sub
 
+    ''' <summary>
+    ''' C64: 30 PRINT"A    B":PRINT"C D" -- with Options > .prg Import "Convert multiple spaces"
+    ''' on, the four spaces come in as one {space*4} code and the single space stays; off, the
+    ''' spaces stay as they are.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsRunsOfSpacesAsSpaceCodesWhenAsked()
+        Dim szFile As String = Path.Combine(NewProject(Constants.targetMachine.C64).Location, "spaces.prg")
+        Dim abyPrg() As Byte = Bytes("01 08 16 08 1E 00 99 22 41 20 20 20 20 42 22 3A 99 22 43 20 44 22 00 00 00")
+        Dim bUppercase As Boolean = CBMPrgGen.My.Settings.cfgImportAsUppercase
+        Dim bConvert As Boolean = CBMPrgGen.My.Settings.cfgImportConvertSpaces
+        Try
+            CBMPrgGen.My.Settings.cfgImportAsUppercase = False
+            CBMPrgGen.My.Settings.cfgImportConvertSpaces = True
+            Assert.Equal("30 print""a{space*4}b"":print""c d""" & vbCrLf, Import(Main.BASICFileToolStripMenuItem, szFile, abyPrg))
+            CBMPrgGen.My.Settings.cfgImportConvertSpaces = False
+            Assert.Equal("30 print""a    b"":print""c d""" & vbCrLf, Import(Main.BASICFileToolStripMenuItem, szFile, abyPrg))
+        Finally
+            CBMPrgGen.My.Settings.cfgImportAsUppercase = bUppercase
+            CBMPrgGen.My.Settings.cfgImportConvertSpaces = bConvert
+        End Try
+    End Sub
+
 End Class

@@ -86,6 +86,18 @@ Public Class ToolsTests
     End Sub
 
     ''' <summary>
+    ''' Renumber from 100 by 10 (as Tools > Renumber calls it): the ON list is read up to the colon
+    ''' and the GOTO after it is renumbered too.
+    ''' </summary>
+    <Fact>
+    Public Sub RenumberReadsAnOnListUpToTheColon()
+        NewProject(Constants.targetMachine.C64)
+        Dim aszSource() As String = {"10 print 1", "20 on x gosub 10,30:goto 30", "30 end"}
+        Dim szResult As String = New BasicV2Tools().Renumber(100, 10, aszSource, "prog.bas")
+        Assert.Equal(String.Join(vbCrLf, {"100 print 1", "110 on x gosub 100,120:goto 120", "120 end"}), szResult)
+    End Sub
+
+    ''' <summary>
     ''' The lines of a new source (name and text) after a Tools item ran on all of its text, with
     ''' its dialogs answered as answer says.
     ''' </summary>

@@ -1328,7 +1328,7 @@ Namespace My
         ''' </summary>
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property cfgImportConvertSpaces() As Boolean
             Get
                 Return CType(Me("cfgImportConvertSpaces"),Boolean)
