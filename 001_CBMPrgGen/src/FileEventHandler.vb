@@ -72,7 +72,7 @@ Module FileEventHandler
 
     ''' <summary>
     ''' Asks for the name of a new file, creates it in the project (empty, or a new sheet for a
-    ''' sprite or character file) and opens it.
+    ''' sprite, character, screen or SID settings file) and opens it.
     ''' </summary>
     Public Sub AddNewFile(Optional ByVal nType As sourceFileType = sourceFileType.None)
 
@@ -91,8 +91,9 @@ Module FileEventHandler
             nType = frmMain.m_project.GetFileTypeFromName(szFile)
         End If
         Try
-            ' A sprite sheet or character set is written as its editor writes a new one, so that
-            ' the editor can read it.
+            ' A sprite sheet, character set, screen design or SID settings file is written as its
+            ' editor writes a new one, so that the editor can read it: a screen design is saved by a
+            ' screen editor opened on the file, SID settings by the SID tool, which then holds it.
             Select Case nType
                 Case sourceFileType.SpriteData
                     Dim oSprites As New CSprites
@@ -101,6 +102,13 @@ Module FileEventHandler
                 Case sourceFileType.CharData
                     Dim oCharSet As New CCharSet
                     oCharSet.SaveCharSetAsXML(szFile)
+                Case sourceFileType.ScreenDesignerData
+                    frmMain.m_frmScreenDesigner = New frmScreenDesigner(szFile)
+                    frmMain.m_frmScreenDesigner.Show(frmMain)
+                    frmMain.m_frmScreenDesigner.SaveToolStripMenuItem.PerformClick()
+                Case sourceFileType.SIDSettings
+                    OpenDataEditor(nType)
+                    frmMain.m_frmSIDTool.SaveSIDFile(szFile)
                 Case Else
                     File.WriteAllText(szFile, "")
             End Select
@@ -164,7 +172,7 @@ Module FileEventHandler
         Select Case nType
             Case sourceFileType.BASIC, sourceFileType.PBASIC, sourceFileType.Assembly, sourceFileType.Assembly65816,
                  sourceFileType.KickAssembler, sourceFileType.Text, sourceFileType.SEQ, sourceFileType.Other,
-                 sourceFileType.SpriteData, sourceFileType.CharData
+                 sourceFileType.SpriteData, sourceFileType.CharData, sourceFileType.ScreenDesignerData, sourceFileType.SIDSettings
                 frmMain.OpenFileFromProjectView(szFile)
         End Select
 

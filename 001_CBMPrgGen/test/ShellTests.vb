@@ -84,6 +84,41 @@ Public Class ShellTests
     End Sub
 
     ''' <summary>
+    ''' Project > Add New Item of a screen design and of SID settings writes each as its tool saves
+    ''' a new one and opens the tool on it; Add Existing Item of each opens its tool again, which
+    ''' reads the file with no message.
+    ''' </summary>
+    <Fact>
+    Public Sub AddsScreenDesignAndSIDSettingsOpenInTheirTools()
+        Dim szFolder As String = NewProject(Constants.targetMachine.C64).Location
+        Main.m_oColourGen = New ColourGen
+        Dim szScreen As String = Path.Combine(szFolder, "scr.sdd")
+        Dim szSID As String = Path.Combine(szFolder, "snd.stf")
+        Dim bMessage As Boolean = False
+        Dim tmr As Timer = AnswerModal(Of Form)(Sub(dlg)
+                                                    bMessage = True
+                                                    dlg.Controls.OfType(Of Button)().First().PerformClick()
+                                                End Sub, Function(f) f.Modal AndAlso f.GetType().Name = "MessageBoxForm")
+        Try
+            For Each mnuAdd As ToolStripMenuItem In {Main.AddNewItemToolStripMenuItem, Main.AddExistingItemToolStripMenuItem}
+                AnswerFileDialog(szScreen)
+                mnuAdd.PerformClick()
+                Assert.True(Main.m_frmScreenDesigner.Visible)
+                Assert.Equal("Screen Editor [scr.sdd]", Main.m_frmScreenDesigner.Text)
+                Main.m_frmScreenDesigner.Close()
+                AnswerFileDialog(szSID)
+                mnuAdd.PerformClick()
+                Assert.True(Main.m_frmSIDTool.Visible)
+                Main.m_frmSIDTool.Close()
+            Next
+            Assert.False(bMessage)
+        Finally
+            tmr.Stop()
+            Main.m_project.CloseProject(False)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The lines of the window that a Tools item makes from the whole of a source.
     ''' </summary>
     Private Function ToolLines(ByVal szSource As String, ByVal mnuTool As ToolStripMenuItem) As String()
