@@ -30,11 +30,9 @@ Public Class BasicV2Tools
         Dim p, x, y, ctr As Integer
         Dim szNewNum As String
         Dim szLine As String
-        Dim bError As Boolean
         Dim szRetVal As String
 
         y = 1
-        bError = False
         cLineNumbers = New Collection
 
         'Log errors
@@ -88,7 +86,6 @@ Public Class BasicV2Tools
             Dim blnCodeLine As Boolean = False
             Trace.WriteLine(szSrc(y))
             szLine = szSrc(y)
-            bError = False
             Dim szWholeLine As String = szLine
 
             If Not szWholeLine.StartsWith("!", True, Nothing) _
@@ -255,11 +252,7 @@ Public Class BasicV2Tools
                         szWholeLine = Right(szWholeLine, szWholeLine.Length - 1)
                     End If
                 Loop
-                ' bOutOfRange stays set for every later line once a target fails, and the method
-                ' then returns "##INVALID##" after this pass.
-                If bError = False Or bOutOfRange Then
-                    szSrc(y) = szUpdatedLine
-                End If
+                szSrc(y) = szUpdatedLine
             End If
             y += 1
         Loop
