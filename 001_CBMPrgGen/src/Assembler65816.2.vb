@@ -185,7 +185,7 @@ Partial Public Class Assembler65816
                     ' the new file.
                     m_nErrLineNo = 0
                     m_nIfDefSkip = 0
-                    bSourceLine = m_nExpandedMacroLines = 0
+                    m_nExpandedMacroLines = 0
 
                     Return AssemblerConstants.AssemblyError.NoError
 
