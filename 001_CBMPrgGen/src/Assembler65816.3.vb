@@ -32,7 +32,7 @@ Partial Public Class Assembler65816
                         ' From pass 2 on, a value that does not start with a digit is read as
                         ' a symbol with at most one operator. In pass 1 such a value yields 0,
                         ' so forward references do not fail.
-                        If m_nPass >= 2 And Not IsNumeric(sValue(0)) Then
+                        If m_nPass >= 2 And Not IsNumeric(sValue(0)) And Not IsNumeric(sValue) Then
                             Dim szPar As String = ""
                             ' Operators are tried in the order +, -, /, *, and only the parts
                             ' before and directly after the split are used, so "base+2+3"
@@ -62,22 +62,22 @@ Partial Public Class Assembler65816
                                 If szPar = mvar2.GetVarname Then
                                     Select Case ePars
                                         Case Evaluation.None
-                                            nValue = CInt(mvar2.Value)
+                                            nValue = VarTextToInt(mvar2.Value)
                                         Case Evaluation.Add
                                             ' Val reads the leading number of the right-hand
                                             ' side and ignores trailing text, so "tab+4x" adds 4
                                             ' and "tab+x" adds 0.
-                                            nValue = mvar2.Value + Val(szPars(1))
+                                            nValue = VarTextToInt(mvar2.Value) + Val(szPars(1))
                                         Case Evaluation.Divide
                                             ' The quotient is a Double and is rounded to the
                                             ' nearest even integer on assignment. For example,
                                             ' 1001/2 = 500.5 becomes 500 and 1003/2 = 501.5
                                             ' becomes 502.
-                                            nValue = mvar2.Value / Val(szPars(1))
+                                            nValue = VarTextToInt(mvar2.Value) / Val(szPars(1))
                                         Case Evaluation.Multiply
-                                            nValue = mvar2.Value * Val(szPars(1))
+                                            nValue = VarTextToInt(mvar2.Value) * Val(szPars(1))
                                         Case Evaluation.Subtract
-                                            nValue = mvar2.Value - Val(szPars(1))
+                                            nValue = VarTextToInt(mvar2.Value) - Val(szPars(1))
                                     End Select
                                     bFound = True
                                     Exit For
@@ -120,6 +120,22 @@ Partial Public Class Assembler65816
                 Exit For
             End If
         Next
+    End Function
+
+    ''' <summary>
+    ''' Reads variable text as an integer, decoding the $ hex, % binary and @ octal prefixes.
+    ''' </summary>
+    Private Function VarTextToInt(sText As String) As Integer
+        Select Case sText(0)
+            Case "$"c
+                Return Convert.ToInt32(sText.Substring(1), 16)
+            Case "%"c
+                Return Convert.ToInt32(sText.Substring(1), 2)
+            Case "@"c
+                Return Convert.ToInt32(sText.Substring(1), 8)
+            Case Else
+                Return CInt(sText)
+        End Select
     End Function
 
     ''' <summary>
@@ -615,7 +631,7 @@ Partial Public Class Assembler65816
                 If (nValue < 0 Or nValue > MAX_ADDRESS) And m_nPass > 1 Then
                     Return -5000
                 Else
-                    sOperand.byHIByte = CByte((nValue >> 8))
+                    sOperand.byHIByte = CByte((nValue >> 8) And &HFF)
                     sOperand.byLOByte = CByte(nValue And &HFF)
                     Return nValue
                 End If
