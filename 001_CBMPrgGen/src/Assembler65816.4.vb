@@ -182,10 +182,10 @@ Partial Public Class Assembler65816
             ' szOperand.Chars(1) = " and szOperand.Chars(3) = "
             ' or
             ' szOperand.Chars(1) = ' and szOperand.Chars(3) = '
-            If szOperand.Length > 3 Then
-                ' A literal closed by a matching quote at index 3 returns here with the plain
-                ' character code. The arithmetic below therefore runs only when index 3 holds no
-                ' matching quote, as in #'A+1.
+            If szOperand.Length = 4 Then
+                ' A literal closed by a matching quote at index 3, with nothing after it, returns
+                ' here with the plain character code. The arithmetic below therefore runs only
+                ' when more text follows, as in #"A"+1 or #'A+1.
                 If szOperand.Chars(1) = """" And szOperand.Chars(3) = """" Or szOperand.Chars(1) = "'" And szOperand.Chars(3) = "'" Then
                     Return ErrNo.NoError
                 End If
@@ -476,7 +476,7 @@ Partial Public Class Assembler65816
                         ' The source address is the current location; the destination is looked up as a label.
                         nSourceAddress = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize
                         nDestinationAddress = FindLabel(nContent)
-                        If nDestinationAddress <> 0 Then
+                        If nDestinationAddress >= 0 Then
                         Else
                             Return ErrNo.UnknownLabelOrSymbol
                         End If
@@ -494,7 +494,7 @@ Partial Public Class Assembler65816
             ' throws for results outside -32768..32767, so those reach the OverflowException
             ' handler and return BoundaryError, not BranchOutOfRange.
             nOffsetInBytes = Convert.ToInt16(nDestinationAddress - (nSourceAddress + 3))
-            If nOffsetInBytes < -32767 Or nOffsetInBytes > 32768 Then
+            If nOffsetInBytes < -32768 Or nOffsetInBytes > 32767 Then
                 Return ErrNo.BranchOutOfRange
             Else
                 ' Two's complement split: an offset of -3 gives low byte $FD and high byte $FF.
