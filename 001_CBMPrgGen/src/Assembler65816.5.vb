@@ -276,6 +276,8 @@ ValidateValue:
 
         If nPos <> -1 Then szValue = Trim(Left(szValue, nPos))
 
+        If Len(szValue) = 0 Then Return False
+
         ' A lone "#", "$" or "%" prefix has no digits after it.
         If (szValue(0) = "#" Or szValue(0) = "$" Or szValue(0) = "%") And Len(szValue) = 1 Then Return False
 
@@ -294,8 +296,11 @@ ValidateValue:
                 Select Case nResult
                     Case 0
                         szValue = szOperator
+                    Case ErrNo.UnknownLabelOrSymbol
+                        ' A name not known yet in pass 1 is worked out again in the later passes.
+                        Return m_nPass = 1
                     Case Else
-                        Return nResult
+                        Return False
                 End Select
         End Select
 
@@ -327,9 +332,9 @@ ValidateValue:
 
         ' Spaces are removed before the marker is located, so "* = $1000" parses the same as
         ' "*=$1000".
-        szTemp = Replace(szTemp, " ", "")
-
         szTemp = StripTabChars(szTemp)
+
+        szTemp = Replace(szTemp, " ", "")
 
         ' Returns -4 for an empty line or any value that cannot be parsed. m_bGotStartAddress is
         ' set only on success.
@@ -484,6 +489,7 @@ ValidateValue:
         Dim macro1 As cMacro
         Dim nStartLine As Integer = 1
         Dim szFile As String = m_oCurrentAssemblySource.FileName
+        Dim bDuplicateMacro As Boolean = False
 
         Try
             ' Macros are collected only on pass 1. Later passes return an empty collection so no
@@ -527,6 +533,7 @@ ValidateValue:
                 ElseIf bDefmFound Then
                     bMacroStarted = True
                     bMacroCompleted = False
+                    bDuplicateMacro = False
                     szMacroName = StripAssemblyREM(ocLine)
                     szMacroName = ReplaceMultipleWhiteSpaces(szMacroName)
                     szMacroName = Trim(szMacroName.Replace("defm", ""))
@@ -539,6 +546,7 @@ ValidateValue:
                         Dim s As String = szMacroName.Replace(szSplit(0), "")
                         If MacroExists(False, szFile, szSplit(0)) Then
                             cMacroErrors.Add(New cMacroError(-34, nLineNo, szMacroName, szFile))
+                            bDuplicateMacro = True
                         Else
                             macro1 = New cMacro(szFile, Trim(szSplit(0)))
                             macro1.AddCode(s)
@@ -546,6 +554,7 @@ ValidateValue:
                     Else
                         If MacroExists(False, szFile, szSplit(0)) Then
                             cMacroErrors.Add(New cMacroError(-34, nLineNo, szMacroName, szFile))
+                            bDuplicateMacro = True
                         Else
                             macro1 = New cMacro(szFile, szMacroName)
                         End If
@@ -568,10 +577,10 @@ ValidateValue:
                     If macro1.Name.Contains("$") Then
                         macro1.Scope = "~!~GLOBAL~!~"
                     Else
-                        macro1.FileDefinedIn = m_oCurrentAssemblySource.FileName
+                        macro1.FileDefinedIn = szFile
                     End If
 
-                    m_cMacros.Add(macro1)
+                    If Not bDuplicateMacro Then m_cMacros.Add(macro1)
 
                     bMacroCompleted = True
                     bMacroStarted = False
