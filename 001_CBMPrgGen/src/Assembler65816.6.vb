@@ -402,9 +402,9 @@ Partial Public Class Assembler65816
         Dim szAlign As String = Trim(Replace(szTempLine, "align", ""))
         Dim nAlign As Integer = 256
         Dim nAddress As Integer = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize
-        ' With no argument the address always moves to the next 256 boundary, even from one it is
-        ' already on: both $1200 and $1234 become $1300.
-        Dim nNewAddress As Integer = CInt((Int(nAddress / nAlign) + 1) * nAlign)
+        ' With no argument the address rounds up to the next 256 boundary, and one already on a
+        ' boundary stays put: $1234 becomes $1300 and $1200 stays $1200.
+        Dim nNewAddress As Integer = CInt(-Int(-nAddress / nAlign) * nAlign)
 
         Try
 
@@ -700,10 +700,10 @@ Partial Public Class Assembler65816
 
         Catch ex As Exception
 
-            ' Parse failures clear both overrides, and the function then ends with the Integer
-            ' default of 0.
+            ' Parse failures clear both overrides and return -69.
             m_nOverrideStartAddress = 0
             m_nOverrideEndAddress = 0
+            Return -69
 
         End Try
 
@@ -740,9 +740,8 @@ Partial Public Class Assembler65816
                 Return -44
             End If
 
-            ' Every occurrence of incasm is removed, including any inside the file name, and the
-            ' name was lower-cased above.
-            Dim szIncAsmFileName = Trim(szTempLine.Replace("incasm", ""))
+            ' Only the first occurrence of incasm is removed, and the name was lower-cased above.
+            Dim szIncAsmFileName = Trim(Replace(szTempLine, "incasm", "", 1, 1))
             szIncAsmFileName = szIncAsmFileName.Replace("""", "")
 
             ' The name is joined to the project location by plain concatenation, so it is taken
@@ -825,8 +824,8 @@ Partial Public Class Assembler65816
 
         Catch ex As Exception
 
-            ' Any exception, including one from reading the file, returns NO_ERROR.
-            Return NO_ERROR
+            ' Any exception, including one from reading the file, returns -43.
+            Return -43
 
         End Try
 
