@@ -98,7 +98,7 @@ Partial Public Class CBasic
         m_cScreenCodes.Add(New cScreenCode("l", 76, My.Resources.cbmpet4cu))
         m_cScreenCodes.Add(New cScreenCode("m", 77, My.Resources.cbmpet4du))
         m_cScreenCodes.Add(New cScreenCode("n", 78, My.Resources.cbmpet4eu))
-        m_cScreenCodes.Add(New cScreenCode("o", 79, My.Resources.cbmpet4eu))
+        m_cScreenCodes.Add(New cScreenCode("o", 79, My.Resources.cbmpet4fu))
         m_cScreenCodes.Add(New cScreenCode("p", 80, My.Resources.cbmpet50u))
         m_cScreenCodes.Add(New cScreenCode("q", 81, My.Resources.cbmpet51u))
         m_cScreenCodes.Add(New cScreenCode("r", 82, My.Resources.cbmpet52u))

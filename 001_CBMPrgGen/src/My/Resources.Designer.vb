@@ -358,6 +358,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property cbmpet4fu() As Global.System.Drawing.Bitmap
+            Get
+                Return GetBitmap("cbmpet4fu")
+            End Get
+        End Property
+
         Friend ReadOnly Property cbmpet50u() As Global.System.Drawing.Bitmap
             Get
                 Return GetBitmap("cbmpet50u")
