@@ -110,7 +110,6 @@ Partial Public Class CBasic
         m_cExpandedKeywords.Add(New cKeyWord("STR$", &HC4))
         m_cExpandedKeywords.Add(New cKeyWord("CHR$", &HC7))
         m_cExpandedKeywords.Add(New cKeyWord("MID$", &HCA))
-        m_cExpandedKeywords.Add(New cKeyWord("RLUM", &HCE))
         ' SPC( and TAB( include the opening parenthesis. SPC or TAB with no "(" directly after it
         ' does not match these names.
         m_cExpandedKeywords.Add(New cKeyWord("SPC(", &HA6))
@@ -322,7 +321,6 @@ Partial Public Class CBasic
         m_cExpandedKeywords.Add(New cKeyWord("str$", &HC4))
         m_cExpandedKeywords.Add(New cKeyWord("chr$", &HC7))
         m_cExpandedKeywords.Add(New cKeyWord("mid$", &HCA))
-        m_cExpandedKeywords.Add(New cKeyWord("rlum", &HCE))
         m_cExpandedKeywords.Add(New cKeyWord("spc(", &HA6))
         m_cExpandedKeywords.Add(New cKeyWord("tab(", &HA3))
         m_cExpandedKeywords.Add(New cKeyWord("rclr", &HCD))
