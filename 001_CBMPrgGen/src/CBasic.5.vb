@@ -42,7 +42,7 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("vE", 149, "verify"))
         m_cKeywords.Add(New cKeyWord("PRINT#", 152, "pR"))
         m_cKeywords.Add(New cKeyWord("print#", 152, "pR"))
-        m_cKeywords.Add(New cKeyWord("pR", 152, "PRINT#"))
+        m_cKeywords.Add(New cKeyWord("pR", 152, "print#"))
         m_cKeywords.Add(New cKeyWord("INPUT#", 132, "iN"))
         m_cKeywords.Add(New cKeyWord("input#", 132, "iN"))
         m_cKeywords.Add(New cKeyWord("iN", 132, "input#"))
