@@ -245,7 +245,7 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("hex$", &HD2US, "hE"))
         m_cKeywords.Add(New cKeyWord("hE", &HD2US, "HEX$"))
         m_cKeywords.Add(New cKeyWord("ERR$", &HD3US, "eR"))
-        m_cKeywords.Add(New cKeyWord("ERR$", &HD3US, "eR"))
+        m_cKeywords.Add(New cKeyWord("err$", &HD3US, "eR"))
         m_cKeywords.Add(New cKeyWord("eR", &HD3US, "ERR$"))
         m_cKeywords.Add(New cKeyWord("ELSE", &HD5US, "eL"))
         m_cKeywords.Add(New cKeyWord("else", &HD5US, "eL"))
