@@ -200,7 +200,7 @@ Partial Public Class CBasic
 
         m_cKeywords.Add(New cKeyWord("LEFT$", &HC8, "leF")) 'left$ function
         m_cKeywords.Add(New cKeyWord("left$", &HC8, "leF")) 'left$ function
-        m_cKeywords.Add(New cKeyWord("leF", &HC8, "LEFT$")) 'left$ function
+        m_cKeywords.Add(New cKeyWord("leF", &HC8, "left$")) 'left$ function
 
         m_cKeywords.Add(New cKeyWord("INSTR", &HD4, "inS"))
         m_cKeywords.Add(New cKeyWord("instr", &HD4, "inS"))
@@ -242,7 +242,7 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("using", &HFB, "using"))
         m_cKeywords.Add(New cKeyWord("UNTIL", &HFC, "uN"))
         m_cKeywords.Add(New cKeyWord("until", &HFC, "uN"))
-        m_cKeywords.Add(New cKeyWord("uL", &HFC, "until"))
+        m_cKeywords.Add(New cKeyWord("uN", &HFC, "until"))
 
         m_cKeywords.Add(New cKeyWord("WHILE", &HFD, "wH"))
         m_cKeywords.Add(New cKeyWord("while", &HFD, "wH"))
@@ -724,7 +724,7 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("rS", &H5, &HCE, "rsppos"))
 
         m_cKeywords.Add(New cKeyWord("RSPRITE", &H6, &HCE, "rspR"))
-        m_cKeywords.Add(New cKeyWord("rsprite", &H6, &HCE, "rspP"))
+        m_cKeywords.Add(New cKeyWord("rsprite", &H6, &HCE, "rspR"))
         m_cKeywords.Add(New cKeyWord("rspR", &H6, &HCE, "rsprite"))
 
         m_cKeywords.Add(New cKeyWord("RSPCOLOR", &H7, &HCE, "rspC"))
