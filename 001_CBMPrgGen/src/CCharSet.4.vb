@@ -2079,8 +2079,6 @@ Partial Public Class CCharSet
     m_oChars(byIndex) = New CCharacter(&HF, &HF, &HF, &HF, &HF0, &HF0, &HF0, &HF0)
     m_oOrigChars(byIndex) = New CCharacter(&HF, &HF, &HF, &HF, &HF0, &HF0, &HF0, &HF0)
     byIndex += 1
-
-    m_oChars(byIndex) = New CCharacter(&HF, &HF, &HF, &HF, &HF0, &HF0, &HF0, &HF0)
   End Sub
 
 End Class
