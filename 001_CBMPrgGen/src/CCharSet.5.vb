@@ -18,7 +18,7 @@ Partial Public Class CCharSet
     Public Function LoadCharSet() As Boolean
         Dim nChar As Integer
         Dim [byVal] As Byte() = New Byte(8) {}
-        Dim oInputStream As FileStream
+        Dim oInputStream As FileStream = Nothing
         Dim oBinReader As BinaryReader
         Dim nChars As Integer
         Dim nCurrentlyLoading As Integer
@@ -82,6 +82,8 @@ Partial Public Class CCharSet
             ' Reading past the end of the file, or past the last slot of m_oChars, throws and
             ' lands here. This is how a load shorter than requested ends, so it still returns True
             ' and marks the set edited.
+            If oInputStream Is Nothing Then Return False
+            oInputStream.Close()
             bLoading = False
             Edited = True
             MiscFunctions.SaveLastDirectory(szFilename)
@@ -217,10 +219,12 @@ Partial Public Class CCharSet
         Dim oReader As StreamReader = New StreamReader(szFilename)
         Dim szLine As String = ""
 
+        Try
+
         ' Header lines start with "#", and the first line without one holds the glyph count.
         Do
             szLine = oReader.ReadLine
-        Loop While szLine(0) = "#"
+        Loop While szLine IsNot Nothing AndAlso szLine.StartsWith("#")
 
         Dim nChars As Integer = Val(szLine)
         Dim nChar As Integer = 0
@@ -245,7 +249,9 @@ Partial Public Class CCharSet
             m_oChars(nCharIndex).SetModded(True)
         Next
 
-        oReader.Close()
+        Finally
+            oReader.Close()
+        End Try
 
         Return True
     End Function
@@ -264,6 +270,7 @@ Partial Public Class CCharSet
         m_nBK2Luminance = 7
         m_nMCol3Luminance = 7
 
+        Try
         Do While oReader.Read()
             nNodeType = oReader.NodeType
             Select Case nNodeType
@@ -344,7 +351,9 @@ Partial Public Class CCharSet
             End Select
         Loop
 
-        oReader.Close()
+        Finally
+            oReader.Close()
+        End Try
 
         Return True
     End Function
@@ -502,7 +511,7 @@ Partial Public Class CCharSet
     End Function
 
     Public Sub SaveCharSetAsBinary(ByVal FileName As String, ByVal nStartChar As Integer, ByVal nChars As Integer, ByVal nLoadAddress As Integer)
-        Dim oOutputStream As FileStream
+        Dim oOutputStream As FileStream = Nothing
         Dim oBinWriter As BinaryWriter
         Dim nChar As Integer
         Dim nRow As Integer
@@ -530,6 +539,9 @@ Partial Public Class CCharSet
             oOutputStream.Close()
         Catch ex As Exception
             'Error Handling
+            If oOutputStream IsNot Nothing Then oOutputStream.Close()
+            MessageBox.Show("Unable to write the file '" & FileName & "': " & ex.Message, My.Settings.cfgAppName,
+                            MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
