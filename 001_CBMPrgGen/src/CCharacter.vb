@@ -658,6 +658,7 @@ Public Class CCharacter
         End If
 
         'Give back created image
+        graphDisplay.Dispose()
         Return bmNewImage
     End Function
 
