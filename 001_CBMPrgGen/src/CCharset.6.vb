@@ -140,14 +140,21 @@ Partial Public Class CCharSet
     Public Sub CopyRangeTo(nStart As Integer, nEnd As Integer, nDest As Integer)
         Dim i As Integer
 
-        ' The copy runs upward. If the destination starts inside the source range, later source
-        ' characters are already overwritten when they are read. For example, copying 0–3 to 1
-        ' fills 1–4 with character 0.
-        For i = nStart To nEnd
-            m_oChars(nDest).CopyFrom(m_oChars(i))
-            m_oChars(nDest).SetModded(True)
-            nDest = nDest + 1
-        Next
+        ' The copy runs downward when the destination lies above the start, so each source
+        ' character is read before it is overwritten. For example, copying 0–3 to 1
+        ' fills 1–4 with characters 0–3.
+        If nDest > nStart Then
+            For i = nEnd To nStart Step -1
+                m_oChars(nDest + i - nStart).CopyFrom(m_oChars(i))
+                m_oChars(nDest + i - nStart).SetModded(True)
+            Next
+        Else
+            For i = nStart To nEnd
+                m_oChars(nDest).CopyFrom(m_oChars(i))
+                m_oChars(nDest).SetModded(True)
+                nDest = nDest + 1
+            Next
+        End If
         m_bEdited = True
     End Sub
 
@@ -262,9 +269,9 @@ Public Class CharBmpExporter
                 End If
             End If
 
-            Dim m_Bitmap As Bitmap = New Bitmap(nWidth, nHeight)
+            Using m_Bitmap As Bitmap = New Bitmap(nWidth, nHeight)
 
-            Dim gfx As Graphics = Graphics.FromImage(m_Bitmap)
+            Using gfx As Graphics = Graphics.FromImage(m_Bitmap)
             ' The white clear supplies the unset hi-res pixels and any empty cells after the last
             ' character.
             gfx.Clear(Color.White)
@@ -348,6 +355,8 @@ Public Class CharBmpExporter
                     m_Bitmap.Save(m_szImage, ImageFormat.Bmp)
             End Select
             Return True
+            End Using
+            End Using
         Catch ex As System.Exception
             Return False
         End Try
