@@ -93,9 +93,9 @@ Public Class CmdParser
                             My.Forms.frmMain.m_project.BuildToFile()
                             m_szCmdResult = "Making project..."
                         Else
+                            My.Settings.cfgMakeFilename = aszParams(1)
                             ProgramEventHandler.GeneratePrgToFile()
                             m_szCmdResult = "Making """ & aszParams(1)
-                            My.Settings.cfgMakeFilename = aszParams(1)
                         End If
                     Else
                         m_szCmdResult = "Making current file..."
@@ -119,9 +119,9 @@ Public Class CmdParser
                             m_szCmdResult = "Launching project..."
                             My.Forms.frmMain.m_project.BuildAndLoad()
                         Else
+                            My.Settings.cfgMakeFilename = aszParams(1)
                             ProgramEventHandler.GenerateAndLoad()
                             m_szCmdResult = "Launching """ & aszParams(1)
-                            My.Settings.cfgMakeFilename = aszParams(1)
                         End If
                     Else
                         m_szCmdResult = "Launching current file..."
@@ -143,6 +143,8 @@ Public Class CmdParser
                         If aszParams(1) = "PROJECT" Then
                             m_szCmdResult = "Debugging project..."
                             DebugEventHandler.DebugProject()
+                        Else
+                            m_szCmdResult = "Syntax error."
                         End If
                     Else
                         DebugEventHandler.DebugProgram()
@@ -165,7 +167,8 @@ Public Class CmdParser
                     Dim psi As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(aszParams(1))
                     psi.CreateNoWindow = True
                     psi.UseShellExecute = False
-                    System.Diagnostics.Process.Start(psi)
+                    Using oProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+                    End Using
                     m_szCmdResult = ""
                 Else
                     m_szCmdResult = "Syntax error."
