@@ -5,8 +5,8 @@ Module DiskModule
     Public DiskSelType As Byte
 
     ''' <summary>
-    ''' Replaces any image already held before opening; ImageFile and DiskOpen are updated only when
-    ''' the open succeeds.
+    ''' Replaces any image already held before opening; ImageFile is updated only when the open
+    ''' succeeds, and DiskOpen reports whether it did.
     ''' </summary>
     Public Function OpenDisk(ByVal FName As String) As Boolean
         DiskImage = New cDiskImage
@@ -15,6 +15,8 @@ Module DiskModule
         If RC = True Then
             ImageFile = FName
             DiskOpen = True
+        Else
+            DiskOpen = False
         End If
         Return RC
     End Function
