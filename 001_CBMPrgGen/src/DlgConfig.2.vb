@@ -7,11 +7,11 @@ Partial Public Class DlgConfig
 
     ''' <summary>
     ''' Accepts only whole values from 0 to 15 inclusive, for example "15" passes and "16" fails.
-    ''' Non-numeric text is rejected before any conversion is tried.
+    ''' Text that is not a whole number is rejected without throwing.
     ''' </summary>
     Private Function ValidColourValue(ByVal szValue As String) As Boolean
-        If IsNumeric(szValue) Then
-            Dim iValue As Integer = Convert.ToInt32(szValue)
+        Dim iValue As Integer
+        If Integer.TryParse(szValue, iValue) Then
             If iValue < 0 Or iValue > 15 Then
                 ValidColourValue = False
             Else
@@ -27,8 +27,8 @@ Partial Public Class DlgConfig
     ''' value.
     ''' </summary>
     Private Function ValidValue(ByVal szValue As String) As Boolean
-        If IsNumeric(szValue) Then
-            Dim iValue As Integer = Convert.ToInt32(szValue)
+        Dim iValue As Integer
+        If Integer.TryParse(szValue, iValue) Then
             If iValue < 0 Or iValue > 65535 Then
                 ValidValue = False
             Else
@@ -51,6 +51,8 @@ Partial Public Class DlgConfig
         DialogResult = Windows.Forms.DialogResult.Cancel
         Close()
     End Sub
+
+    Private Shared frmHelpForm As Form
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
@@ -94,10 +96,12 @@ Partial Public Class DlgConfig
 
         ' create an instance of the Form class and call the
         ' CreateControl method to generate the control's handle.
-        Dim frmHelpForm As New Form()
-        frmHelpForm.CreateControl()
+        If frmHelpForm Is Nothing OrElse frmHelpForm.IsDisposed Then
+            frmHelpForm = New Form()
+            frmHelpForm.CreateControl()
+        End If
 
-        ' The keyword is opened through the throwaway form created above rather than through this
+        ' The keyword is opened through the shared hidden form above rather than through this
         ' dialog.
         Help.ShowHelp(frmHelpForm, My.Settings.cfgHelpFile, whelp, szHelpRef)
     End Sub
