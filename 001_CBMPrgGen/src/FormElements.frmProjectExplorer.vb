@@ -417,7 +417,7 @@ Public Class frmProjectExplorer
 
                 Dim N As TreeNode = tvProject.SelectedNode
                 frmMain.Cursor = Cursors.WaitCursor
-                frmMain.m_project.RemoveFile(N.Name, Me.m_bShiftPressed)
+                frmMain.m_project.RemoveFile(N.Name, e.Shift)
                 frmMain.Cursor = Cursors.Default
 
         End Select
@@ -688,7 +688,7 @@ Public Class frmProjectExplorer
                         ' The new path swaps the last path part for the label. For example,
                         ' "C:\proj\src\main.bas" with label "game.bas" gives
                         ' "C:\proj\src\game.bas".
-                        Dim szNewPath As String = szOldPath.Replace(IO.Path.GetFileName(e.Node.FullPath), e.Label)
+                        Dim szNewPath As String = szOldPath.Substring(0, szOldPath.Length - IO.Path.GetFileName(szOldPath).Length) & e.Label
                         szOldPath = Replace(szOldPath, "\\", "\")
                         szNewPath = Replace(szNewPath, "\\", "\")
 
@@ -905,6 +905,7 @@ Public Class frmProjectExplorer
     End Sub
 
     Private Sub tvProject_DoubleClick(sender As Object, e As System.EventArgs) Handles tvProject.DoubleClick
+        If mySelectedNode Is Nothing Then Return
         Select Case mySelectedNode.Tag
             Case TVItemType.Folder
                 ' no action
@@ -938,6 +939,7 @@ Public Class frmProjectExplorer
             If (draggingTo.Tag = TVItemType.File) Then
                 ' moving to file, so back up one
                 draggingTo = draggingTo.Parent
+                draggingTo.Nodes.Add(nodeBeingDragged)
             ElseIf draggingTo Is Nothing Then
                 treeView.Nodes.Add(nodeBeingDragged)
             Else
@@ -973,7 +975,7 @@ Public Class frmProjectExplorer
 
     ''' <summary>
     ''' A target is refused if the dragged node is the target or one of its ancestors, which stops a
-    ''' folder being dropped into itself. The ancestor walk runs only when the hovered node changes.
+    ''' folder being dropped into itself. The ancestor walk runs on every drag-over event.
     ''' </summary>
     Private Sub tvProject_DragOver(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tvProject.DragOver
         ' determine if we are actually dragging a piece of data first
@@ -986,6 +988,7 @@ Public Class frmProjectExplorer
             ' If we're hovering at a different place than we were before, select the node at the new position
             If treeView.SelectedNode IsNot hoverNode Then
                 treeView.SelectedNode = hoverNode
+            End If
                 Dim draggedNode As TreeNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
 
                 ' Now determine if this is a valid target.  A valid target is any node not below
@@ -998,7 +1001,6 @@ Public Class frmProjectExplorer
 
                     hoverNode = hoverNode.Parent
                 End While
-            End If
 
             ' If it hasn't bailed out yet, its ok to drop.
             e.Effect = DragDropEffects.Move
@@ -1179,9 +1181,8 @@ Public Class frmProjectExplorer
                 mySelectedNode = tvProject.Nodes(0)
             End If
 
-            ' Any dot anywhere in the path blocks this, including a dot in a parent folder name
-            ' such as "C:\proj.v2\src".
-            If (mySelectedNode.FullPath.Contains(".")) Then
+            ' Only a node whose path is an existing folder on disk can take a new folder.
+            If (Not IO.Directory.Exists(mySelectedNode.FullPath)) Then
                 MessageBox.Show("Cannot add folder here.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
