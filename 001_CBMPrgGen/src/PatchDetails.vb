@@ -24,18 +24,21 @@ Public Class PatchDetails
                 Dim b As Integer = InStr(mLines(x), "@@") + 2
                 Dim c As Integer = InStrRev(mLines(x), "@@") - 3
                 Dim s As String = Trim(Mid(mLines(x), b, c)).Split(" ")(1).Replace("+", "")
+                Dim o As String = Trim(Mid(mLines(x), b, c)).Split(" ")(0)
+                Dim OldCount As Integer = If(o.Contains(","), CInt(o.Split(",")(1)), 1)
+                Dim NewCount As Integer = If(s.Contains(","), CInt(s.Split(",")(1)), 1)
                 EndLoop = False
                 If s.Contains(",") Then
                     TempPatchLines = New PatchLines(s.Split(",")(0), s.Split(",")(1), "+")
                 Else
-                    ' With no count, no body lines are read for this block.
+                    ' With no count, the block holds one line.
                     TempPatchLines = New PatchLines(s, s, "+")
-                    EndLoop = True
+                    EndLoop = False
                 End If
                 x = x + 1
                 While EndLoop = False
                     ' x stays on this header so the outer loop starts the next block from it.
-                    If InStr(mLines(x), "@@") > 0 Then
+                    If x >= mLines.Length OrElse (OldCount <= 0 AndAlso NewCount <= 0 AndAlso Left(mLines(x), 1) <> "\") OrElse InStr(mLines(x), "@@") > 0 Then
                         EndLoop = True
                     Else
                         ' The first character is the change mark; an empty line gives an empty
@@ -48,6 +51,8 @@ Public Class PatchDetails
                             Line = Right(mLines(x), Len(mLines(x)) - 1)
                         End If
                         TempPatchLines.AddLine(Action, Line)
+                        If Action <> "+" AndAlso Action <> "\" Then OldCount -= 1
+                        If Action <> "-" AndAlso Action <> "\" Then NewCount -= 1
                         x = x + 1
                         If x >= mLines.Length Then
                             EndLoop = True
