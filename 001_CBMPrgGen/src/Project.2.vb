@@ -146,6 +146,11 @@ Partial Public Class Project
                             Select Case s.FileType
                                 Case 1
                                     nFirstLineNumber = GetFirstBASICLineNumber(s)
+                                    If nFirstLineNumber = MAX_LINE_NUMBER Then
+                                        While cBASICLineNumberTable.ContainsKey(nFirstLineNumber)
+                                            nFirstLineNumber += 1
+                                        End While
+                                    End If
                                     If nFirstLineNumber <> -1 Then
                                         ' Dictionary.Add throws ArgumentException when two files
                                         ' report the same first line number. The handler below
@@ -268,8 +273,12 @@ Partial Public Class Project
 
         Catch ex As Exception
 
-            frmMain.m_Logger.LogOutput("*** duplicate file error(s) ***")
+            frmMain.m_Logger.LogOutput("*** Build error: " & ex.Message & " ***")
             frmMain.m_Logger.LogOutput(szLastLineNumberFile)
+
+        Finally
+            ToolBarConstruction.ShowMainToolStrip(False)
+            BuildingProject = False
 
         End Try
 
@@ -306,7 +315,7 @@ Partial Public Class Project
                 For Each line As String In szLines
 
                     ' Only the first origin line in a file counts.
-                    If Trim(line).StartsWith("*=") Or Trim(line).StartsWith("@=") Then
+                    If line.Replace(" ", "").Replace(vbTab, "").StartsWith("*=") Or line.Replace(" ", "").Replace(vbTab, "").StartsWith("@=") Then
                         nStartAddress = GetStartAddress(line)
                         Exit For
                     End If
@@ -783,11 +792,15 @@ Partial Public Class Project
             szRelativeOutput = Me.Location
         Else
 
-            ' An absolute path loses as many leading characters as Location has. A non-empty
-            ' relative path is replaced by Location.
+            ' An absolute path under Location loses the Location prefix, and any other absolute
+            ' path is kept. A non-empty relative path is replaced by Location.
             If szOutputDir.Contains(":\") = True Then
                 ' This project was last built on a different machine
-                szRelativeOutput = szOutputDir.Remove(0, Me.Location.Length)
+                If szOutputDir.StartsWith(Me.Location, StringComparison.OrdinalIgnoreCase) Then
+                    szRelativeOutput = szOutputDir.Remove(0, Me.Location.Length)
+                Else
+                    szRelativeOutput = szOutputDir
+                End If
             Else
                 szRelativeOutput = Me.Location
             End If
