@@ -623,10 +623,10 @@ Partial Public Class Project
                                     End If
 
                                     ' The new upper bound is the offset of the assembly plus its
-                                    ' length plus one. With an offset of 255 and a 100-byte
-                                    ' assembly file, the upper bound is 356 and 357 bytes are
+                                    ' length minus one. With an offset of 255 and a 100-byte
+                                    ' assembly file, the upper bound is 354 and 355 bytes are
                                     ' written.
-                                    ReDim Preserve bytePrg(nAsmProgramStart - nBasicProgramStart + bAsm.Count + 1)
+                                    ReDim Preserve bytePrg(nAsmProgramStart - nBasicProgramStart + bAsm.Count - 1)
 
                                     File.WriteAllBytes(Location & OutputBinDir & "\" & m_szExeName, bytePrg)
 
@@ -661,8 +661,11 @@ Partial Public Class Project
             frmMain.m_Logger.LogOutput("*** Files start with same line numbers. ***", False)
             frmMain.m_Logger.LogOutput(szCurrentFile, False)
         Catch ex As Exception
-            frmMain.m_Logger.LogOutput("*** duplicate file error(s) ***", False)
+            frmMain.m_Logger.LogOutput("*** Build error: " & ex.Message & " ***", False)
             frmMain.m_Logger.LogOutput(szCurrentFile, False)
+        Finally
+            ToolBarConstruction.ShowMainToolStrip(False)
+            BuildingProject = False
         End Try
 
     End Sub
