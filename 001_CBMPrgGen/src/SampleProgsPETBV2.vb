@@ -126,7 +126,7 @@ Module SampleProgsPETBV2
                 rawText = rawText & "        BEQ exit" & vbCrLf
                 ' The loop copies until the zero byte after hworld; with 12 characters, X stops at
                 ' 12.
-                rawText = rawText & "        STA $0400,X" & vbCrLf
+                rawText = rawText & "        STA $8000,X" & vbCrLf
                 rawText = rawText & "        INX" & vbCrLf
                 rawText = rawText & "        JMP cycle" & vbCrLf
                 rawText = rawText & "exit    RTS" & vbCrLf
