@@ -122,7 +122,7 @@ Module SampleProgsPETBV4
                 rawText = rawText & "        CMP #0" & vbCrLf
                 rawText = rawText & "        BEQ exit" & vbCrLf
                 ' The zero byte after the text ends the loop; with 12 characters, X stops at 12.
-                rawText = rawText & "        STA $0400,X" & vbCrLf
+                rawText = rawText & "        STA $8000,X" & vbCrLf
                 rawText = rawText & "        INX" & vbCrLf
                 rawText = rawText & "        JMP cycle" & vbCrLf
                 rawText = rawText & "exit    RTS" & vbCrLf
