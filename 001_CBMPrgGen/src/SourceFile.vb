@@ -77,8 +77,9 @@ Public Class SourceFile
         m_frmProgram = Nothing
         ' A name containing ":\" is taken as an absolute path and used unchanged.
         If m_Name.Contains(":\") Then m_FullName = m_Name Else m_FullName = location & "\" & m_Name
-        ' This replaces the name passed in with text cut from the full name.
-        FileName = m_FullName.Remove(0, m_Location.Length - 1)
+        ' When the full name lies under the stored location, this replaces the name passed in with
+        ' text cut from the full name.
+        If m_FullName.StartsWith(m_Location, StringComparison.OrdinalIgnoreCase) Then FileName = m_FullName.Remove(0, m_Location.Length - 1)
         m_bTopMost = False
         m_lBookmarks = New List(Of Integer)
     End Sub
