@@ -24,13 +24,13 @@ Public Class UndoRedo
 
     Public ReadOnly Property CanUndo() As Boolean
         Get
-            Return (Me.m_cObjectList.Count > 0)
+            Return (Me.m_nCurrentObjectIndex > 1)
         End Get
     End Property
 
     Public ReadOnly Property CanRedo() As Boolean
         Get
-            Return (Me.m_cObjectList.Count > 0)
+            Return (Me.m_nCurrentObjectIndex < Me.m_cObjectList.Count)
         End Get
     End Property
 
