@@ -72,6 +72,7 @@ Module WindowEventHandler
                 frmMain.OutputPanelForm.Show(frmMain.DockPanel1)
 
         End Select
+        FileDialog.Dispose()
     End Sub
 
     Public Sub SaveLayout()
