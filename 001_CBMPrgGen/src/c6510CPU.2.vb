@@ -190,11 +190,11 @@ Partial Public Class c6510CPU
         ' current stack value
         nSPBase = m_SPReg + 2
 
-        byAddrLo = m_byBuffer(&H100 + nSPBase)
+        byAddrHi = m_byBuffer(&H100 + nSPBase)
 
         nSPBase -= 1
 
-        byAddrHi = m_byBuffer(&H100 + nSPBase)
+        byAddrLo = m_byBuffer(&H100 + nSPBase)
 
         nRAddr = (byAddrHi * 256) + byAddrLo
 
