@@ -43,7 +43,7 @@ Partial Public Class c6510CPU
 
             ' y moves in step with i. The last byte of the buffer is never taken as an opcode,
             ' and no line limit applies, so the listing runs to the end of the image. An
-            ' operand read past the end throws, and the previous listing is returned.
+            ' instruction whose operands would run past the end is not listed.
             While y < m_byBuffer.Count - 1
 
                 szByte1 = m_byBuffer(i).ToString("X2")
@@ -52,6 +52,7 @@ Partial Public Class c6510CPU
                 ' past them. Swapping the two switches would read every operand from the wrong
                 ' bytes.
                 tInst = GetInstructionDetails(m_byBuffer(i))
+                If i + tInst.nArgs >= m_byBuffer.Count Then Exit While
 
                 Select Case tInst.nAddrMode
 
@@ -120,11 +121,11 @@ Partial Public Class c6510CPU
                         Dim byArg1 As String
                         Dim nRelAddr As Integer
 
-                        ' Branch target: an operand up to 128 counts forward from the address
+                        ' Branch target: an operand below 128 counts forward from the address
                         ' after the two-byte branch, and a larger one counts back. At $C000,
                         ' operand $05 gives $C000 + 5 + 2 = $C007. Operand $FB (251) gives
                         ' $C000 - (254 - 251) = $BFFD, and $FE gives $C000 itself.
-                        If m_byBuffer(i + 1) <= 128 Then
+                        If m_byBuffer(i + 1) < 128 Then
 
                             nRelAddr = m_byBuffer(i + 1) + nCurrAddress + 2
                             byArg1 = nRelAddr.ToString("X4")
@@ -305,6 +306,10 @@ Partial Public Class c6510CPU
                 szByte1 = m_byBuffer(nY).ToString("X2")
 
                 tInst = GetInstructionDetails(m_byBuffer(nY))
+
+                szByte2 = "  "
+                szByte3 = "  "
+                szCommand = "???"
 
                 Select Case tInst.nAddrMode
 
@@ -839,7 +844,7 @@ Partial Public Class c6510CPU
             If bAddressWasFound Then
 
                 nCurrLine += 1
-                For x = nCurrLine - nLineFound To nCurrLine
+                For x = Max(0, nCurrLine - nLineFound) To nCurrLine
                     m_szBuffer.AppendLine(aListOfLines(x))
                 Next
 
