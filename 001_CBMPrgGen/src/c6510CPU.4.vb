@@ -397,7 +397,7 @@ Partial Public Class c6510CPU
 
         If bAsWords = True Then
             For nCont = &H1FF To &H100 Step -2
-                If nCont = (m_SPReg + &H100) Then
+                If nCont = (m_SPReg + &H100) Or (nCont - 1) = (m_SPReg + &H100) Then
                     szStackDump = String.Format("--> {0}  {1}{2}", _
                                                 nCont.ToString("X4"), _
                                                 m_byBuffer(nCont).ToString("X2"), _
@@ -991,6 +991,7 @@ Partial Public Class c6510CPU
         Dim nSource As Integer = 0
         Dim nType As Integer = 0
         Dim nValueLiteral As Integer = 0
+        Dim textReader As XmlTextReader = Nothing
 
         Try
             If IO.File.Exists(szFilename) = False Then Return
@@ -998,7 +999,7 @@ Partial Public Class c6510CPU
             m_cBreakPoints.Clear()
             m_lWatchList.Clear()
 
-            Dim textReader As XmlTextReader = New XmlTextReader(szFilename)
+            textReader = New XmlTextReader(szFilename)
             textReader.XmlResolver = Nothing
 
             While textReader.Read()
@@ -1033,6 +1034,7 @@ Partial Public Class c6510CPU
 
             textReader.Close()
         Catch ex As Exception
+            If textReader IsNot Nothing Then textReader.Close()
             Return
         End Try
     End Sub
