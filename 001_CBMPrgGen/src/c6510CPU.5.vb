@@ -8,8 +8,8 @@ Partial Public Class c6510CPU
     Private Function LoadDebugProgram(ByVal szFileName As String) As Integer
         Dim nStart As Integer = -1
         Dim nDebugStart As Integer = -1
+        Dim xmlTRL As Xml.XmlTextReader = Nothing
         Try
-            Dim xmlTRL As Xml.XmlTextReader
             Dim byBuffer(0) As Byte
             Dim szLastLabelText As String = ""
             Dim nLastLabelValue As Integer
@@ -111,6 +111,11 @@ Partial Public Class c6510CPU
             End If
         Catch ex As Exception
             Trace.WriteLine("Exception " & ex.ToString())
+            nStart = -1
+        Finally
+            If xmlTRL IsNot Nothing Then
+                xmlTRL.Close()
+            End If
         End Try
         Return nStart
 
@@ -181,11 +186,11 @@ Partial Public Class c6510CPU
                 End If
                 nDisplayPC = m_PCReg
             End Try
+            brProg.Close()
+            fsProg.Close()
             If frmMain.m_project.UsingKick Then
                 ExtractBreakpointsFromKick()
             End If
-            brProg.Close()
-            fsProg.Close()
             m_bGotText = False
             ' Returns the load address from the file header, or 0 if the header could not be read.
             Return nLoadAddress
