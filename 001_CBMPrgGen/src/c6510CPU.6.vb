@@ -647,7 +647,7 @@ Partial Public Class c6510CPU
             Exit Sub
         End If
         If (m_bExecute = True) Then
-            m_XReg -= 1
+            m_XReg = (m_XReg - 1) And &HFF
             SetNZFlags(m_XReg)
             m_nLastInstructionCycles = 2
         Else
@@ -662,7 +662,7 @@ Partial Public Class c6510CPU
             Exit Sub
         End If
         If (m_bExecute = True) Then
-            m_YReg -= 1
+            m_YReg = (m_YReg - 1) And &HFF
             SetNZFlags(m_YReg)
             m_nLastInstructionCycles = 2
         Else
@@ -677,7 +677,7 @@ Partial Public Class c6510CPU
             Exit Sub
         End If
         If (m_bExecute = True) Then
-            m_XReg += 1
+            m_XReg = (m_XReg + 1) And &HFF
             SetNZFlags(m_XReg)
             m_nLastInstructionCycles = 2
         Else
@@ -692,7 +692,7 @@ Partial Public Class c6510CPU
             Exit Sub
         End If
         If (m_bExecute = True) Then
-            m_YReg += 1
+            m_YReg = (m_YReg + 1) And &HFF
             SetNZFlags(m_YReg)
             m_nLastInstructionCycles = 2
         Else
