@@ -1010,7 +1010,7 @@ Partial Public Class c6510CPU
             ' The pointer is little endian, with the low byte at the pointer and the high byte at
             ' the next location. Example: $00 at $45 and $C0 at $46 give $C000. Two bytes never
             ' exceed $FFFF, so no 16-bit mask is needed here.
-            nAddress = CInt(m_byBuffer(nZPAddress + 1)) * &H100 + nLoByte
+            nAddress = CInt(m_byBuffer((nZPAddress + 1) And &HFF)) * &H100 + nLoByte
             If m_bGetEffectiveAddress = True Then
                 m_szEffectiveAddress = m_szEA & nAddress.ToString("X4")
                 Exit Sub
