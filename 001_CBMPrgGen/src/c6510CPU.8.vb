@@ -24,7 +24,7 @@ Partial Public Class c6510CPU
             ' nHighByteAddress holds the byte at the pointer, which becomes the low byte here. For
             ' example, operand $20 with X=$04 uses pointer $24; with $24=$00 and $25=$C0 this
             ' gives $C000.
-            nEffectiveAddress = (m_byBuffer(nLowByteAddress + 1) * 256) + nHighByteAddress
+            nEffectiveAddress = (m_byBuffer((nLowByteAddress + 1) And 255) * 256) + nHighByteAddress
 
             ' Effective-address mode exits before PC is advanced. Showing the address therefore
             ' changes no register, memory or cycle count.
@@ -151,9 +151,7 @@ Partial Public Class c6510CPU
     Private Sub CMPIndIndx()
 
         If m_bExecute = True Then
-            ' CompareIndIndx later sets the cycle count again from the zero-page pointer and Y,
-            ' replacing the value set here.
-            CheckPageBoundary(5, AssemblerConstants.BoundaryRegister.YReg)
+            ' CompareIndIndx sets the cycle count from the zero-page pointer and Y.
 
             CompareIndIndx(m_AReg)
         Else
@@ -781,7 +779,7 @@ Partial Public Class c6510CPU
         If nResult = 127 And m_AReg = 128 Then
             SetOverflowFlag()
         Else
-            If (((nResult Xor m_AReg) And (nResult Xor nValue) And &H80) And (nResult <> -1)) Then
+            If ((m_AReg Xor nValue) And (m_AReg Xor nResult) And &H80) <> 0 Then
                 SetOverflowFlag()
             Else
                 ClearOverflowFlag()
@@ -812,20 +810,15 @@ Partial Public Class c6510CPU
         nRes = Val(nHighNibbleReg) * 10.0 + Val(nLowNibbleReg)
 
         nRes = nRes - (Val(nHighNibbleVal) * 10.0 + Val(nLowNibbleVal))
+        If CarryFlagSet() = False Then nRes -= 1
 
         If nRes < 0 Then
             nRes = 100 - Math.Abs(nRes)
-            nCarry = True
+            nCarry = False
         End If
 
         ' Converts the decimal difference back to packed digits. For example, 27 becomes $27.
         nResult = Int(nRes / 10.0) * 16 + nRes Mod 10
-
-        If nRes > 0 And nRes < 100 Then
-            nCarry = False
-        Else
-            nCarry = True
-        End If
 
         If nCarry = True Then
             SetCarryFlag()
@@ -860,11 +853,11 @@ Partial Public Class c6510CPU
 
         End If
 
-        nOldPC = Me.m_PCReg
+        nOldPC = Me.m_PCReg + 2
         m_PCReg += nOffset
         nNewPC = Me.m_PCReg
 
-        ' The page test compares the branch opcode's own address with the target. A taken branch
+        ' The page test compares the address after the branch with the target. A taken branch
         ' costs 3 cycles, or 4 when the high bytes differ.
         If (((nOldPC And &HFF00) <> (nNewPC And &HFF00))) Then
 
