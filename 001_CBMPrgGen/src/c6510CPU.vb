@@ -48,7 +48,7 @@ Partial Public Class c6510CPU
                 eAddress = Convert.ToInt32(m_szEffectiveAddress.Split("$"c)(1), 16)
 
                 Dim eVal As String = m_byBuffer(eAddress).ToString("X2")
-                m_szEffectiveAddress &= ":$" & eVal
+                Return m_szEffectiveAddress & ":$" & eVal
             End If
 
             Return m_szEffectiveAddress
@@ -270,8 +270,9 @@ Partial Public Class c6510CPU
 
             DeleteBreakpoints()
             DeleteWatches()
+            m_cLabels.Clear()
 
-            Dim reader As XmlTextReader = New XmlTextReader(szFile)
+            Using reader As XmlTextReader = New XmlTextReader(szFile)
             reader.XmlResolver = Nothing
             While reader.Read()
                 szElementName = reader.Name
@@ -316,6 +317,7 @@ Partial Public Class c6510CPU
                 End Select
             End While
             reader.Close()
+            End Using
 
             Dim p As Integer
             For p = 0 To szInnerText.Count - 1
@@ -331,7 +333,7 @@ Partial Public Class c6510CPU
     Public Function SaveState(ByVal szFile As String) As Integer
         Try
 
-            Dim writer As XmlTextWriter = New XmlTextWriter(szFile, System.Text.Encoding.UTF8)
+            Using writer As XmlTextWriter = New XmlTextWriter(szFile, System.Text.Encoding.UTF8)
             writer.Formatting = Formatting.Indented
             writer.Indentation = 4
             writer.WriteStartDocument(True)
@@ -414,10 +416,12 @@ Partial Public Class c6510CPU
             writer.WriteEndElement()
             writer.WriteEndDocument()
             writer.Close()
+            End Using
 
             Return 1
         Catch ex As Exception
-
+            Trace.WriteLine("SaveState : " & ex.Message)
+            Return 0
         End Try
     End Function
 
