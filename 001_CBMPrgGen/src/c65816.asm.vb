@@ -136,9 +136,8 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         ' The single operand byte is used directly as the address, so the address is always in
-         ' 0..255.
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         ' The single operand byte is added to the direct page register, wrapping within bank 0.
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          If DecimalFlagSet() Then
             AddBCDWithCarry(m_byBuffer(nAddress))
          Else
@@ -400,9 +399,12 @@ Partial Public Class c65816CPU
          nValue = (nValue + 1) And 255
          m_byBuffer(nAddress) = CByte(nValue)
          SetNZFlags(nValue)
-         m_nLastInstructionCycles = 6
+         m_nLastInstructionCycles = 5
          If Not In8BitEmuMode() Then
             m_nLastInstructionCycles += 2
+         End If
+         If (DPReg And 255) <> 0 Then
+            m_nLastInstructionCycles += 1
          End If
       Else
          m_nLastInstructionCycles = 0
@@ -609,7 +611,7 @@ Partial Public Class c65816CPU
             SubWithCarry(nValue)
          End If
          m_nLastInstructionCycles = 3
-         If Not IndexRegisterSet() Then
+         If Not In8BitEmuMode() Then
             m_nLastInstructionCycles += 1
          End If
          If (DPReg And 255) <> 0 Then
@@ -728,7 +730,7 @@ Partial Public Class c65816CPU
          End If
          ' The stack grows downward: each push writes at m_SPReg and then decrements it. This
          ' path pushes the PC low byte, then the PC high byte, then the status register.
-         If Not In8BitEmuMode() Then
+         If m_b6502EmulationMode Then
             m_PCReg += 2
             ' A PC past 65535 after the two-byte skip is reported through IllegalInstruction.
             If m_PCReg > 65535 Then
@@ -739,6 +741,7 @@ Partial Public Class c65816CPU
             m_byBuffer(m_SPReg) = CByte(m_PCReg >> 8)
             m_SPReg -= 1
             m_byBuffer(m_SPReg) = CByte(m_SRReg)
+            m_SPReg -= 1
             ' The handler address is read as a little-endian word from 65534 (low byte) and
             ' 65535 (high byte). It replaces m_PCReg, so this method never adds an instruction
             ' length at the end.
@@ -847,9 +850,9 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         ' No mask is applied here, unlike DEC on memory, so X = 0 becomes -1 and X = 255
-         ' followed by INX becomes 256. The same holds for Y.
-         m_XReg -= 1
+         ' X is masked to the index-register width. No mask is applied to Y, so Y = 0 becomes
+         ' -1 and Y = 255 followed by INY becomes 256.
+         m_XReg = (m_XReg - 1) And If(IndexRegisterSet(), 255, 65535)
          SetNZFlags(m_XReg)
          m_nLastInstructionCycles = 2
       Else
@@ -881,7 +884,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         m_XReg += 1
+         m_XReg = (m_XReg + 1) And If(IndexRegisterSet(), 255, 65535)
          SetNZFlags(m_XReg)
          m_nLastInstructionCycles = 2
       Else
