@@ -380,10 +380,10 @@ Partial Public Class c65816CPU
                 ' The shift result stays unmasked so bit 8 is still there for IsCarry. $81 shifted
                 ' gives $102: carry set, with Z and N taken from $02.
                 nOriginalValue = nOriginalValue << 1
-                m_AReg = nOriginalValue
+                m_AReg = nOriginalValue And If(In8BitEmuMode(), &HFF, &HFFFF)
                 SetNZFlags(m_AReg)
 
-                If IsCarry(m_AReg) Then
+                If IsCarry(nOriginalValue) Then
                     SetCarryFlag()
                 Else
                     ClearCarryFlag()
@@ -442,7 +442,7 @@ Partial Public Class c65816CPU
                     ClearCarryFlag()
                 End If
 
-                m_AReg = nOriginal
+                m_AReg = nOriginal And If(In8BitEmuMode(), &HFF, &HFFFF)
                 SetNZFlags(m_AReg)
                 m_nLastInstructionCycles = 2
             End If
@@ -496,7 +496,8 @@ Partial Public Class c65816CPU
             ClearOverflowFlag()
         End If
 
-        m_AReg = (nResult And &HFF)
+        m_AReg = (nResult And If(In8BitEmuMode(), &HFF, &HFFFF))
+        Set65816Flags(m_AReg)
 
 
     End Sub
@@ -550,7 +551,7 @@ Partial Public Class c65816CPU
             nResult += 1
         End If
 
-        If nResult >= &H80 Then
+        If nResult >= &H100 Then
             SetCarryFlag()
         Else
             ClearCarryFlag()
@@ -683,7 +684,7 @@ Partial Public Class c65816CPU
             nResult += 1
         End If
 
-        If nResult >= &H80 Then
+        If nResult >= &H100 Then
             SetCarryFlag()
         Else
             ClearCarryFlag()
@@ -712,7 +713,7 @@ Partial Public Class c65816CPU
         If Not CarryFlagSet() Then
             nResult -= 1
         End If
-        Dim bPositiveResult As Boolean = nResult > 0
+        Dim bPositiveResult As Boolean = (nResult + (m_AReg And &HF0) - (nValue And &HF0)) >= 0
         If (nResult And &H10) > 0 Then
             nResult = ((nResult - 6) And &HF) Or ((m_AReg And &HF0) - (nValue And &HF0) - &H10)
         Else
@@ -816,7 +817,7 @@ Partial Public Class c65816CPU
         Else
             ClearZeroFlag()
         End If
-        If IsNegative(nVal) Then
+        If (nVal And If(In8BitEmuMode(), &H80, &H8000)) <> 0 Then
             SetNegativeFlag()
         Else
             ClearNegativeFlag()
@@ -846,8 +847,8 @@ Partial Public Class c65816CPU
 
     Private Sub CompareAbsoluteLong(ByVal nReg As Integer)
 
-        Dim nHH As Integer = m_byBuffer(nReg + 2)
-        Dim nHL As Integer = m_byBuffer(nReg + 1)
+        Dim nHH As Integer = m_byBuffer(m_PCReg + 2)
+        Dim nHL As Integer = m_byBuffer(m_PCReg + 1)
         Dim nAddress As Integer = (m_DBReg * &H10000) + (nHH * 256) + nHL
 
         Dim nOriginal As Integer = m_byBuffer(nAddress)
@@ -884,8 +885,8 @@ Partial Public Class c65816CPU
 
     Private Sub CompareDirectPageIndirect(ByVal nReg As Integer)
 
-        Dim nLL As Integer = m_byBuffer(m_byBuffer(nReg + 1))
-        Dim nHL As Integer = m_byBuffer(m_byBuffer(nReg + 1) + 1)
+        Dim nLL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1))
+        Dim nHL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
 
         Dim nAddress As Integer = (nHL * 256) + nLL
 
@@ -947,8 +948,8 @@ Partial Public Class c65816CPU
     Private Sub CompareStackRelative(ByVal nReg As Integer)
         Dim nValue As Integer = m_byBuffer(nReg + 1)
 
-        nReg = m_byBuffer(nReg - nValue)
-        Dim nOriginalValue As Integer = nReg
+        Dim nStackValue As Integer = m_byBuffer(nReg - nValue)
+        Dim nOriginalValue As Integer = nStackValue
 
         If (nReg + 256 - nOriginalValue) > &HFF Then
             SetCarryFlag()
@@ -968,7 +969,7 @@ Partial Public Class c65816CPU
         Dim nLoc As Integer = nReg - nValue - m_YReg
 
         If nLoc < 0 Then
-            nLoc = &HFFFF - nLoc
+            nLoc = &H10000 + nLoc
         End If
 
         nReg = m_byBuffer(nLoc)
@@ -1160,7 +1161,7 @@ Partial Public Class c65816CPU
 
         nOriginalValue = (nReg + &H10000 - nOriginalValue)
 
-        SetNZFlags(nOriginalValue)
+        Set65816Flags(nOriginalValue)
     End Sub
 
     Private Sub CompareZeroPage(ByVal nReg As Integer)
@@ -1241,8 +1242,8 @@ Partial Public Class c65816CPU
 
         Dim nLL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1))
         Dim nHL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
-        Dim nManipLoc As Integer = (nHL * 256) + nLL + nReg
-        CheckIndirectPageBoundary((nHL * 256) + nLL, nReg)
+        Dim nManipLoc As Integer = (nHL * 256) + nLL + m_YReg
+        CheckIndirectPageBoundary((nHL * 256) + nLL, m_YReg)
 
         Dim nOriginalValue As Integer = m_byBuffer(nManipLoc) + (m_byBuffer(nManipLoc + 1) * 256)
 
