@@ -95,6 +95,8 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEABlank
                 Exit Sub
             Else
+                m_byBuffer(m_SPReg) = CByte((m_DPReg And 65280) >> 8)
+                m_SPReg -= 1
                 m_byBuffer(m_SPReg) = CByte(m_DPReg And 255)
                 m_SPReg -= 1
                 m_nLastInstructionCycles = 4
@@ -199,8 +201,10 @@ Partial Public Class c65816CPU
             Else
                 '65816 Technically you don't have to have the "long" address
                 'of m_YReg HI, but who cares
-                m_byBuffer(m_SPReg) = CByte((m_YReg And 65280) >> 8)
-                m_SPReg -= 1
+                If Not IndexRegisterSet() Then
+                    m_byBuffer(m_SPReg) = CByte((m_YReg And 65280) >> 8)
+                    m_SPReg -= 1
+                End If
                 m_byBuffer(m_SPReg) = CByte(m_YReg And 255)
                 m_SPReg -= 1
                 m_nLastInstructionCycles = 3
@@ -419,8 +423,10 @@ Partial Public Class c65816CPU
             Else
                 ' The high byte goes first, matching PHYImplied, so PLXImplied rebuilds the value
                 ' low byte first.
-                m_byBuffer(m_SPReg) = CByte((m_XReg And 65280) >> 8)
-                m_SPReg -= 1
+                If Not IndexRegisterSet() Then
+                    m_byBuffer(m_SPReg) = CByte((m_XReg And 65280) >> 8)
+                    m_SPReg -= 1
+                End If
                 m_byBuffer(m_SPReg) = CByte(m_XReg And 255)
                 m_SPReg -= 1
                 m_nLastInstructionCycles = 3
@@ -567,6 +573,7 @@ Partial Public Class c65816CPU
                     If (m_AReg And nValue) = 0 Then SetZeroFlag() Else ClearZeroFlag()
                     m_nLastInstructionCycles = 4
                 Else
+                    nValue = nValue + (CInt(m_byBuffer(nEffectiveAddr + 1)) * 256)
                     If (nValue And &H8000) = &H8000 Then SetNegativeFlag() Else ClearNegativeFlag()
                     If (nValue And &H4000) = &H4000 Then SetOverflowFlag() Else ClearOverflowFlag()
                     If (m_AReg And nValue) = 0 Then SetZeroFlag() Else ClearZeroFlag()
@@ -623,16 +630,16 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA & n1.ToString("X4")
                 Exit Sub
             Else
-                If Not In8BitEmuMode() Then
+                If In8BitEmuMode() Then
                     n2 = m_byBuffer(n1)
                     m_byBuffer(n1) = CByte(m_AReg Or n2)
                     If m_byBuffer(n1) = 0 Then SetZeroFlag() Else ClearZeroFlag()
                     m_nLastInstructionCycles = 6
                 Else
                     n2 = CInt(m_byBuffer(n1)) + (CInt(m_byBuffer(n1 + 1)) * 256)
-                    m_byBuffer(n1) = CByte((m_AReg Or n2) >> 8)
+                    m_byBuffer(n1) = CByte((m_AReg Or n2) And 255)
                     m_byBuffer(n1 + 1) = CByte(((m_AReg Or n2) And 65280) >> 8)
-                    If m_byBuffer(n1) And m_byBuffer(n1 + 1) = 0 Then SetZeroFlag() Else ClearZeroFlag()
+                    If (m_byBuffer(n1) Or m_byBuffer(n1 + 1)) = 0 Then SetZeroFlag() Else ClearZeroFlag()
                     m_nLastInstructionCycles = 8
                 End If
             End If
@@ -654,9 +661,9 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA + n1.ToString("X4")
                 Exit Sub
             Else
-                If Not In8BitEmuMode() Then
+                If In8BitEmuMode() Then
                     n2 = m_byBuffer(n1)
-                    m_byBuffer(n1) = CType(m_AReg Or n2, Byte)
+                    m_byBuffer(n1) = CType((Not m_AReg) And n2, Byte)
                     If m_byBuffer(n1) = 0 Then
                         SetZeroFlag()
                     Else
@@ -665,9 +672,9 @@ Partial Public Class c65816CPU
                     m_nLastInstructionCycles = 6
                 Else
                     n2 = CInt(m_byBuffer(n1)) + (CInt(m_byBuffer(n1 + 1)) * 256)
-                    m_byBuffer(n1) = CByte((m_AReg And n2) >> 8)
-                    m_byBuffer(n1 + 1) = CByte((m_AReg And n2 And 65280) >> 8)
-                    If m_byBuffer(n1) And m_byBuffer(n1 + 1) = 0 Then SetZeroFlag() Else ClearZeroFlag()
+                    m_byBuffer(n1) = CByte((Not m_AReg) And n2 And 255)
+                    m_byBuffer(n1 + 1) = CByte(((Not m_AReg) And n2 And 65280) >> 8)
+                    If (m_byBuffer(n1) Or m_byBuffer(n1 + 1)) = 0 Then SetZeroFlag() Else ClearZeroFlag()
                     m_nLastInstructionCycles = 8
                 End If
             End If
@@ -691,9 +698,9 @@ Partial Public Class c65816CPU
                 ' will assemble PER incorrectly), so push
                 ' the value at the next two bytes and return.
                 nEffectiveAddr = m_PCReg + m_byBuffer(m_PCReg + 1) + (m_byBuffer(m_PCReg + 2) * 256)
-                m_byBuffer(m_SPReg) = CByte(nEffectiveAddr And 255)
+                m_byBuffer(m_SPReg) = CByte((nEffectiveAddr And 65280) >> 8)
                 m_SPReg -= 1
-                m_byBuffer(m_SPReg) = CByte((nEffectiveAddr And 255) >> 8)
+                m_byBuffer(m_SPReg) = CByte(nEffectiveAddr And 255)
                 m_SPReg -= 1
                 m_nLastInstructionCycles = 6
             End If
@@ -711,9 +718,9 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEABlank
                 Exit Sub
             Else
-                m_byBuffer(m_SPReg) = m_byBuffer(m_PCReg + 1)
-                m_SPReg -= 1
                 m_byBuffer(m_SPReg) = CByte((m_byBuffer(m_PCReg + 2) * 256) >> 8)
+                m_SPReg -= 1
+                m_byBuffer(m_SPReg) = m_byBuffer(m_PCReg + 1)
                 m_SPReg -= 1
                 m_nLastInstructionCycles = 5
             End If
@@ -734,7 +741,7 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA & nEffectiveAddr.ToString("X4")
                 Exit Sub
             Else
-                If m_b6502EmulationMode Then
+                If In8BitEmuMode() Then
                     m_byBuffer(nEffectiveAddr) = 0
                 Else
                     m_byBuffer(nEffectiveAddr) = 0
@@ -768,7 +775,7 @@ Partial Public Class c65816CPU
                     m_AReg = (m_AReg Or m_byBuffer(nEffectiveAddr)) And 255
                     SetNZFlags(m_AReg)
                 Else
-                    m_AReg = m_AReg Or m_byBuffer(nEffectiveAddr)
+                    m_AReg = m_AReg Or (CInt(m_byBuffer(nEffectiveAddr + 1)) * 256 + CInt(m_byBuffer(nEffectiveAddr)))
                     Set65816Flags(m_AReg)
                     m_nLastInstructionCycles += 1
                 End If
@@ -796,7 +803,7 @@ Partial Public Class c65816CPU
                     m_AReg = (m_AReg Xor m_byBuffer(nEffectiveAddr)) And 255
                     SetNZFlags(m_AReg)
                 Else
-                    m_AReg = m_AReg Xor m_byBuffer(nEffectiveAddr)
+                    m_AReg = m_AReg Xor (CInt(m_byBuffer(nEffectiveAddr + 1)) * 256 + CInt(m_byBuffer(nEffectiveAddr)))
                     Set65816Flags(m_AReg)
                     m_nLastInstructionCycles += 1
                 End If
@@ -856,7 +863,7 @@ Partial Public Class c65816CPU
                     m_AReg = (m_AReg And m_byBuffer(nEffectiveAddr)) And 255
                     SetNZFlags(m_AReg)
                 Else
-                    m_AReg = m_AReg And m_byBuffer(nEffectiveAddr)
+                    m_AReg = m_AReg And (CInt(m_byBuffer(nEffectiveAddr + 1)) * 256 + CInt(m_byBuffer(nEffectiveAddr)))
                     Set65816Flags(m_AReg)
                     m_nLastInstructionCycles += 1
                 End If
@@ -892,12 +899,12 @@ Partial Public Class c65816CPU
                     End If
                     m_nLastInstructionCycles = 5
                 Else
-                    nValue = m_byBuffer(nEffectiveAddr)
+                    nValue = CInt(m_byBuffer(nEffectiveAddr + 1)) * 256 + CInt(m_byBuffer(nEffectiveAddr))
                     If DecimalFlagSet() Then
                         AddBCDWithCarry(nValue)
                         Set65816Flags(m_AReg)
                     Else
-                        AddWithCarry(nValue)
+                        AddWithCarry16Bit(nValue)
                         Set65816Flags(m_AReg)
                     End If
                     m_nLastInstructionCycles = 6
@@ -1005,7 +1012,7 @@ Partial Public Class c65816CPU
                     SetNZFlags(m_AReg)
                     m_nLastInstructionCycles = 5
                 Else
-                    nValue = m_byBuffer(nEffectiveAddr)
+                    nValue = CInt(m_byBuffer(nEffectiveAddr + 1)) * 256 + CInt(m_byBuffer(nEffectiveAddr))
                     If DecimalFlagSet() Then
                         SubBCDWithCarry(nValue)
                     Else
