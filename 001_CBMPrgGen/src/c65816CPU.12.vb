@@ -172,7 +172,10 @@ Partial Public Class c65816CPU
                 Exit Sub
             End If
 
-            m_byBuffer(nAddress) = m_AReg
+            m_byBuffer(nAddress) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(nAddress + 1) = (m_AReg >> 8) And &HFF
+            End If
             m_nLastInstructionCycles = 5
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles += 1
@@ -197,6 +200,7 @@ Partial Public Class c65816CPU
             End If
 
             m_AReg = m_byBuffer(nAddress)
+            Set65816Flags(m_AReg)
             m_nLastInstructionCycles = 5
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles += 1
@@ -324,15 +328,17 @@ Partial Public Class c65816CPU
             If In8BitEmuMode() Then
                 m_AReg += 1
                 ' The value wraps from &HFF to 0 in 8-bit mode and from &HFFFF to 0 in 16-bit
-                ' mode. No flags are changed here.
+                ' mode. N and Z are then set from the result.
                 If m_AReg > &HFF Then
                     m_AReg = 0
                 End If
+                SetNZFlags(m_AReg)
             Else
                 m_AReg += 1
                 If m_AReg > &HFFFF Then
                     m_AReg = 0
                 End If
+                Set65816Flags(m_AReg)
             End If
             m_nLastInstructionCycles = 2
         Else
@@ -351,16 +357,18 @@ Partial Public Class c65816CPU
 
             If In8BitEmuMode() Then
                 m_AReg -= 1
-                ' The value wraps from 0 to &HFF in 8-bit mode and to &HFFFF in 16-bit mode. No
-                ' flags are changed here.
+                ' The value wraps from 0 to &HFF in 8-bit mode and to &HFFFF in 16-bit mode. N and
+                ' Z are then set from the result.
                 If m_AReg < 0 Then
                     m_AReg = &HFF
                 End If
+                SetNZFlags(m_AReg)
             Else
                 m_AReg -= 1
                 If m_AReg < 0 Then
                     m_AReg = &HFFFF
                 End If
+                Set65816Flags(m_AReg)
             End If
             m_nLastInstructionCycles = 2
         Else
@@ -383,7 +391,7 @@ Partial Public Class c65816CPU
 
             Dim rawXRegSourceAddress As Integer = m_XReg
             Dim rawYRegDestinationAddress As Integer = m_YReg
-            Dim rawYRegDestinationBank As Integer = m_YReg
+            Dim rawYRegDestinationBank As Integer = m_byBuffer(m_PCReg + 1)
 
             ' The loop runs from 0 to m_AReg - 1, so it copies m_AReg bytes; when m_AReg is 0 it
             ' runs no iterations and copies nothing.
@@ -429,7 +437,7 @@ Partial Public Class c65816CPU
 
             Dim rawXRegSourceAddress As Integer = m_XReg
             Dim rawYRegDestinationAddress As Integer = m_YReg
-            Dim rawYRegDestinationBank As Integer = m_YReg
+            Dim rawYRegDestinationBank As Integer = m_byBuffer(m_PCReg + 1)
 
             Dim count As Integer = m_AReg - 1
             Dim i As Integer
@@ -485,7 +493,7 @@ Partial Public Class c65816CPU
                 m_nLastInstructionCycles += 2
             Else
                 Dim NValue As Integer = m_byBuffer(lAddress) + m_byBuffer(lAddress + 1) * 256
-                m_byBuffer(lAddress) = (m_AReg Or NValue) >> 8
+                m_byBuffer(lAddress) = (m_AReg Or NValue) And &HFF
                 m_byBuffer(lAddress + 1) = ((m_AReg Or NValue) And &HFF00) >> 8
 
                 If (m_byBuffer(lAddress) And CShort(m_byBuffer(lAddress + 1) = 0)) <> 0 Then
@@ -523,9 +531,9 @@ Partial Public Class c65816CPU
 
             If Not In8BitEmuMode() Then
                 Dim NValue As Byte = m_byBuffer(lAddress)
-                m_byBuffer(lAddress) = m_AReg And NValue
+                m_byBuffer(lAddress) = (Not m_AReg) And NValue
 
-                If m_byBuffer(lAddress) = 0 Then
+                If (m_AReg And NValue) = 0 Then
                     SetZeroFlag()
                 Else
                     ClearZeroFlag()
@@ -570,7 +578,7 @@ Partial Public Class c65816CPU
                 Exit Sub
             End If
 
-            If Not In8BitEmuMode() Then
+            If In8BitEmuMode() Then
                 m_byBuffer(lAddress) = 0
             Else
                 m_byBuffer(lAddress) = 0
@@ -742,7 +750,10 @@ Partial Public Class c65816CPU
                 Exit Sub
             End If
 
-            m_byBuffer(lAddress) = m_AReg
+            m_byBuffer(lAddress) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(lAddress + 1) = (m_AReg >> 8) And &HFF
+            End If
             m_nLastInstructionCycles = 6
 
             If Not In8BitEmuMode() Then
@@ -875,10 +886,10 @@ Partial Public Class c65816CPU
             If In8BitEmuMode() Then
                 m_AReg = (m_AReg Or m_byBuffer(lAddress)) And &HFF
                 SetNZFlags(m_AReg)
-                m_nLastInstructionCycles += 1
             Else
                 m_AReg = m_AReg Or m_byBuffer(lAddress)
                 Set65816Flags(m_AReg)
+                m_nLastInstructionCycles += 1
             End If
             If (m_DPReg And &HFF) <> 0 Then
                 m_nLastInstructionCycles += 1
