@@ -103,9 +103,8 @@ Partial Public Class c65816CPU
                         nCurrentValue = m_byBuffer(nCurrentValue)
 
                     Case cBreakpoint.BreakPointSource.BPPC
-                        ' A PC breakpoint is compared against DBReg plus the program counter, not
-                        ' the program counter alone.
-                        nCurrentValue = DBReg + m_PCReg
+                        ' A PC breakpoint is compared against the program counter.
+                        nCurrentValue = m_PCReg
 
                     Case cBreakpoint.BreakPointSource.BPXReg
                         nCurrentValue = m_XReg
@@ -130,9 +129,8 @@ Partial Public Class c65816CPU
                         bRet = (nCurrentValue <= nBPValue)
 
                     Case cBreakpoint.BreakPointType.EqualTo
-                        ' EqualTo adds DBReg to the stored value before comparing. The other
-                        ' comparisons use the stored value as it is.
-                        bRet = (nCurrentValue = DBReg + nBPValue)
+                        ' Like the other comparisons, EqualTo uses the stored value as it is.
+                        bRet = (nCurrentValue = nBPValue)
 
                     Case cBreakpoint.BreakPointType.NotEqualTo
                         bRet = (nCurrentValue <> nBPValue)
@@ -681,7 +679,7 @@ Partial Public Class c65816CPU
 
                         ' Here the branch target is worked from iAbsoluteAddress, the displayed
                         ' address, rather than from the buffer index.
-                        If m_byBuffer(i + 1) <= 128 Then
+                        If m_byBuffer(i + 1) < 128 Then
 
                             nHldRelative = m_byBuffer(i + 1) + iAbsoluteAddress + 2
                             szArg1 = nHldRelative.ToString("X4")
@@ -1128,9 +1126,9 @@ Partial Public Class c65816CPU
                 Dim nModLine As Integer = nStillLookingIndex And &HFFFF
                 szMDLine = nModLine.ToString("X4").PadRight(4, "0"c)
                 szIN2 = "".PadLeft(LABEL_PAD, " "c)
-                ' Labels match only when GetAddress equals DBReg shifted left 16 plus the walk
-                ' index.
-                nTemp = (DBReg << 16) + nStillLookingIndex
+                ' Labels match only when GetAddress equals the walk index, which already
+                ' includes the bank.
+                nTemp = nStillLookingIndex
 
                 ' check for label at selected address
 
