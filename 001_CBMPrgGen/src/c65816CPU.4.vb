@@ -385,7 +385,7 @@ Partial Public Class c65816CPU
 
                 ' UPDATE/APPEND THE LABEL DATA PORTION OF THE RENDER LINE IF EXISTS
                 ' find the label if it exists
-                Dim nLabelScanAddress As Integer = (DBReg << 16) + nAddress
+                Dim nLabelScanAddress As Integer = nAddress
 
                 ' This is a linear scan over every label for each line. When several labels share
                 ' an address, the first one in the collection wins.
@@ -412,9 +412,9 @@ Partial Public Class c65816CPU
                 nSingleLineOffset = (tInstDet.nArgs + 1)
                 nAddress += nSingleLineOffset
 
-                ' The Select above already moved nInstAddress past the operand bytes. This step
-                ' moves it past the opcode byte, so the buffer index and nAddress stay in step.
-                nInstAddress += 1
+                ' The buffer index is set to the next displayed address, so the buffer index and
+                ' nAddress stay in step even when operand bytes were not read.
+                nInstAddress = nAddress
                 nPreIndex += 1
                 ' The loop ends after nMaxDebugLines lines or once nAddress passes the last byte
                 ' of the address space, whichever comes first.
@@ -429,7 +429,7 @@ Partial Public Class c65816CPU
             End If
 
             ' now find the cursor line
-            szAddress = nSearchAddress.ToString("X4")
+            szAddress = (nSearchAddress And 65535).ToString("X4")
 
             ' The counter is reused as the slot index for the search. It ends one before the
             ' matching slot.
@@ -472,14 +472,14 @@ Partial Public Class c65816CPU
             m_szBuffer.Length = 0
 
             ' Example: a match in slot 50 leaves 49, the +1 restores 50, and slots 29..50 give 22
-            ' lines with the cursor last. A match in any of the first 21 slots gives a negative
-            ' start index, which throws, and the Catch then returns the previous window.
+            ' lines with the cursor last. A match in any of the first 21 slots starts the window
+            ' at slot 0.
             If bSlid = True Then
 
                 nPreInstCount += 1
                 ' AppendLine on a Nothing slot adds an empty line. This is how the early-end case
                 ' shows one blank line at the cursor.
-                For nPreIndex = (nPreInstCount - nLineCursorStart) To nPreInstCount
+                For nPreIndex = Math.Max(0, nPreInstCount - nLineCursorStart) To nPreInstCount
 
                     m_szBuffer.AppendLine(szaPreInstructions(nPreIndex))
 
@@ -834,7 +834,7 @@ Partial Public Class c65816CPU
 
             Case NT.rel
 
-                ' Offset bytes up to 128 are added forward from the address after the two-byte
+                ' Offset bytes below 128 are added forward from the address after the two-byte
                 ' branch: at $A000, $10 gives $A012. Larger bytes go backward by 254 minus the
                 ' byte: at $A000, $FC gives $A000 - 2 = $9FFE, and $FE gives $A000 itself.
                 If nByteIndex < 16777215 Then
@@ -851,7 +851,7 @@ Partial Public Class c65816CPU
                     '  BPL - 7F Pre Relocate
                     '  A100   10 81      BPL  $A183
                     ' selection logic
-                    If m_byBuffer(nByteIndex + 1) <= 128 Then
+                    If m_byBuffer(nByteIndex + 1) < 128 Then
                         ' a positive branch
                         szOpArg1 = (m_byBuffer(nByteIndex + 1) + nAddress + 2).ToString("X4")
                     Else
@@ -876,12 +876,12 @@ Partial Public Class c65816CPU
             Case NT.rel16
 
                 ' The target is the address after the three-byte instruction plus the
-                ' little-endian 16-bit offset, taken as unsigned. At $1000, bytes 20 00 give
-                ' $1023.
+                ' little-endian 16-bit offset, taken as signed and wrapped within the bank. At
+                ' $1000, bytes 20 00 give $1023.
                 If nByteIndex < 16777215 Then
 
                     ' brl 0020
-                    szOpArg1 = (3 + nAddress + ((m_byBuffer(nByteIndex + 1) + (m_byBuffer(nByteIndex + 2) * 256)))).ToString("X4")
+                    szOpArg1 = ((3 + nAddress + (((m_byBuffer(nByteIndex + 1) + (m_byBuffer(nByteIndex + 2) * 256)) Xor 32768) - 32768)) And 65535).ToString("X4")
                     If IsArgLabel(szOpArg1) = True Then
                         szCode = tInstDet.szInst & " " & szOpArg1
 
