@@ -27,10 +27,10 @@ Partial Public Class c65816CPU
         If m_b6502SourceMode = True Then
             nAdjStartPC = nStartAddress
         Else
-            ' Addresses below $FFFF get the data bank put in front. For example, with DB = $02 a
-            ' start of $1234 becomes $021234. $FFFF itself and anything larger are taken as
+            ' Addresses up to $FFFF get the data bank put in front. For example, with DB = $02 a
+            ' start of $1234 becomes $021234. Anything larger is taken as
             ' already banked.
-            If nStartAddress < &HFFFF Then
+            If nStartAddress <= &HFFFF Then
                 nAdjStartPC = (m_DBReg * &H10000) + nStartAddress
             Else
                 nAdjStartPC = nStartAddress
@@ -217,7 +217,7 @@ Partial Public Class c65816CPU
                 szLabel = "".PadLeft(LABEL_PAD, " "c)
                 ' The first label whose address matches wins. The lookup is a linear scan of every
                 ' label for every line.
-                Dim nCurrentAddress As Integer = (DBReg << 16) + nPCSave
+                Dim nCurrentAddress As Integer = nPCSave
                 For Each oLabel As cLabel In m_cLabels
                     If nCurrentAddress = oLabel.GetAddress Then
                         szLabel = oLabel.GetLabel.PadRight(LABEL_PAD, " "c)
@@ -288,9 +288,9 @@ Partial Public Class c65816CPU
         Dim fFoundTarget As Boolean = False
         Dim nBackwardCount As Integer = 1
         Try
-            ' The shared buffer is cleared once here, before the first attempt.
-            m_szBuffer.Length = 0
+            ' The shared buffer is cleared here, before each attempt.
             Do
+                m_szBuffer.Length = 0
                 nFoundTargetLine = 1
                 nPC = nPCSave
                 Do
@@ -475,7 +475,7 @@ Partial Public Class c65816CPU
                     nRealStart += 1
 
                     nFoundTargetLine += 1
-                Loop While nFoundTargetLine <= 22 And nPCSave <= 65535
+                Loop While nFoundTargetLine <= 22 And nPCSave <= ((DBReg << 16) + &HFFFF)
 
                 ' Success means the address after the last decoded line equals the target.
                 ' Otherwise the next candidate is one byte further back.
