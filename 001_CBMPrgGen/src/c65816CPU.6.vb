@@ -322,6 +322,7 @@ Partial Public Class c65816CPU
         Dim nSource As Integer = 0
         Dim nType As Integer = 0
         Dim nValue As Integer = 0
+        Dim oXMLTextReader As XmlTextReader = Nothing
 
         Try
 
@@ -331,7 +332,7 @@ Partial Public Class c65816CPU
             m_cBreakPoints.Clear()
             m_cWatchList.Clear()
 
-            Dim oXMLTextReader As XmlTextReader = New XmlTextReader(szFilename)
+            oXMLTextReader = New XmlTextReader(szFilename)
 
             Do While oXMLTextReader.Read()
                 szXMLCurrentNodeName = oXMLTextReader.Name
@@ -362,6 +363,8 @@ Partial Public Class c65816CPU
 
         Catch ex As Exception
 
+        Finally
+            If oXMLTextReader IsNot Nothing Then oXMLTextReader.Close()
         End Try
 
     End Sub
@@ -519,6 +522,8 @@ Partial Public Class c65816CPU
 
         Catch ex As Exception
             Trace.WriteLine("Exception " & ex.ToString)
+        Finally
+            If oXMLTextReader IsNot Nothing Then oXMLTextReader.Close()
         End Try
 
         Return nStartAddress
