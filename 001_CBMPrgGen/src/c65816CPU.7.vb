@@ -138,17 +138,13 @@ Partial Public Class c65816CPU
 
             If In8BitEmuMode() Then
 
-                If ((nValue And &H80) = &H80) Then SetNegativeFlag() Else ClearNegativeFlag()
-                If ((nValue And &H40) = &H40) Then SetOverflowFlag() Else ClearOverflowFlag()
-                If (m_AReg And nValue) = 0 Then SetZeroFlag() Else ClearZeroFlag()
+                If ((m_AReg And nValue) And &HFF) = 0 Then SetZeroFlag() Else ClearZeroFlag()
 
                 m_PCReg += 2
 
             Else
 
-                ' In 16-bit mode the same rule reads bits 15 and 14 of the operand.
-                If ((nValue And &H8000) = &H8000) Then SetNegativeFlag() Else ClearNegativeFlag()
-                If ((nValue And &H4000) = &H4000) Then SetOverflowFlag() Else ClearOverflowFlag()
+                ' In 16-bit mode Z is tested against the full 16-bit operand.
                 If (m_AReg And nValue) = 0 Then SetZeroFlag() Else ClearZeroFlag()
 
                 m_PCReg += 3
@@ -298,8 +294,8 @@ Partial Public Class c65816CPU
 
             End If
 
-            m_AReg = m_AReg And m_byBuffer(m_PCReg + 1)
-            SetNZFlags(m_AReg)
+            If In8BitEmuMode() Then m_AReg = m_AReg And m_byBuffer(m_PCReg + 1) Else m_AReg = m_AReg And (m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1))
+            If In8BitEmuMode() Then SetNZFlags(m_AReg) Else Set65816Flags(m_AReg)
             m_nLastInstructionCycles = 2
             If Not In8BitEmuMode() Then m_nLastInstructionCycles += 1
 
@@ -308,7 +304,7 @@ Partial Public Class c65816CPU
 
         End If
 
-        m_PCReg += 2
+        If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
 
     End Sub
 
@@ -372,8 +368,6 @@ Partial Public Class c65816CPU
 
             End If
 
-            CompareImmediate(m_XReg)
-
         Else
             m_nLastInstructionCycles = 0
 
@@ -405,14 +399,12 @@ Partial Public Class c65816CPU
 
             End If
 
-            CompareImmediate(m_YReg)
-
         Else
             m_nLastInstructionCycles = 0
 
         End If
 
-        m_PCReg += 2
+        If IndexRegisterSet() Then m_PCReg += 2 Else m_PCReg += 3
 
     End Sub
 
@@ -427,8 +419,8 @@ Partial Public Class c65816CPU
             End If
 
             m_nLastInstructionCycles = 2
-            m_AReg = m_AReg Xor m_byBuffer(m_PCReg + 1)
-            SetNZFlags(m_AReg)
+            If In8BitEmuMode() Then m_AReg = m_AReg Xor m_byBuffer(m_PCReg + 1) Else m_AReg = m_AReg Xor (m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1))
+            If In8BitEmuMode() Then SetNZFlags(m_AReg) Else Set65816Flags(m_AReg)
 
             If Not In8BitEmuMode() Then m_nLastInstructionCycles += 1
 
@@ -437,7 +429,7 @@ Partial Public Class c65816CPU
 
         End If
 
-        m_PCReg += 2
+        If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
 
     End Sub
 
@@ -562,8 +554,8 @@ Partial Public Class c65816CPU
 
             End If
 
-            m_AReg = m_AReg Or m_byBuffer(m_PCReg + 1)
-            SetNZFlags(m_AReg)
+            If In8BitEmuMode() Then m_AReg = m_AReg Or m_byBuffer(m_PCReg + 1) Else m_AReg = m_AReg Or (m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1))
+            If In8BitEmuMode() Then SetNZFlags(m_AReg) Else Set65816Flags(m_AReg)
             m_nLastInstructionCycles = 2
             If Not In8BitEmuMode() Then m_nLastInstructionCycles += 1
 
@@ -572,7 +564,7 @@ Partial Public Class c65816CPU
 
         End If
 
-        m_PCReg += 2
+        If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
 
     End Sub
 
@@ -646,9 +638,9 @@ Partial Public Class c65816CPU
             Else
 
                 Dim nValue As Integer
-                nValue = m_byBuffer(nAddress)
+                nValue = m_byBuffer(nAddress + 1) * 256 + m_byBuffer(nAddress)
 
-                If DecimalFlagSet() Then AddBCDWithCarry(nValue) Else AddWithCarry(nValue)
+                If DecimalFlagSet() Then AddBCDWithCarry16Bit(nValue) Else AddWithCarry16Bit(nValue)
                 Set65816Flags(m_AReg)
                 m_nLastInstructionCycles = 5
 
@@ -773,7 +765,7 @@ Partial Public Class c65816CPU
 
             End If
 
-            If IndexRegisterSet() Then
+            If In8BitEmuMode() Then
 
                 CompareAbs(m_AReg)
                 m_nLastInstructionCycles = 3 + 1
@@ -883,7 +875,7 @@ Partial Public Class c65816CPU
             m_byBuffer(nAddress) = CByte(nValue)
             SetNZFlags(nValue)
             m_nLastInstructionCycles = 6
-            If (DPReg And &HFF) <> 0 Then m_nLastInstructionCycles += 2
+            If Not In8BitEmuMode() Then m_nLastInstructionCycles += 2
 
         Else
             m_nLastInstructionCycles = 0
@@ -909,9 +901,8 @@ Partial Public Class c65816CPU
             nAddress = m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1)
 
             nValue = m_byBuffer(nAddress)
-            m_AReg = (m_AReg Xor nValue) And 255
-
-            SetNZFlags(m_AReg)
+            If In8BitEmuMode() Then m_AReg = m_AReg Xor nValue Else m_AReg = m_AReg Xor (m_byBuffer(nAddress + 1) * 256 + nValue)
+            If In8BitEmuMode() Then SetNZFlags(m_AReg) Else Set65816Flags(m_AReg)
             m_nLastInstructionCycles = 4
             If Not In8BitEmuMode() Then m_nLastInstructionCycles += 1
 
@@ -1048,8 +1039,8 @@ Partial Public Class c65816CPU
             nAddress = 0
 
             nAddress = m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1)
-            m_AReg = m_byBuffer(nAddress)
-            SetNZFlags(m_AReg)
+            If In8BitEmuMode() Then m_AReg = m_byBuffer(nAddress) Else m_AReg = m_byBuffer(nAddress + 1) * 256 + m_byBuffer(nAddress)
+            If In8BitEmuMode() Then SetNZFlags(m_AReg) Else Set65816Flags(m_AReg)
 
             m_nLastInstructionCycles = 4
             If Not In8BitEmuMode() Then m_nLastInstructionCycles += 1
@@ -1079,8 +1070,8 @@ Partial Public Class c65816CPU
             nAddress = 0
 
             nAddress = m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1)
-            m_XReg = m_byBuffer(nAddress)
-            SetNZFlags(m_XReg)
+            If IndexRegisterSet() Then m_XReg = m_byBuffer(nAddress) Else m_XReg = m_byBuffer(nAddress + 1) * 256 + m_byBuffer(nAddress)
+            If IndexRegisterSet() Then SetNZFlags(m_XReg) Else Set65816Flags(m_XReg)
 
             m_nLastInstructionCycles = 4
             If Not IndexRegisterSet() Then m_nLastInstructionCycles += 1
@@ -1109,8 +1100,8 @@ Partial Public Class c65816CPU
             nAddress = 0
 
             nAddress = m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1)
-            m_YReg = m_byBuffer(nAddress)
-            SetNZFlags(m_YReg)
+            If IndexRegisterSet() Then m_YReg = m_byBuffer(nAddress) Else m_YReg = m_byBuffer(nAddress + 1) * 256 + m_byBuffer(nAddress)
+            If IndexRegisterSet() Then SetNZFlags(m_YReg) Else Set65816Flags(m_YReg)
 
             m_nLastInstructionCycles = 4
             If Not IndexRegisterSet() Then m_nLastInstructionCycles += 1
@@ -1171,9 +1162,8 @@ Partial Public Class c65816CPU
             nAddress = m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1)
 
             nValue = m_byBuffer(nAddress)
-            m_AReg = (m_AReg Or nValue) And 255
-
-            SetNZFlags(m_AReg)
+            If In8BitEmuMode() Then m_AReg = m_AReg Or nValue Else m_AReg = m_AReg Or (m_byBuffer(nAddress + 1) * 256 + nValue)
+            If In8BitEmuMode() Then SetNZFlags(m_AReg) Else Set65816Flags(m_AReg)
             m_nLastInstructionCycles = 4
             If Not In8BitEmuMode() Then m_nLastInstructionCycles += 1
 
