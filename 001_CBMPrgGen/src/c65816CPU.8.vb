@@ -135,9 +135,9 @@ Partial Public Class c65816CPU
                 byHi = m_byBuffer(m_SPReg)
                 m_SPReg += 1
                 byLo = m_byBuffer(m_SPReg)
-                ' The first byte pulled after the status is used as the high byte, and nothing is
-                ' added, unlike RTS. Example: pulls of $12 then $34 give $1234.
-                m_PCReg = byHi * 256 + byLo
+                ' The first byte pulled after the status is used as the low byte, and nothing is
+                ' added, unlike RTS. Example: pulls of $34 then $12 give $1234.
+                m_PCReg = byLo * 256 + byHi
                 m_nLastInstructionCycles = 6
                 ' The extra cycle follows m_b6502EmulationMode, not In8BitEmuMode as in the other
                 ' handlers.
@@ -172,9 +172,9 @@ Partial Public Class c65816CPU
                 byLo = m_byBuffer(m_SPReg)
                 ' The first byte pulled is used as the low byte and the second as the high byte,
                 ' and one is added because the pushed address points at the last byte of the
-                ' calling instruction. The bank comes from the data bank register. Example: pulls
+                ' calling instruction. The bank is kept from the current program counter. Example: pulls
                 ' of $FF then $12 with bank 0 give $1300.
-                m_PCReg = (m_DBReg * 65536) + byLo * 256 + byHi + 1
+                m_PCReg = (m_PCReg And &HFF0000) + byLo * 256 + byHi + 1
                 m_nLastInstructionCycles = 6
             End If
         Else
@@ -380,7 +380,6 @@ Partial Public Class c65816CPU
                 Return
             Else
                 m_SPReg = m_XReg
-                SetNZFlags(m_SPReg)
                 m_nLastInstructionCycles = 2
             End If
         Else
@@ -794,7 +793,7 @@ Partial Public Class c65816CPU
                 SetNZFlags(nValue)
                 m_nLastInstructionCycles = 7
                 If (In8BitEmuMode() = False) Then
-                    m_nLastInstructionCycles += 1
+                    m_nLastInstructionCycles += 2
                 End If
             End If
         Else
