@@ -63,9 +63,9 @@ Partial Public Class c65816CPU
             nResult = 0
             nNum = 0
 
-            ' The base is built from the bytes at PC+1 (low) and PC+2 (high), and X is then added
+            ' The address is the byte at PC+1, and X is then added
             ' to it.
-            nEffectiveAddress = (m_byBuffer((m_PCReg + 2)) * 256) + m_byBuffer((m_PCReg + 1)) + m_XReg
+            nEffectiveAddress = m_byBuffer((m_PCReg + 1)) + m_XReg
 
             If (m_bGetEffectiveAddress = True) Then
                 m_szEffectiveAddress = m_szEA + nEffectiveAddress.ToString("X4")
@@ -127,7 +127,7 @@ Partial Public Class c65816CPU
         If (m_bExecute = True) Then
             nEffectiveAddress = 0
 
-            nEffectiveAddress = m_byBuffer((m_PCReg + 2)) * 256 + m_byBuffer((m_PCReg + 1)) + m_XReg
+            nEffectiveAddress = m_byBuffer((m_PCReg + 1)) + m_XReg
 
             If (m_bGetEffectiveAddress = True) Then
                 m_szEffectiveAddress = m_szEA + nEffectiveAddress.ToString("X4")
@@ -878,7 +878,7 @@ Partial Public Class c65816CPU
     ''' This is the (dp,X) form. X is added to the operand byte, a pointer is read there with the
     ''' low byte first, and that pointer is the target. For example, operand $20 with X=$04 reads
     ''' the pointer at $24/$25, and $00/$30 there gives $3000. Unlike most handlers here, m_PCReg
-    ''' moves only on the executing path: by 2 in 8-bit mode and by 3 otherwise. A query or a
+    ''' moves only on the executing path, by 2 in either mode. A query or a
     ''' non-executing call leaves it where it was.
     ''' </summary>
     Private Sub ADCIndxInd()
@@ -923,8 +923,8 @@ Partial Public Class c65816CPU
                     Else
                         AddWithCarry16Bit(nValue)
                     End If
-                    m_PCReg += 3
-                    '3 byte instruction 	
+                    m_PCReg += 2
+                    ' Two byte instruction	
                 End If
 
                 ' The mode is read again here, so the base of 6 becomes 7 in native 16-bit mode,
@@ -1196,7 +1196,7 @@ Partial Public Class c65816CPU
     ''' <summary>
     ''' This is the (dp),Y form. A pointer is read at the operand byte and the address after it, low
     ''' byte first, and Y is then added. For example, operand $40, with $00 at $40 and $30 at $41
-    ''' and Y=$05, gives $3005. As in ADCIndxInd, m_PCReg moves only on the executing path: by 2 in
+    ''' and Y=$05, gives $3005. As in ADCIndxInd, m_PCReg moves only on the executing path; here by 2 in
     ''' 8-bit mode and by 3 otherwise.
     ''' </summary>
     Private Sub ADCIndIndy()
