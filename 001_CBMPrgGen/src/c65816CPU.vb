@@ -345,14 +345,18 @@ Partial Public Class c65816CPU
     Public Sub CopyMemory(nStartAddr As Integer, nEndAddr As Integer, nDestAddr As Integer)
         Dim n As Integer = 0
 
-        ' Copies upward one byte at a time, so when nDestAddr lies inside (nStartAddr, nEndAddr]
-        ' the source is overwritten before it is read. For example, start &H1000, end &H1003, dest
-        ' &H1001 fills all four bytes with the byte at &H1000. A destination below the start
-        ' copies unchanged.
-        For n = nStartAddr To nEndAddr
-            m_byBuffer(nDestAddr) = m_byBuffer(n)
-            nDestAddr += 1
-        Next
+        ' Copies downward one byte at a time when nDestAddr lies inside (nStartAddr, nEndAddr],
+        ' so the source is read before it is overwritten. Otherwise it copies upward.
+        If nDestAddr > nStartAddr And nDestAddr <= nEndAddr Then
+            For n = nEndAddr To nStartAddr Step -1
+                m_byBuffer(nDestAddr + n - nStartAddr) = m_byBuffer(n)
+            Next
+        Else
+            For n = nStartAddr To nEndAddr
+                m_byBuffer(nDestAddr) = m_byBuffer(n)
+                nDestAddr += 1
+            Next
+        End If
     End Sub
     Public Sub ClearRegisters()
         m_AReg = 0
