@@ -97,7 +97,7 @@ Partial Public Class cAssembler
             End If
             AddLabel = AssemblyError.NoError
         Else  '' m_nPass = 2  we just update the address value
-            If szLabel.StartsWith("@") Then
+            If szLabel.StartsWith("@") Or szLabel.StartsWith("~~~") Then
                 For Each it In cLabels
                     If szLabel = it.GetLabel And m_szCurrentScope = it.Scope Then
                         it.SetAddress = nValue
@@ -695,7 +695,7 @@ skiploop:
         nScreenCode = 0
         bCount = True
 
-        If szCtrlStar(0) = "{" Then
+        If szCtrlStar.StartsWith("{") Then
             szCtrlStar = szCtrlStar.Remove(0, 1)
         End If
 
