@@ -271,7 +271,7 @@ Partial Public Class cAssembler
             ' ** if there is something like:
             ' ** LDA # 'H'+$20 
             ' ** handle it..
-            If (szOperand.Length > 3) Then
+            If (szOperand.Length > 3) AndAlso (szOperand.Substring(4).Trim() = "") Then
                 If ((szOperand(1) = """") And (szOperand(3) = """")) Or ((szOperand(1) = "'") And (szOperand(3) = "'")) Then
                     Return 0
                 End If
