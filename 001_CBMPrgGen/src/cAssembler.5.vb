@@ -82,7 +82,7 @@ Partial Public Class cAssembler
 
 			Return 0
 		Catch ex As Exception
-
+			Return -67
 		End Try
 
 	End Function
@@ -124,6 +124,7 @@ Partial Public Class cAssembler
 			If DetectCircularIncludes(szFilename) Then
 				Return -45
 			End If
+			Dim szSource() As String = IO.File.ReadAllLines(szFilename)
 			' Okay, we can now process an include file (without calling ourselves again)
 			' Store the next Line after the .INCASM statement.
 			m_oCurrentAssemblySource.LastLineNumber = m_oCurrentAssemblySource.CurrentLine
@@ -137,7 +138,7 @@ Partial Public Class cAssembler
 
 			m_oCurrentAssemblySource = New cAssemblyFile
 			m_oCurrentAssemblySource.FileName = szFilename
-			m_oCurrentAssemblySource.Source = IO.File.ReadAllLines(m_oCurrentAssemblySource.FileName)
+			m_oCurrentAssemblySource.Source = szSource
 			m_oCurrentAssemblySource.LastLineNumber = 0	' First line of the new file
 			m_oCurrentAssemblySource.CurrentLine = -1
 			' The new file gets the current level, and the level then rises for
@@ -174,7 +175,7 @@ Partial Public Class cAssembler
 			Return 0
 
 		Catch ex As Exception
-
+			Return -43
 		End Try
 
 	End Function
@@ -202,7 +203,9 @@ Partial Public Class cAssembler
 		szTempLine = Trim(Replace(szTempLine, "Padbyte", "", 1, -1, CompareMethod.Text)).ToLower
 		If szTempLine.StartsWith("$") Then
 			szTempLine = Trim(szTempLine.Replace("$", ""))
-			nValue = Convert.ToInt32(szTempLine, 16)
+			If Not Integer.TryParse(szTempLine, System.Globalization.NumberStyles.HexNumber, Nothing, nValue) Then
+				Return -78
+			End If
 		ElseIf IsNumeric(szTempLine) Then
 			Integer.TryParse(szTempLine, nValue)
 		Else
@@ -210,7 +213,7 @@ Partial Public Class cAssembler
 		End If
 
 		' See if we got a valid value
-		If nValue < 0 Or nValue > 256 Then
+		If nValue < 0 Or nValue > 255 Then
 			Return -78
 		End If
 
@@ -544,7 +547,7 @@ Partial Public Class cAssembler
 		fil.Refresh()
 		Dim nFileSize As Integer = CInt(fil.Length)
 		' Check the entire program is less than 64K
-		If m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize + nFileSize - nFileStartIndex > &HFFFF Then
+		If m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize + If(nFileLength = 0, nFileSize - nFileStartIndex, nFileLength) > &HFFFF Then
 			Return -26
 		End If
 		If nFileStartIndex < 0 Or nFileLength < 0 Then
