@@ -478,8 +478,8 @@ Partial Public Class cAssembler
             cInsts.Add(New cInstruction("NOP", &HFA, 1, ADDR_MODES.IMPLIED, 1))
 
             ' SKW
-            cInsts.Add(New cInstruction("SKW", &HC, 1, ADDR_MODES.ABSOLUTE, 1))
-            cInsts.Add(New cInstruction("SKW", &H1C, 1, ADDR_MODES.ABSOLUTEX, 1))
+            cInsts.Add(New cInstruction("SKW", &HC, 3, ADDR_MODES.ABSOLUTE, 1))
+            cInsts.Add(New cInstruction("SKW", &H1C, 3, ADDR_MODES.ABSOLUTEX, 1))
             cInsts.Add(New cInstruction("SKW", &H3C, 1, ADDR_MODES.IMPLIED, 1))
             cInsts.Add(New cInstruction("SKW", &H5C, 1, ADDR_MODES.IMPLIED, 1))
             cInsts.Add(New cInstruction("SKW", &H7C, 1, ADDR_MODES.IMPLIED, 1))
@@ -526,7 +526,7 @@ Partial Public Class cAssembler
 
             ' AXA/SHA/AHX
             cInsts.Add(New cInstruction("AXA", &H9F, 3, ADDR_MODES.ABSOLUTEY, 1))
-            cInsts.Add(New cInstruction("AXA", &H93, 2, ADDR_MODES.ZEROPAGEY, 1))
+            cInsts.Add(New cInstruction("AXA", &H93, 2, ADDR_MODES.INDIRECTY, 1))
 
             ' ANC
             cInsts.Add(New cInstruction("ANC", &H2B, 2, ADDR_MODES.IMMEDIATE, 1))
