@@ -170,6 +170,7 @@ Partial Public Class Assembler65816
             End If
 
             Dim nLength As Integer = My.Computer.FileSystem.GetFileInfo(szFilename).Length
+            Dim nFileLength As Integer = nLength
             If nEndAddress > 0 Then
                 nLength = nEndAddress
             End If
@@ -185,12 +186,12 @@ Partial Public Class Assembler65816
                 nReturnCode = -25
                 Return nReturnCode
             End If
-            If nStartAddress > nLength Or nEndAddress > nLength Then
+            If nStartAddress > nFileLength Or nEndAddress > nFileLength Then
                 nReturnCode = -25
                 Return nReturnCode
             End If
 
-            If nStartAddress + nEndAddress > nLength Then
+            If nStartAddress + nEndAddress > nFileLength Then
                 nReturnCode = -25
                 Return nReturnCode
             End If
@@ -209,9 +210,9 @@ Partial Public Class Assembler65816
 
                 i = 0
 
-                ' With no count given, the copy runs for at most 70000 bytes or until end of file.
+                ' With no count given, the copy runs until end of file.
                 If nEndAddress = 0 Then
-                    nEndAddress = 70000
+                    nEndAddress = nFileLength - nStartAddress
                 End If
 
                 While repeat And i < nEndAddress
