@@ -83,10 +83,10 @@ Public Class cCartridge
             m_byBuffer(CHIPBASE + i) = Asc(frmMain.m_project.CrtROMSig(i))
         Next
         'Total Packet length
-        m_byBuffer(CHIPBASE + &H4) = &H0 'High byte
-        m_byBuffer(CHIPBASE + &H5) = &H0
-        m_byBuffer(CHIPBASE + &H6) = &H1
-        m_byBuffer(CHIPBASE + &H7) = &H0
+        m_byBuffer(CHIPBASE + &H4) = ((nFilesize + 16) >> 24) And &HFF 'High byte
+        m_byBuffer(CHIPBASE + &H5) = ((nFilesize + 16) >> 16) And &HFF
+        m_byBuffer(CHIPBASE + &H6) = ((nFilesize + 16) >> 8) And &HFF
+        m_byBuffer(CHIPBASE + &H7) = (nFilesize + 16) And &HFF
         'Chip Type
         m_byBuffer(CHIPBASE + &H8) = frmMain.m_project.CrtChipType >> 8
         m_byBuffer(CHIPBASE + &H9) = frmMain.m_project.CrtChipType And &HFF
@@ -99,8 +99,8 @@ Public Class cCartridge
         m_byBuffer(CHIPBASE + &HD) = (nStartAddress And &HFF)
 
         'Image size
-        m_byBuffer(CHIPBASE + &HE) = &H20 'High Byte
-        m_byBuffer(CHIPBASE + &HF) = &H0
+        m_byBuffer(CHIPBASE + &HE) = (nFilesize >> 8) And &HFF 'High Byte
+        m_byBuffer(CHIPBASE + &HF) = nFilesize And &HFF
 
         ' Data starts at offset 80, so nFilesize may be at most 65457 to stay inside the
         ' 65537-byte buffer.
