@@ -280,7 +280,9 @@ Public Class cMacro
                         End If
 
                         szRepVar = szRegisterValue(nActParameter - 1)
-                        szTemp = szTemp.Replace("/" & nActParameter.ToString, szRepVar.ToLower)
+                        Dim szDigits As String = Mid(szTemp, nOffset + 1, 2)
+                        If szDigits.Length = 2 AndAlso Not Char.IsDigit(szDigits(1)) Then szDigits = Left(szDigits, 1)
+                        szTemp = Left(szTemp, nOffset - 1) & szRepVar.ToLower & Mid(szTemp, nOffset + 1 + szDigits.Length)
                     Else
                         bFirst = False
                     End If
@@ -292,8 +294,8 @@ Public Class cMacro
         Next
         Dim nTotal As Integer = 0
 
-        ' Counts distinct parameter numbers referenced, over slots 0 to 19.
-        For k = 0 To 19
+        ' Counts distinct parameter numbers referenced, over slots 0 to 20.
+        For k = 0 To 20
             If nUsed(k) <> 0 Then nTotal += 1
         Next
         If nHit >= nTotal Then
