@@ -32,6 +32,8 @@ Public Class cTile
     Public Sub New(ByRef oTile As cTile)
         m_byXPos = oTile.m_byXPos
         m_byYPos = oTile.m_byYPos
+        m_byXSize = oTile.m_byXSize
+        m_byYSize = oTile.m_byYSize
         ' Arrays are reference types, so both tiles share one grid and edits show in both.
         m_byCharCodes = oTile.m_byCharCodes
     End Sub
@@ -56,7 +58,7 @@ Public Class cTile
     End Function
 
     Public Function Copy() As cTile
-        Dim oTile As New cTile(m_byXPos, m_byYPos)
+        Dim oTile As New cTile(Me)
         ' Clone gives the copy its own grid, so later edits stay separate.
         oTile.m_byCharCodes = CType(m_byCharCodes.Clone, Integer(,))
         Copy = oTile
