@@ -207,12 +207,15 @@ Public Class cell
     ''' </summary>
     ''' <param name="nSpriteID">The Sprite ID to delete</param>
     Sub DeleteLayer(ByVal nSpriteID As Integer)
-        ' Unlike ProcessDeleteLayer, this doesn't shift anything, so an empty slot can be left
-        ' between used layers. GetRenderSequence stops at such a gap. ToString skips it, and a
-        ' reload closes it up.
-        For c As Integer = 0 To MAX_SPRITES
+        ' Layers above a deleted one drop down one position, so no empty slot is left between
+        ' used layers. Unlike ProcessDeleteLayer, the sprite IDs are not renumbered.
+        For c As Integer = MAX_SPRITES To 0 Step -1
             If m_SpriteId(c) = nSpriteID Then
-                m_SpriteId(c) = 255    'Mark as deleted
+                If c > 0 Then
+                    Remove(c - 1)
+                Else
+                    m_SpriteId(c) = 255    'Mark as deleted
+                End If
             End If
         Next
     End Sub
@@ -279,7 +282,7 @@ Public Class cell
     Sub MoveDown(ByVal nPosition As Integer)
         ' Works one slot higher than MoveUp: it swaps nPosition + 1 with nPosition + 2. nPosition
         ' must therefore be between 0 and 6 to stay within index 8.
-        If nPosition < 8 Then
+        If nPosition < 7 Then
             'Move data at nLayer (current) position to the layer down...
             Dim nTemp As Integer = m_SpriteId(nPosition + 1)
             m_SpriteId(nPosition + 1) = m_SpriteId(nPosition + 2)
