@@ -124,7 +124,8 @@ Public Class dlgFindMemory
             GetByteSequence = bOK
 
         Catch ex As Exception
-
+            MessageBox.Show("Invalid search value (" & ex.Message & ")", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            GetByteSequence = False
         End Try
 
     End Function
