@@ -117,7 +117,7 @@ Partial Public Class dlgSpriteEdit
                                         Else
                                             szDescription = szEOL & .GetSpriteDescription(nCurSpriteNumber)
                                             If bIncludeSpriteNum = True Then
-                                                szDescription = szDescription & "Sprite " & nCurSpriteNumber.ToString
+                                                szDescription = szDescription & " - Sprite " & nCurSpriteNumber.ToString
                                             End If
                                         End If
                                         szDescription += vbCrLf
@@ -163,7 +163,7 @@ Partial Public Class dlgSpriteEdit
                                         Else
                                             szDescription = szEOL & .GetSpriteDescription(nCurSpriteNumber)
                                             If bIncludeSpriteNum = True Then
-                                                szDescription = szDescription & "Sprite " & nCurSpriteNumber.ToString
+                                                szDescription = szDescription & " - Sprite " & nCurSpriteNumber.ToString
                                             End If
                                         End If
                                         szDescription += vbCrLf
@@ -242,7 +242,7 @@ Partial Public Class dlgSpriteEdit
                                     Else
                                         szDescription = szEOL & .GetSpriteDescription(nCurSpriteNumber)
                                         If bIncludeSpriteNum = True Then
-                                            szDescription = szDescription & "Sprite " & nCurSpriteNumber.ToString
+                                            szDescription = szDescription & " - Sprite " & nCurSpriteNumber.ToString
                                         End If
                                     End If
                                     szDescription += vbCrLf
@@ -265,7 +265,6 @@ Partial Public Class dlgSpriteEdit
                                             szDescription = szDescription & " - sprite " & nCurSpriteNumber.ToString
                                         End If
                                     End If
-                                    szDescription += vbCrLf
                                 Case sourceFileType.TopBASIC
                                     If (My.MySettings.Default.cfgSptDATAGenUpper = True) Then
                                         szDescription = "REM " & .GetSpriteDescription(nCurSpriteNumber)
@@ -278,7 +277,6 @@ Partial Public Class dlgSpriteEdit
                                             szDescription = szDescription & " - sprite " & nCurSpriteNumber.ToString
                                         End If
                                     End If
-                                    szDescription += vbCrLf
 
                                 Case Else
                                     If bUseDescAsLabel = True Then
@@ -416,6 +414,8 @@ Partial Public Class dlgSpriteEdit
                                 frmMain.m_project.ShowInProjectTree()
                             End If
 
+                        Else
+                            Return False
                         End If
 
                     End If
@@ -560,6 +560,7 @@ Partial Public Class dlgSpriteEdit
                 x = 0
                 sx = 4
             Else
+                x = 24
                 sx = 2
             End If
 
@@ -567,6 +568,7 @@ Partial Public Class dlgSpriteEdit
                 y = 0
                 ey = 4
             Else
+                y = 21
                 ey = 2
             End If
             Dim bgBkBrush As Brush = Brushes.White
@@ -721,6 +723,7 @@ Partial Public Class dlgSpriteEdit
 
             'Draw
             g.DrawImage(bmpSprite, (nCurX * 24 * 2), nCurY * 21 * 2)
+            bmpSprite.Dispose()
             nCurX += 1
 
             'New row
@@ -731,9 +734,11 @@ Partial Public Class dlgSpriteEdit
             i += 1
 
         End While
+        g.Dispose()
 
         Dim dlg As New dlgPreview(bmpSprites)
         dlg.ShowDialog()
+        bmpSprites.Dispose()
 
     End Sub
 
