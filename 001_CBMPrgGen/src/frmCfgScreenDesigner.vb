@@ -145,7 +145,6 @@ Public Class frmCfgScreenDesigner
         Else
             chkSetFocusToVKbd.Enabled = False
         End If
-        My.Settings.cfgSetFocusToVKbd = chkSetFocusToVKbd.Enabled
     End Sub
 
     ''' <summary>
