@@ -53,13 +53,17 @@ Partial Public Class frmDebugger
 
             For i = 0 To My.Settings.cfgExternalFiles.Count - 1
 
+                Try
                 ' Entries are "#"-separated: part 0 is the file and part 2 goes to LoadProgram. An
-                ' entry with fewer than three parts throws, which ends all later preloads.
+                ' entry with fewer than three parts throws; it is reported and later preloads still run.
                 Dim arrFile() As String = My.Settings.cfgExternalFiles.Item(i).Split("#")
                 ' "empty" marks an unused slot.
                 If arrFile(0) = "empty" Then Continue For
 
                 oEMU.LoadProgram(arrFile(0), arrFile(2))
+                Catch ex As Exception
+                    System.Windows.Forms.MessageBox.Show("Could not preload external file entry: " & My.Settings.cfgExternalFiles.Item(i) & vbCrLf & ex.Message)
+                End Try
 
             Next
 
