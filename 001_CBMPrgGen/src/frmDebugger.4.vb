@@ -161,7 +161,7 @@ Partial Public Class frmDebugger
             Case Keys.ShiftKey
                 m_bShiftKeyPressed = False
 
-            Case Keys.Alt
+            Case Keys.Menu
                 m_bAltKeyPressed = False
 
         End Select
