@@ -381,12 +381,16 @@ Partial Public Class frmDebugger
             If m_bPrgRunning = True Then
                 If chkUpdate.Checked = True AndAlso m_bSteppingOverJSR = False Then
                     If strR = strR2 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.Red, 1.0F), 15, e.LineRect.Top, 440, 15)
+                        Using oPen As New Pen(Color.Red, 1.0F)
+                            e.Graphics.DrawRectangle(oPen, 15, e.LineRect.Top, 440, 15)
+                        End Using
                     End If
                 End If
             Else
                 If strR = strR2 Then
-                    e.Graphics.DrawRectangle(New Pen(Color.Red, 1.0F), 25, e.LineRect.Top, 440, 15)
+                    Using oPen As New Pen(Color.Red, 1.0F)
+                        e.Graphics.DrawRectangle(oPen, 25, e.LineRect.Top, 440, 15)
+                    End Using
                 End If
             End If
 
@@ -405,13 +409,17 @@ Partial Public Class frmDebugger
                 For Each oBPt As cBreakpoint In m_cBreakpoints
                     ' One-shot breakpoints get no marker. Only the first matching breakpoint is
                     ' drawn: a filled ball if enabled, an outline if disabled.
-                    If strR = Convert.ToInt32(oBPt.nValue).ToString("X4") AndAlso oBPt.bOneShot = False Then
+                    If strR = Convert.ToInt32(oBPt.nValue).ToString("X" & strR.Length) AndAlso oBPt.bOneShot = False Then
                         If oBPt.bEnabled = True Then
                             ' draw a red ball
-                            e.Graphics.FillEllipse(New Drawing2D.LinearGradientBrush(New Rectangle(0, e.LineRect.Top, 12, 12), Color.LightPink, Color.Red, 45F), 0, e.LineRect.Top, 12, 12)
+                            Using oBrush As New Drawing2D.LinearGradientBrush(New Rectangle(0, e.LineRect.Top, 12, 12), Color.LightPink, Color.Red, 45F)
+                                e.Graphics.FillEllipse(oBrush, 0, e.LineRect.Top, 12, 12)
+                            End Using
                         Else
                             ' draw a red outline
-                            e.Graphics.DrawEllipse(New Pen(Color.Red, 2.0F), 1, e.LineRect.Top, 12, 12)
+                            Using oPen As New Pen(Color.Red, 2.0F)
+                                e.Graphics.DrawEllipse(oPen, 1, e.LineRect.Top, 12, 12)
+                            End Using
                         End If
                         Exit For
                     End If
