@@ -104,7 +104,7 @@ Partial Public Class frmDebugger
                 End If
 
 
-            Case Keys.Alt
+            Case Keys.Menu
                 m_bAltKeyPressed = True
 
         End Select
@@ -463,6 +463,7 @@ Partial Public Class frmDebugger
         ' Modal, so the debugger waits until the defaults used at program load have been edited.
         Dim frmWL As New frmWatchList
         frmWL.ShowDialog()
+        frmWL.Dispose()
     End Sub
 
 #End Region
