@@ -183,10 +183,11 @@ Public Class frmDisAss
     End Sub
 
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
-        Dim dlg As New dlgAssemblyDump
-        If dlg.ShowDialog() = DialogResult.OK Then
-            RefreshSearchCombo()
-        End If
+        Using dlg As New dlgAssemblyDump
+            If dlg.ShowDialog() = DialogResult.OK Then
+                RefreshSearchCombo()
+            End If
+        End Using
     End Sub
 
     Private Sub ToolStripComboBox1_KeyUp(sender As Object, e As KeyEventArgs) Handles ToolStripComboBox1.KeyUp
