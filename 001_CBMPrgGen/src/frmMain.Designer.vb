@@ -1770,7 +1770,7 @@ Partial Class frmMain
         '
         Me.CommentToolStripMenuItem.Image = My.Resources.Resources.comment
         Me.CommentToolStripMenuItem.Name = "CommentToolStripMenuItem"
-        Me.CommentToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.M), System.Windows.Forms.Keys)
+        Me.CommentToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Q), System.Windows.Forms.Keys)
         Me.CommentToolStripMenuItem.Size = New System.Drawing.Size(235, 22)
         Me.CommentToolStripMenuItem.Text = "Comment"
         '
