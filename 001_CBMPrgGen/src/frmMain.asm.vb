@@ -91,7 +91,7 @@ Partial Public Class Assembler65816
             Else
                 chunks = szLine.Trim.Split(New Char() {CChar(" ")})
                 szLabel = Trim(chunks(0))
-                szLine = Trim(szLine.Replace(chunks(0), ""))
+                szLine = Trim(szLine.Trim.Substring(chunks(0).Length))
                 ' There is a label
 
             End If
@@ -499,13 +499,13 @@ Partial Public Class Assembler65816
             If szLine <> "" Then
                 szLine = szLine.ToUpper
                 If szLine.StartsWith("IFDEF") Then
-                    bIfDef = True
-                    If bEndIf = True Then
+                    If bIfDef = True And bEndIf = False Then
                         szErr = String.Format("Line {0} : Ifdef without endif.", i + 1)
                         frmMain.m_Logger.LogError(szErr, "", i + 1)
-                        bEndIf = False
                         bError = True
                     End If
+                    bIfDef = True
+                    bEndIf = False
                 End If
                 If szLine.StartsWith("ELSE") Then
                     bElse = True
@@ -628,6 +628,7 @@ Partial Public Class Assembler65816
         Next
 
         lList.Sort()
+        lList = lList.Distinct.ToList
         Dim nNumFwds As Integer = 0
         ' "@" entries are counted here so the header total and the printed list both exclude them.
         For Each elem As String In lList
@@ -735,7 +736,8 @@ Partial Public Class Assembler65816
 
         lList.Sort()
         lList = lList.Distinct.ToList
-        sb.Append("******* " + (lList.Count - nControlLabels).ToString + " Exported Label(s) *******" + vbCrLf)
+        sb.Append("******* " + lList.Where(Function(e) Not e.StartsWith("~~~")).Count().ToString + " Exported Label(s) *******" + vbCrLf)
+        nColwidth = 1
 
         For Each elem As String In lList
             If Not elem.StartsWith("~~~") Then
