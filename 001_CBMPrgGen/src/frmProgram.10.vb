@@ -9,17 +9,17 @@ Partial Public Class frmProgram
     Private Sub SEQDecimalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SEQDecimalToolStripMenuItem.Click
         ' Choosing the mode that is already checked does nothing.
         If SEQDecimalToolStripMenuItem.Checked = False Then
-            SEQHexToolStripMenuItem.Checked = False
-            SEQDecimalToolStripMenuItem.Checked = True
             Dim frmScript As frmProgram = frmMain.m_project.CurrentSource
 
             ' Brackets are validated before reformatting, so malformed text is never rewritten.
-            ' The check marks have already moved by this point.
+            ' The check marks move only after this check passes.
             Dim err As String = ValidSEQFileBrackets(frmScript.FastColoredTextBox1.Text)
             If err <> "" Then
                 frmMain.m_Logger.LogOutput("SEQ File Error: " & err, True)
                 Return
             End If
+            SEQHexToolStripMenuItem.Checked = False
+            SEQDecimalToolStripMenuItem.Checked = True
 
             frmScript.FastColoredTextBox1.Text = FormatSEQFile(frmScript.FastColoredTextBox1.Text, SEQDecimalToolStripMenuItem.Checked)
         End If
@@ -28,8 +28,6 @@ Partial Public Class frmProgram
 
     Private Sub SEQHexToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SEQHexToolStripMenuItem.Click
         If SEQHexToolStripMenuItem.Checked = False Then
-            SEQHexToolStripMenuItem.Checked = True
-            SEQDecimalToolStripMenuItem.Checked = False
             Dim frmScript As frmProgram = frmMain.m_project.CurrentSource
 
             Dim err As String = ValidSEQFileBrackets(frmScript.FastColoredTextBox1.Text)
@@ -37,6 +35,8 @@ Partial Public Class frmProgram
                 frmMain.m_Logger.LogOutput("SEQ File Error: " & err, True)
                 Return
             End If
+            SEQHexToolStripMenuItem.Checked = True
+            SEQDecimalToolStripMenuItem.Checked = False
 
             ' The decimal item was just unchecked, so this passes False and selects hex output.
             frmScript.FastColoredTextBox1.Text = FormatSEQFile(frmScript.FastColoredTextBox1.Text, SEQDecimalToolStripMenuItem.Checked)
@@ -152,10 +152,9 @@ Partial Public Class frmProgram
 
         For Each ln In FastColoredTextBox1.Lines
             If ln.ToLower.StartsWith("!-const") Then
-                ' The prefix test above ignores case, but this Replace only removes the upper-case
-                ' form. The line is then split on single spaces after runs of whitespace are
-                ' collapsed.
-                Dim szToken() As String = Trim(MiscFunctions.ReplaceMultipleWhiteSpaces(ln).Replace("!-CONST", "")).Split(" ")
+                ' The prefix, in any case, is cut off. The rest is then split on single spaces
+                ' after runs of whitespace are collapsed.
+                Dim szToken() As String = Trim(MiscFunctions.ReplaceMultipleWhiteSpaces(ln.Substring(7))).Split(" ")
 
                 ' Only a name and a value are accepted; declarations with missing or extra tokens
                 ' are skipped. Duplicate names are each added.
