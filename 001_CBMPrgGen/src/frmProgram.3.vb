@@ -101,8 +101,8 @@ Partial Public Class frmProgram
         If m_szConstsReg IsNot Nothing Then
 
             ' Used as raw regex text inside one case-insensitive group. Matches receive
-            ' CommentStyle, not ConstsStyle, and are applied after the keyword pass.
-            e.ChangedRange.SetStyle(CommentStyle, "(?i)(" & m_szConstsReg & ")")
+            ' ConstsStyle and are applied after the keyword pass.
+            e.ChangedRange.SetStyle(ConstsStyle, "(?i)(" & m_szConstsReg & ")")
 
         End If
 
@@ -231,25 +231,25 @@ Partial Public Class frmProgram
                 "CHANGE|CIRCLE|CONCAT|CURSOR|DCLEAR|DCLOSE|DELETE|" &
                 "ECTORY|FILTER|FORMAT|FREAD#|" &
                 "HEADER|INPUT#|LOADIFF|MOVSPR|PRINT#|RCOLOR|RECORD|" &
-                "RENAME|RESUME|RETURN|RIGHT$|RMOUSE|RSPEED|RSPPOS|" &
+                "RENAME|RESUME|RETURN|RIGHT\$|RMOUSE|RSPEED|RSPPOS|" &
                 "SCNCLR|SCREEN|SPRDEF|SPRITE|SPRSAV|VERIFY|WINDOW|" &
                 "BEGIN|BLOAD|BSAVE|CLOSE|COLOR|DLOAD|DMODE|DOPEN|" &
                 "DSAVE|ERASE|GCOPY|GOSUB|GOSUB|INPUT|INSTR|" &
-                "LEFT$|LOG10|MERGE|MOUSE|" &
+                "LEFT\$|LOG10|MERGE|MOUSE|" &
                 "PAINT|PASTE|PIXEL|PRINT|PUDEF|" &
                 "RPLAY|VSYNC|" &
                 "SLEEP|SOUND|SPEED|TEMPO|TROFF|UNTIL|USING|WHILE|WPEEK|WPOKE|" &
                 "AUTO|BANK|BEND|BOOT|BUMP|" &
-                "CHAR|CHR$|CONT|COPY|DATA|DISK|DPAT|EDIT|EDMA|ELSE|ERR$|EXIT|" &
+                "CHAR|CHR\$|CONT|COPY|DATA|DISK|DPAT|EDIT|EDMA|ELSE|ERR\$|EXIT|" &
                 "FAST|FIND|FONT|" &
-                "GOTO|GOTO|HELP|HEX$|" &
+                "GOTO|GOTO|HELP|HEX\$|" &
                 "LINE|LIST|LOAD|LOOP|LPEN|" &
-                "MID$|" &
+                "MID\$|" &
                 "NEXT|" &
                 "OPEN|" &
                 "PEEK|PLAY|POKE|" &
                 "READ|RPEN|RREG|" &
-                "SAVE|SPC|STEP|STOP|STR$|" &
+                "SAVE|SPC|STEP|STOP|STR\$|" &
                 "TAB|THEN|TRAP|TRON|TYPE|" &
                 "WAIT|" &
                 "ABS|AND|ASC|ATN|BOX|CLR|" &
