@@ -40,7 +40,7 @@ Partial Public Class frmProgram
         New DeclarationSnippet("input"),
         New DeclarationSnippet("input#"),
         New DeclarationSnippet("int"),
-        New DeclarationSnippet("left"),
+        New DeclarationSnippet("left$"),
         New DeclarationSnippet("len"),
         New DeclarationSnippet("let"),
         New DeclarationSnippet("list"),
