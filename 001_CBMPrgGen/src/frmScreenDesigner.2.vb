@@ -17,6 +17,7 @@ Partial Public Class frmScreenDesigner
                 Dim aForm As New dlgExtPalette(m_n11MCol3, m_n11MCol3Luminance)
                 If aForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     m_n11MCol3 = aForm.Colour
+                    m_n11MCol3Luminance = aForm.Luminance
                 End If
             Case Else
                 Dim aForm As New dlgPalette(m_n11MCol3, True)
@@ -102,6 +103,7 @@ Partial Public Class frmScreenDesigner
                 Dim aForm As New dlgExtPalette(m_n10BK2, m_n10BK2Luminance)
                 If aForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     m_n10BK2 = aForm.Colour
+                    m_n10BK2Luminance = aForm.Luminance
                     SDscreens.Edited = True
                 End If
             Case Else
@@ -140,6 +142,7 @@ Partial Public Class frmScreenDesigner
                 Dim aForm As New dlgExtPalette(m_n11MCol3, m_n11MCol3Luminance)
                 If aForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     m_n11MCol3 = aForm.Colour
+                    m_n11MCol3Luminance = aForm.Luminance
                     SDscreens.Edited = True
                 End If
             Case Else
