@@ -13,7 +13,7 @@ Public Class frmWatchList
 
             AWatches = txtDefaults.Lines
 
-            If Not Trim(txtDefaults.Text) = "" Then
+            If Not txtDefaults.Text.Trim() = "" Then
                 For Each iWathchaddress As String In AWatches
                     Dim address As Integer = 0
                     If Not Trim(iWathchaddress) = "" Then
