@@ -777,7 +777,7 @@ Public Class CBasic
         m_cScreenCodes.Add(New cScreenCode("WHITE", 5, , False))
         m_cScreenCodes.Add(New cScreenCode("ORANGE", 129, , False))
         m_cScreenCodes.Add(New cScreenCode("FLASH ON", 130, , True))
-        m_cScreenCodes.Add(New cScreenCode("FLASH OFF", 131, , True))
+        m_cScreenCodes.Add(New cScreenCode("FLASH OFF", 132, , True))
         m_cScreenCodes.Add(New cScreenCode("F1", 133, , False))
         m_cScreenCodes.Add(New cScreenCode("F3", 134, , False))
         m_cScreenCodes.Add(New cScreenCode("F5", 135, , False))
