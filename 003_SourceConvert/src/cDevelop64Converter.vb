@@ -491,6 +491,12 @@ Public Class cDevelop64Converter
         Dim szComment As String
 
         szComment = StripComment(szLine)
+        ' As after any other operand, words after a space are a comment.
+        Dim nSpace As Integer = InStr(szLine, " ")
+        If nSpace > 0 Then
+            If Trim(Mid(szLine, nSpace)) <> "" Then szComment = " ;" + Trim(Mid(szLine, nSpace)) + szComment
+            szLine = Left(szLine, nSpace - 1)
+        End If
         Dim nBytes As Integer = 0
 
         szLine = szLine.Replace("$", "")
@@ -507,7 +513,7 @@ Public Class cDevelop64Converter
         ' Get rid of trailing comma
         szOutput = Left(szOutput, szOutput.Length - 1)
 
-        Return szOutput
+        Return szOutput + szComment
     End Function
 
     ''' <summary>
@@ -538,7 +544,7 @@ Public Class cDevelop64Converter
             Else
                 szData = "TEXT " + Chr(34) + Chr(nItem) + Chr(34)
             End If
-            lszOutput.Add(szData)
+            lszOutput.Add(szData + szComment)
             Return lszOutput
         End If
 
@@ -591,12 +597,12 @@ Public Class cDevelop64Converter
 
         ' Text gets its closing quote; a byte run loses its trailing comma.
         If bLongByteSeq = False Then
-            lszOutput.Add(szData + Chr(34))
+            lszOutput.Add(szData + Chr(34) + szComment)
         Else
             If szData.EndsWith(",") Then
                 szData = Left(szData, szData.Length - 1)
             End If
-            lszOutput.Add(szData)
+            lszOutput.Add(szData + szComment)
         End If
 
         Return lszOutput
