@@ -62,17 +62,17 @@ Public Class cGenesisConverter
                 ElseIf szInstruction.StartsWith("WOR", StringComparison.CurrentCultureIgnoreCase) Then
                     szInstruction = "WORD " + szInstruction.Remove(0, 3)
                 ElseIf szInstruction.StartsWith("ORG", StringComparison.CurrentCultureIgnoreCase) Then
-                    ' Four characters go: ORG $C000 becomes *=$C000. A bare ORG throws and fails
-                    ' the whole conversion.
-                    szInstruction = "*=" + szInstruction.Remove(0, 4)
+                    ' The directive and any spaces after it go: ORG $C000 becomes *=$C000. A bare
+                    ' ORG becomes *=.
+                    szInstruction = "*=" + Trim(szInstruction.Remove(0, 3))
                 ElseIf szInstruction.StartsWith("EQU", StringComparison.CurrentCultureIgnoreCase) Then
-                    ' Replace is case-sensitive and changes every upper-case EQU in the line.
-                    szInstruction = szInstruction.Replace("EQU", "=")
+                    ' The leading EQU is replaced, whatever its case.
+                    szInstruction = "=" + szInstruction.Remove(0, 3)
                 End If
 
-                ' PadRight never truncates, so a label of eight or more characters runs into the
+                ' PadRight never truncates, so a space always separates even a long label from the
                 ' instruction.
-                szOutput = szLabel.PadRight(8) + szInstruction
+                szOutput = szLabel.PadRight(7) + " " + szInstruction
                 stOutput.AppendLine(szOutput)
             Next
 
