@@ -63,6 +63,7 @@ Public Class cImportEngine
 
         nMemPtr = 2
         m_szFileName = szFilename
+        ReDim m_byPrgBuffer(132000)
 
         Try
             m_byPrgBuffer(0) = oReader.ReadByte()
