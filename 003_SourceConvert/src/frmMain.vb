@@ -80,11 +80,10 @@ Public Class frmMain
 
         If Trim(txtSource.Text) <> "" And Trim(txtDestination.Text) <> "" Then
             If conv.Convert(txtSource.Text, txtDestination.Text) Then
-
+                MessageBox.Show("File converted.", "Source converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
-
+                MessageBox.Show("The file could not be converted.", "Source converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
-            MessageBox.Show("File converted.", "Source converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
         End If
