@@ -389,9 +389,6 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("mid$", &HCA, "mI"))
         m_cKeywords.Add(New cKeyWord("mI", &HCA, "mid$"))
 
-        m_cKeywords.Add(New cKeyWord("RLUM", &HCE, "rlum"))
-        m_cKeywords.Add(New cKeyWord("rlum", &HCE, "rlum"))
-
         ' The opening parenthesis is part of the keyword text for SPC( and TAB(. Their
         ' abbreviation entries map back to "spc(" and "tab(", so the full form keeps the
         ' parenthesis.
@@ -870,7 +867,6 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("str$", &HC4)) 'str$ function
         m_cKeywords.Add(New cKeyWord("chr$", &HC7)) 'chr$ function
         m_cKeywords.Add(New cKeyWord("mid$", &HCA))
-        m_cKeywords.Add(New cKeyWord("rlum", &HCE))
         m_cKeywords.Add(New cKeyWord("spc(", &HA6)) 'spc function
         m_cKeywords.Add(New cKeyWord("tab(", &HA3)) 'tab function
         m_cKeywords.Add(New cKeyWord("rclr", &HCD))
