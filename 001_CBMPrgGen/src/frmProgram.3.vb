@@ -294,25 +294,25 @@ Partial Public Class frmProgram
                 "PSGINIT|PSGNOTE|PSGPLAY|RESTORE|BVLOAD|" &
                 "FMDRUM|FMFREQ|FMINIT|FMINST|FMNOTE|FMPLAY|FMPOKE|" &
                 "INPUT#|KEYMAP|LINPUT|LOCATE|MOVSPR|MWHEEL|PRINT#|" &
-                "PSGPAN|PSGVOL|PSGWAV|REBOOT|RETURN|RIGHT$|SCREEN|" &
+                "PSGPAN|PSGVOL|PSGWAV|REBOOT|RETURN|RIGHT\$|SCREEN|" &
                 "SPRITE|SPRMEM|STRPTR|VERIFY|" &
                 "BLOAD|BSAVE|CLOSE|COLOR|FMPAN|FMVIB|FMVOL|" &
-                "FRAME|GOSUB|INPUT|LEFT$|MOUSE|PRINT|RESET|SLEEP|" &
+                "FRAME|GOSUB|INPUT|LEFT\$|MOUSE|PRINT|RESET|SLEEP|" &
                 "TATTR|TDATA|VPEEK|VPOKE|" &
                 "VLOAD|" &
-                "BANK|BIN$|BOOT|CHAR|CHR$|CONT|" &
-                "DATA|EDIT|EXEC|GET#|GOTO|HELP|HEX$|" &
-                "LINE|LIST|LOAD|MENU|MID$|NEXT|OPEN|OVAL|" &
+                "BANK|BIN\$|BOOT|CHAR|CHR\$|CONT|" &
+                "DATA|EDIT|EXEC|GET#|GOTO|HELP|HEX\$|" &
+                "LINE|LIST|LOAD|MENU|MID\$|NEXT|OPEN|OVAL|" &
                 "PEEK|POKE|PSET|" &
-                "READ|RECT|RING|RPT$|" &
-                "SAVE|STEP|STOP|STR$|THEN|TILE|WAIT|" &
+                "READ|RECT|RING|RPT\$|" &
+                "SAVE|STEP|STOP|STR\$|THEN|TILE|WAIT|" &
                 "ABS|AND|ASC|ATN|" &
-                "CLR|CLS|CMD|COS|DA$|DEF|DIM|DOS|" &
+                "CLR|CLS|CMD|COS|DA\$|DEF|DIM|DOS|" &
                 "END|EXP|FOR|FRE|" &
                 "GET|INT|JOY|LEN|LET|LOG|" &
                 "MON|NEW|NOT|OLD|" &
                 "POS|REM|REN|RND|RUN|" &
-                "SGN|SIN|SPC|SQR|SYS|TAB|TAN|TI$|USR|VAL|" &
+                "SGN|SIN|SPC|SQR|SYS|TAB|TAN|TI\$|USR|VAL|" &
                 "FN|IF|MX|MY|MB|ON|OR|ST|TI|TO|PI)|" &
                 "#region|#endregion")
 
@@ -351,8 +351,8 @@ Partial Public Class frmProgram
                                            "INPUT#|INPUT|INT|LEFT|LEN|LET|LIST|LOAD|LOG|MID|NEW|NEXT|NOT|" &
                                            "ON|OPEN|OR|PEEK|POKE|POS|PRINT|PRINT#|READ|REM|RESTORE|RETURN|RIGHT|RND|RUN|" &
                                            "SAVE|SGN|SIN|SPC|SQR|STATUS|STEP|STOP|STR|ST|SYS|" &
-                                           "TAB|TAN|THEN|TIME|TI|TO|USR|VAL|VERIFY|WAIT|RGR|RCLR|JOY|RDOT|DEC|HEX$|" &
-                                           "ERR$|INSTR|ELSE|RESUME|TRAP|TRON|TROFF|SOUND|VOL|AUTO|PUDEF|GRAPHIC|PAINT|" &
+                                           "TAB|TAN|THEN|TIME|TI|TO|USR|VAL|VERIFY|WAIT|RGR|RCLR|JOY|RDOT|DEC|HEX\$|" &
+                                           "ERR\$|INSTR|ELSE|RESUME|TRAP|TRON|TROFF|SOUND|VOL|AUTO|PUDEF|GRAPHIC|PAINT|" &
                                            "CHAR|BOX|CIRCLE|GSHAPE|SSHAPE|DRAW|LOCATE|COLOR|SCNCLR|" &
                                            "SCALE|HELP|DO|LOOP|EXIT|DIRECTORY|DSAVE|DLOAD|HEADER|SCRATCH|COLLECT|COPY|" &
                                            "RENAME|BACKUP|DELETE|RENUMBER|KEY|MONITOR|USING|UNTIL|" &
