@@ -127,9 +127,9 @@ Public Class cDevelop64Converter
                             szLine = szLine.Replace(";;", ";")
                             If nEndComment > 0 Then
                                 ' Extract the label and put it at head of line
-                                szCodeLine = Left(szLine.ToUpper, nEndComment - 1).PadRight(gszPadString.Length, " ")
-                                ' PadRight never truncates: a label of ten or more characters gets
-                                ' no padding and runs straight into the instruction.
+                                szCodeLine = Left(szLine.ToUpper, nEndComment - 1).PadRight(gszPadString.Length - 1, " ") + " "
+                                ' PadRight never truncates, so a space always separates even a
+                                ' long label from the instruction.
                                 stOutput.Append(szCodeLine)
 
                                 ' Process all but the label part
