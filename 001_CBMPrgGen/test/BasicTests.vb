@@ -64,4 +64,18 @@ Public Class BasicTests
         Assert.Equal(String.Join(vbCrLf, {"100 print""a""", "110 goto 100", "120 gosub 110:if x then 100", "130 on x goto 100,110,120"}), szResult)
     End Sub
 
+    ''' <summary>
+    ''' Plus/4 and C16: lower-case err$ is the keyword $D3 as ERR$ is. C128: $CE is only the prefix
+    ''' of POT and its kin, so the import reads it with the byte after it.
+    ''' </summary>
+    <Fact>
+    Public Sub TokenisesLowerCaseErrAndReadsTheC128PrefixCE()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C16, "prog.bas", "10 printerr$(1)")
+        Assert.Equal(Bytes("01 10 0B 10 0A 00 99 D3 28 31 29 00 00 00"), Build(oProject))
+        NewProject(Constants.targetMachine.C128)
+        Dim oBasic As New CBasic(Constants.targetMachine.C128)
+        Assert.Equal("LAST_TOKEN", oBasic.GetTokenString(&HCE, 0))
+        Assert.Equal("POT", oBasic.GetTokenString(&H2, &HCE), ignoreCase:=True)
+    End Sub
+
 End Class
