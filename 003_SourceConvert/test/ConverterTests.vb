@@ -162,4 +162,16 @@ Public Class ConverterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Develop64ByteDataKeepsItsComments()
+        ' Words after a space, or after a semicolon, are a comment, for hex bytes and for text.
+        Dim szSeq As String = TempFile(".seq")
+        File.WriteAllBytes(szSeq, Encoding.ASCII.GetBytes("TAB BYT$0102 TABLE**" & vbCr & "MSG BYT'HI;GREETING**" & vbCr))
+
+        Dim aszLines() As String = ConvertToText(New SourceConvert.cDevelop64Converter, szSeq)
+
+        Assert.Equal({"TAB       BYTE $01,$02 ;TABLE",
+                      "MSG       TEXT ""HI"" ;GREETING"}, aszLines)
+    End Sub
+
 End Class
