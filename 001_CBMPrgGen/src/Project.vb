@@ -368,6 +368,11 @@ Partial Public Class Project
                             Select Case sf.FileType
                                 Case Constants.eFileType.BasicFile
                                     nLine = GetFirstBASICLineNumber(sf)
+                                    If nLine = MAX_LINE_NUMBER Then
+                                        While cBuildOrderBasic.ContainsKey(nLine)
+                                            nLine += 1
+                                        End While
+                                    End If
                                     If nLine <> -1 Then
                                         ' Files are keyed by their first BASIC line number. A
                                         ' second file with the same first line makes Add throw an
