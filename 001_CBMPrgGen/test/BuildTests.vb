@@ -109,4 +109,27 @@ Public Class BuildTests
         Assert.Equal("lib.asm", Path.GetFileName(oError.szFile.Replace("\", "/")))
     End Sub
 
+    ''' <summary>
+    ''' A project of BASIC and assembly joins the two into one program: the assembly's bytes end
+    ''' the file, with nothing after them; two BASIC files with no numbered line still build.
+    ''' </summary>
+    <Fact>
+    Public Sub AMixedProjectJoinsBASICAndAssemblyWithNothingAfter()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "prog.bas", "10 sys 2304",
+            "main.asm", String.Join(vbCrLf, "*=$0900", "        lda #5", "        rts"),
+            "empty1.bas", "", "empty2.bas", "")
+        Dim bSaved As Boolean = CBMPrgGen.My.Settings.cfgNagMixedProject
+        Dim abPrg() As Byte
+        Try
+            CBMPrgGen.My.Settings.cfgNagMixedProject = False
+            abPrg = Build(oProject)
+        Finally
+            CBMPrgGen.My.Settings.cfgNagMixedProject = bSaved
+        End Try
+        Assert.NotNull(abPrg)
+        Assert.Equal(Bytes("01 08"), abPrg.Take(2).ToArray())
+        Assert.Equal(&H900 - &H801 + 2 + 3, abPrg.Length)
+        Assert.Equal(Bytes("A9 05 60"), abPrg.Skip(abPrg.Length - 3).ToArray())
+    End Sub
+
 End Class
