@@ -129,4 +129,20 @@ Public Class ShellTests
         Return Main.m_project.CurrentSource.FastColoredTextBox1.Text.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
+    ''' <summary>
+    ''' The diff of a one-line source, whose change block has no line counts, shows the change.
+    ''' </summary>
+    <Fact>
+    Public Sub GitDiffsAOneLineSource()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64, "prog.bas", "10 print 1")
+        Dim szFolder As String = MiscFunctions.HostPath(oProject.Location)
+        Main.InitToolStripMenuItem.PerformClick()
+        GitHubLib.gitAddAll()
+        Assert.Equal("Changes committed", GitHubLib.gitCommit("first", "me", "me@example.com"))
+
+        File.WriteAllText(Path.Combine(szFolder, "prog.bas"), "10 print 2")
+        Dim aszChanged() As String = GitHubLib.gitDiff("prog.bas").Split({vbCrLf, vbLf}, StringSplitOptions.None).Where(Function(s) s.StartsWith("-") Or s.StartsWith("+")).ToArray()
+        Assert.Equal({"-10 print 1", "+10 print 2"}, aszChanged)
+    End Sub
+
 End Class
