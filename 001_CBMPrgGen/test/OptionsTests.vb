@@ -41,4 +41,30 @@ Public Class OptionsTests
         Return CBMPrgGen.My.MyProject.Forms.frmCfgAssembler.GroupBox1.Controls.OfType(Of CheckBox)().Single(Function(c) c.Text = "Allow unpublished opcodes")
     End Function
 
+    ''' <summary>
+    ''' With the virtual keyboard chosen, "Set focus to virtual keyboard" shows and keeps its saved
+    ''' value, ticked or not, when the dialog opens and is closed with OK.
+    ''' </summary>
+    <Fact>
+    Public Sub ScreenDesignerFocusOptionKeepsItsSavedValue()
+        Dim bOldVKbd As Boolean = CBMPrgGen.My.Settings.cfgDlgSDUseVKbd
+        Dim bOldFocus As Boolean = CBMPrgGen.My.Settings.cfgSetFocusToVKbd
+        NewProject(Constants.targetMachine.C64)
+        Try
+            For Each bFocus As Boolean In {True, False}
+                CBMPrgGen.My.Settings.cfgDlgSDUseVKbd = True
+                CBMPrgGen.My.Settings.cfgSetFocusToVKbd = bFocus
+                Dim dlg As New DlgConfig
+                dlg.Show(Main)
+                Assert.Equal(bFocus, CBMPrgGen.My.MyProject.Forms.frmCfgScreenDesigner.chkSetFocusToVKbd.Checked)
+                dlg.OK_Button.PerformClick()
+                Assert.Equal(bFocus, CBMPrgGen.My.Settings.cfgSetFocusToVKbd)
+            Next
+        Finally
+            CBMPrgGen.My.Settings.cfgDlgSDUseVKbd = bOldVKbd
+            CBMPrgGen.My.Settings.cfgSetFocusToVKbd = bOldFocus
+            CBMPrgGen.My.Settings.Save()
+        End Try
+    End Sub
+
 End Class
