@@ -50,4 +50,16 @@ Public Class CharacterSetTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Copying characters 0 to 3 onto 1 to 4 (ranges that overlap) gives 1 to 4 the old 0 to 3.
+    ''' </summary>
+    <Fact>
+    Public Sub CopiesAnOverlappingRangeOfCharacters()
+        NewProject(Constants.targetMachine.C64)
+        Dim oSet As New CCharSet
+        Dim szOld As String = String.Join(",", Enumerable.Range(0, 4).Select(Function(n) oSet.GetCharData(n, 1)))
+        oSet.CopyRangeTo(0, 3, 1)
+        Assert.Equal(szOld, String.Join(",", Enumerable.Range(1, 4).Select(Function(n) oSet.GetCharData(n, 1))))
+    End Sub
+
 End Class
