@@ -87,4 +87,28 @@ Public Class ScreenDesignerTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' On a C16, colour 3 set to red (2) at luminance 3 in the palette and the screen cleared with
+    ''' it: the raw colour data holds $32 (luminance in bits 4-6) after the load address.
+    ''' </summary>
+    <Fact>
+    Public Sub ClearsAC16ScreenInTheLuminancePicked()
+        NewProject(Constants.targetMachine.C16)
+        Main.m_oColourGen = New ColourGen
+        Main.ScreenEditorToolStripMenuItem.PerformClick()
+        Dim frm As frmScreenDesigner = Main.m_frmScreenDesigner
+        Try
+            AnswerModal(Of dlgExtPalette)(Sub(dlg)
+                                              dlg.Colour = 2
+                                              dlg.Luminance = 3
+                                              dlg.AcceptButton.PerformClick()
+                                          End Sub)
+            frm.SetColour3ColourToolStripMenuItem.PerformClick()
+            frm.ClearToolStripMenuItem1.PerformClick()
+            Assert.Equal(CByte(&H32), ExportRaw(frm, "lum")(1)(2))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
