@@ -395,7 +395,7 @@ Partial Public Class c6510CPU
                             Dim byArg1 As String
                             Dim nRelAddr As Integer
 
-                            If m_byBuffer(nY + 1) <= 128 Then
+                            If m_byBuffer(nY + 1) < 128 Then
 
                                 nRelAddr = m_byBuffer(nY + 1) + nCurrAddress + 2
                                 byArg1 = nRelAddr.ToString("X4")
@@ -707,7 +707,7 @@ Partial Public Class c6510CPU
 
                         If nY < 65535 Then
 
-                            If m_byBuffer(nY + 1) <= 128 Then
+                            If m_byBuffer(nY + 1) < 128 Then
 
                                 Dim nRelAddr = m_byBuffer(nY + 1) + nCurrAddress + 2
                                 frag = nRelAddr.ToString("X4")
@@ -996,7 +996,7 @@ Partial Public Class c6510CPU
 
                             ' Same branch-target rule as in ShowDisassemblyORIG: operand $05
                             ' at $C000 gives $C007.
-                            If m_byBuffer(i + 1) <= 128 Then
+                            If m_byBuffer(i + 1) < 128 Then
 
                                 nRelAddr = m_byBuffer(i + 1) + nCurrAddress + 2
                                 byArg1 = nRelAddr.ToString("X4")
@@ -1256,7 +1256,7 @@ Partial Public Class c6510CPU
 
                         If nY < 65535 Then
 
-                            If m_byBuffer(nY + 1) <= 128 Then
+                            If m_byBuffer(nY + 1) < 128 Then
 
                                 Dim nRelAddr = m_byBuffer(nY + 1) + nCurrAddress + 2
                                 frag = nRelAddr.ToString("X4")
