@@ -1038,7 +1038,7 @@ Partial Public Class c6510CPU
             If nZPAddress > 255 Then nZPAddress = nZPAddress And &HFF
             nAddress = 0
             nLoByte = m_byBuffer(nZPAddress)
-            nAddress = CInt(m_byBuffer(nZPAddress + 1)) * &H100 + nLoByte
+            nAddress = CInt(m_byBuffer((nZPAddress + 1) And &HFF)) * &H100 + nLoByte
             If m_bGetEffectiveAddress = True Then
                 m_szEffectiveAddress = m_szEA & nAddress.ToString("X4")
                 Exit Sub
@@ -1081,7 +1081,7 @@ Partial Public Class c6510CPU
             If nZBAddress > 255 Then nZBAddress = nZBAddress And &HFF
             nAddress = 0
             nLoByte = m_byBuffer(nZBAddress)
-            nAddress = CInt(m_byBuffer(nZBAddress + 1)) * &H100 + nLoByte
+            nAddress = CInt(m_byBuffer((nZBAddress + 1) And &HFF)) * &H100 + nLoByte
             If m_bGetEffectiveAddress = True Then
                 m_szEffectiveAddress = m_szEA & nAddress.ToString("X4")
                 Exit Sub
@@ -1108,7 +1108,7 @@ Partial Public Class c6510CPU
             If nZBAddress > 255 Then nZBAddress = nZBAddress And &HFF
             nAddress = 0
             nLoByte = m_byBuffer(nZBAddress)
-            nAddress = CInt(m_byBuffer(nZBAddress + 1)) * &H100 + nLoByte
+            nAddress = CInt(m_byBuffer((nZBAddress + 1) And &HFF)) * &H100 + nLoByte
             If m_bGetEffectiveAddress = True Then
                 m_szEffectiveAddress = m_szEA & nAddress.ToString("X4")
                 Exit Sub
@@ -1134,7 +1134,7 @@ Partial Public Class c6510CPU
             If nZBAddress > 255 Then nZBAddress = nZBAddress And &HFF
             nAddress = 0
             nLoByte = m_byBuffer(nZBAddress)
-            nAddress = CInt(m_byBuffer(nZBAddress + 1)) * &H100 + nLoByte
+            nAddress = CInt(m_byBuffer((nZBAddress + 1) And &HFF)) * &H100 + nLoByte
             If m_bGetEffectiveAddress = True Then
                 m_szEffectiveAddress = m_szEA & nAddress.ToString("X4")
                 Exit Sub
