@@ -63,7 +63,7 @@ Partial Public Class c6510CPU
             If nLowByteAddress > 255 Then nLowByteAddress = nLowByteAddress And 255
 
             nHighByteAddress = m_byBuffer(nLowByteAddress)
-            nEffectiveAddress = (m_byBuffer(nLowByteAddress + 1) * 256) + nHighByteAddress
+            nEffectiveAddress = (m_byBuffer((nLowByteAddress + 1) And 255) * 256) + nHighByteAddress
 
             If m_bGetEffectiveAddress = True Then
                 m_szEffectiveAddress = m_szEA & nEffectiveAddress.ToString("X4")
@@ -92,7 +92,7 @@ Partial Public Class c6510CPU
             ' The operand is a zero-page pointer, and Y is added to the 16-bit address it holds.
             ' For example, with $FB=$F0, $FC=$12 and Y=$20, the result is $1310.
             nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-            nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
             nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
             If m_bGetEffectiveAddress = True Then
@@ -127,7 +127,7 @@ Partial Public Class c6510CPU
             Dim nEffectiveAddress As Integer
 
             nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-            nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
             nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
             If m_bGetEffectiveAddress = True Then
@@ -173,7 +173,7 @@ Partial Public Class c6510CPU
             Dim nEffectiveAddress As Integer
 
             nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-            nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
             nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
             If m_bGetEffectiveAddress = True Then
@@ -206,7 +206,7 @@ Partial Public Class c6510CPU
             Dim nEffectiveAddress As Integer
 
             nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-            nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
             nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
             If m_bGetEffectiveAddress = True Then
@@ -236,7 +236,7 @@ Partial Public Class c6510CPU
             Dim nEffectiveAddress As Integer
 
             nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-            nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
             nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
             If m_bGetEffectiveAddress = True Then
@@ -268,7 +268,7 @@ Partial Public Class c6510CPU
             Dim nEffectiveAddress As Integer
 
             nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-            nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
             nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
             If m_bGetEffectiveAddress = True Then
@@ -302,7 +302,7 @@ Partial Public Class c6510CPU
             Dim nEffectiveAddress As Integer
 
             nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-            nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+            nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
             nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
             If m_bGetEffectiveAddress = True Then
@@ -1052,7 +1052,7 @@ Partial Public Class c6510CPU
         If nLowByteAddress > 255 Then nLowByteAddress = nLowByteAddress And 255
 
         nHighByteAddress = m_byBuffer(nLowByteAddress)
-        nEffectiveAddress = (m_byBuffer(nLowByteAddress + 1) * 256) + nHighByteAddress
+        nEffectiveAddress = (m_byBuffer((nLowByteAddress + 1) And 255) * 256) + nHighByteAddress
 
         If m_bGetEffectiveAddress = True Then
             m_szEffectiveAddress = m_szEA & nEffectiveAddress.ToString("X4")
@@ -1073,7 +1073,7 @@ Partial Public Class c6510CPU
         Dim nEffectiveAddress As Integer
 
         nLowByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1))
-        nHighByteAddress = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+        nHighByteAddress = m_byBuffer((m_byBuffer(m_PCReg + 1) + 1) And 255)
         nEffectiveAddress = (nHighByteAddress * 256) + nLowByteAddress + m_YReg
 
         If m_bGetEffectiveAddress = True Then
