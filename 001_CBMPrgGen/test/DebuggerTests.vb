@@ -124,4 +124,82 @@ Public Class DebuggerTests
         Assert.Equal("Unknown symbol: NOWHERE", oParser.CmdResult())
     End Sub
 
+    ''' <summary>
+    ''' Loads hex bytes at an address of a new 6510 and sets the PC there.
+    ''' </summary>
+    Private Function New6510(ByVal nAddress As Integer, ByVal szHex As String) As c6510CPU
+        Dim oCPU As New c6510CPU(nAddress)
+        Dim aby() As Byte = Bytes(szHex)
+        For n As Integer = 0 To aby.Length - 1
+            oCPU.SetMemory(nAddress + n, aby(n))
+        Next
+        Return oCPU
+    End Function
+
+    ''' <summary>
+    ''' 6510 steps: dex from 0 stops at a breakpoint on X = $FF and iny from $FF at one on Y = 0;
+    ''' adc ($fe,x) with X = 1 takes its pointer from $FF and $00; sbc sets V on a signed overflow,
+    ''' and decimal sbc takes off the borrow and keeps carry set when nothing is borrowed; a taken
+    ''' bne at $C0FE whose target is on the page after it costs 3 cycles.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs6510WrapsAndSubtractions()
+        Dim oCPU As c6510CPU = New6510(&HC000, "A0 FF CA A2 01 C8 A0 02 A9 01 18 61 FE 38 A9 50 E9 B0 F8 38 A9 50 E9 25 18 A9 50 E9 25 D8")
+        oCPU.AddBreakpoint(cBreakpoint.BreakPointSource.BPXReg, cBreakpoint.BreakPointType.EqualTo, &HFF, 0, True)
+        oCPU.AddBreakpoint(cBreakpoint.BreakPointSource.BPYReg, cBreakpoint.BreakPointType.EqualTo, 0, 0, True)
+        oCPU.SetMemory(&HFF, &H34)
+        oCPU.SetMemory(&H0, &H12)
+        oCPU.SetMemory(&H100, &HC1)
+        oCPU.SetMemory(&H1234, &H10)
+        Dim abRun As New List(Of Boolean), anA As New List(Of Integer), anSR As New List(Of Integer)
+        For n As Integer = 1 To 19
+            abRun.Add(oCPU.ExecuteInstruction(True))
+            anA.Add(oCPU.AReg) : anSR.Add(oCPU.SRReg)
+        Next
+        Assert.Equal({True, False, True, False, True}, abRun.Take(5))
+        Assert.Equal(&H11, anA(7))
+        Assert.Equal(&HA0, anA(10))
+        Assert.Equal(&H40, anSR(10) And &H41)
+        Assert.Equal(&H25, anA(14))
+        Assert.Equal(1, anSR(14) And 1)
+        Assert.Equal(&H24, anA(17))
+        Assert.Equal(1, anSR(17) And 1)
+
+        oCPU.SetMemory(&HC0FE, &HD0)
+        oCPU.SetMemory(&HC0FF, &H2)
+        oCPU.PCReg = &HC0FE
+        oCPU.ExecuteInstruction(True)
+        Assert.Equal(&HC102, oCPU.PCReg)
+        Assert.Equal(3, oCPU.m_nLastInstructionCycles)
+    End Sub
+
+    ''' <summary>
+    ''' The debugger's views of a 6510: bne with operand $80 at $C000 is listed as a branch back to
+    ''' $BF82; the effective address of lda $c000 reads the same twice; the stack marks an even SP
+    ''' in words; and loading a state twice leaves its one label once.
+    ''' </summary>
+    <Fact>
+    Public Sub Shows6510BranchesAddressesStackAndState()
+        Dim oCPU As c6510CPU = New6510(&HC000, "D0 80 AD 00 C0 48")
+        Assert.Contains("BNE $BF82", oCPU.ShowDisassembly(&HC000).ToUpper())
+
+        oCPU.PCReg = &HC002
+        oCPU.m_bGetEffectiveAddress = True
+        oCPU.ExecuteInstruction(False)
+        oCPU.m_bGetEffectiveAddress = False
+        Dim szFirst As String = oCPU.EffectiveAddress
+        Assert.Equal(szFirst, oCPU.EffectiveAddress)
+
+        oCPU.PCReg = &HC005
+        oCPU.ExecuteInstruction(True)
+        Assert.Equal(&HFE, oCPU.SPReg)
+        Assert.Contains("-->", oCPU.ShowStack(True))
+
+        Dim szState As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.WriteAllText(szState, "<DebuggerState><Labels><Label><LabelText>start</LabelText><LabelValue>49152</LabelValue></Label></Labels></DebuggerState>")
+        Assert.Equal(1, oCPU.LoadState(szState))
+        Assert.Equal(1, oCPU.LoadState(szState))
+        Assert.Equal(1, oCPU.GetLabelList().Count)
+    End Sub
+
 End Class
