@@ -29,7 +29,7 @@ Partial Public Class c65816CPU
             DeleteWatches()
             m_cLabels.Clear()
 
-            Dim reader As XmlTextReader = New XmlTextReader(szFile)
+            Using reader As XmlTextReader = New XmlTextReader(szFile)
             reader.XmlResolver = Nothing
             While reader.Read()
                 Select Case reader.Name
@@ -64,6 +64,7 @@ Partial Public Class c65816CPU
                 End Select
             End While
             reader.Close()
+            End Using
 
             Array.Copy(byMemory, m_byBuffer, Math.Min(byMemory.Length, m_byBuffer.Length))
             m_bGotText = False
@@ -79,7 +80,7 @@ Partial Public Class c65816CPU
     ''' </summary>
     Public Function SaveState(ByVal szFile As String) As Integer
         Try
-            Dim writer As XmlTextWriter = New XmlTextWriter(szFile, System.Text.Encoding.UTF8)
+            Using writer As XmlTextWriter = New XmlTextWriter(szFile, System.Text.Encoding.UTF8)
             writer.Formatting = Formatting.Indented
             writer.Indentation = 4
             writer.WriteStartDocument(True)
@@ -124,6 +125,7 @@ Partial Public Class c65816CPU
             writer.WriteEndElement()
             writer.WriteEndDocument()
             writer.Close()
+            End Using
             Return 1
         Catch ex As Exception
             Return 0
