@@ -850,8 +850,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         ' X is masked to the index-register width. No mask is applied to Y, so Y = 0 becomes
-         ' -1 and Y = 255 followed by INY becomes 256.
+         ' X is masked to the index-register width, and so is Y.
          m_XReg = (m_XReg - 1) And If(IndexRegisterSet(), 255, 65535)
          SetNZFlags(m_XReg)
          m_nLastInstructionCycles = 2
@@ -868,7 +867,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         m_YReg -= 1
+         m_YReg = (m_YReg - 1) And If(IndexRegisterSet(), 255, 65535)
          SetNZFlags(m_YReg)
          m_nLastInstructionCycles = 2
       Else
@@ -900,7 +899,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         m_YReg += 1
+         m_YReg = (m_YReg + 1) And If(IndexRegisterSet(), 255, 65535)
          SetNZFlags(m_YReg)
          m_nLastInstructionCycles = 2
       Else
