@@ -166,7 +166,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          m_AReg = m_AReg And m_byBuffer(nAddress)
          SetNZFlags(m_AReg)
          m_nLastInstructionCycles = 3
@@ -189,7 +189,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          ' The shift can produce up to 510, so bit 8 carries the outgoing bit. For example, $81
          ' << 1 = $102 stores $02 and reports a carry.
@@ -222,7 +222,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          ' N and V are copied from bits 7 and 6 of the memory byte itself, while Z comes from A
          ' And memory. For example, memory $C0 with A = $0F sets N, V and Z.
@@ -340,7 +340,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          ' And 255 wraps the result, so 0 - 1 = -1 becomes 255.
          nValue = (nValue - 1) And 255
@@ -368,7 +368,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          ' The result is masked to 8 bits, so A ends in 0..255 in either mode.
          m_AReg = (m_AReg Xor nValue) And 255
@@ -393,7 +393,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          ' And 255 wraps the result, so 255 + 1 becomes 0.
          nValue = (nValue + 1) And 255
@@ -420,7 +420,7 @@ Partial Public Class c65816CPU
             Exit Sub
          End If
          Dim nAddress As Integer = 0
-         nAddress = m_byBuffer(m_PCReg + 1)
+         nAddress = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          m_AReg = m_byBuffer(nAddress)
          SetNZFlags(m_AReg)
          m_nLastInstructionCycles = 3
@@ -444,7 +444,7 @@ Partial Public Class c65816CPU
             Exit Sub
          End If
          Dim nAddress As Integer = 0
-         nAddress = m_byBuffer(m_PCReg + 1)
+         nAddress = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          m_XReg = m_byBuffer(nAddress)
          SetNZFlags(m_XReg)
          m_nLastInstructionCycles = 3
@@ -468,7 +468,7 @@ Partial Public Class c65816CPU
             Exit Sub
          End If
          Dim nAddress As Integer = 0
-         nAddress = m_byBuffer(m_PCReg + 1)
+         nAddress = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          m_YReg = m_byBuffer(nAddress)
          SetNZFlags(m_YReg)
          m_nLastInstructionCycles = 3
@@ -491,7 +491,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          ' The value comes from a byte in m_byBuffer, so CByte cannot overflow.
          nValue = LogicalShiftRight(CByte(nValue))
@@ -517,7 +517,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          m_AReg = (m_AReg Or nValue) And 255
          SetNZFlags(m_AReg)
@@ -541,7 +541,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          If CarryFlagSet() Then
             ' The old carry enters bit 0. For example, $80 with carry set gives $101, which
@@ -578,7 +578,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          nValue = RotateRight(CByte(nValue))
          m_byBuffer(nAddress) = CByte(nValue)
@@ -603,7 +603,7 @@ Partial Public Class c65816CPU
             m_szEffectiveAddress = m_szEABlank
             Exit Sub
          End If
-         Dim nAddress As Integer = m_byBuffer(m_PCReg + 1)
+         Dim nAddress As Integer = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          Dim nValue As Integer = m_byBuffer(nAddress)
          If DecimalFlagSet() Then
             SubBCDWithCarry(nValue)
@@ -635,7 +635,7 @@ Partial Public Class c65816CPU
             Exit Sub
          End If
          Dim nAddress As Integer = 0
-         nAddress = m_byBuffer(m_PCReg + 1)
+         nAddress = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          If In8BitEmuMode() Then
             m_byBuffer(nAddress) = CByte(m_AReg And 255)
          Else
@@ -669,7 +669,7 @@ Partial Public Class c65816CPU
             Exit Sub
          End If
          Dim nAddress As Integer = 0
-         nAddress = m_byBuffer(m_PCReg + 1)
+         nAddress = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          If IndexRegisterSet() Then
             m_byBuffer(nAddress) = CByte(m_XReg And 255)
          Else
@@ -697,7 +697,7 @@ Partial Public Class c65816CPU
             Exit Sub
          End If
          Dim nAddress As Integer = 0
-         nAddress = m_byBuffer(m_PCReg + 1)
+         nAddress = (DPReg + m_byBuffer(m_PCReg + 1)) And 65535
          If IndexRegisterSet() Then
             m_byBuffer(nAddress) = CByte(m_YReg And 255)
          Else
