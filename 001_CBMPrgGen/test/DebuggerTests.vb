@@ -202,4 +202,27 @@ Public Class DebuggerTests
         Assert.Equal(1, oCPU.GetLabelList().Count)
     End Sub
 
+    ''' <summary>
+    ''' 65816 with 8-bit index registers: dex from 0 gives $FF and iny from $FF gives 0; after pld
+    ''' sets the direct page to $0100, sta $10 stores at $0110.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816IndexWrapAndDirectPage()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " sep #$30", " ldx #0", " dex", " ldy #$ff", " iny",
+                                    " pea $0100", " pld", " lda #$42", " sta $10", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = frm.oEMU
+            For n As Integer = 1 To 11
+                oCPU.ExecuteInstruction(True)
+            Next
+            Assert.Equal(&HFF, oCPU.XReg)
+            Assert.Equal(0, oCPU.YReg)
+            Assert.Equal(Bytes("00 42"), oCPU.GetRAMBuffer(&H10, &H10).Concat(oCPU.GetRAMBuffer(&H110, &H110)).ToArray())
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
