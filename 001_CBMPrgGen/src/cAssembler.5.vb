@@ -105,7 +105,7 @@ Partial Public Class cAssembler
 			If parts.Count < 2 Then
 				Return -44
 			End If
-			Dim szFilename As String = Trim(szTempLine.Replace("incasm", ""))
+			Dim szFilename As String = Trim(Replace(szTempLine, "incasm", "", 1, 1))
 			szFilename = szFilename.Replace("""", "")
 			' A path without ":\" is taken relative to the project folder.
 			If Not szFilename.Contains(":\") Then
