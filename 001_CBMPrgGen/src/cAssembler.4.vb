@@ -309,6 +309,7 @@ Partial Public Class cAssembler
         Dim bInMacro As Boolean = False
         Dim nMacroNameLine As Integer = 1
         Dim szSourceFile As String = m_oCurrentAssemblySource.FileName
+        Dim bDuplicateMacro As Boolean = False
         Try
             ' Macros are collected only in the first pass; later passes return an empty collection
             ' so m_cMacros does not receive every macro again.
@@ -347,6 +348,7 @@ Partial Public Class cAssembler
                     ElseIf (bIsMacroDefinitionStart) Then
                         bInMacroDefinitionStarted = True
                         bMacroDefinitionEnded = False
+                        bDuplicateMacro = False
                         szSavedMacroName = MiscFunctions.StripAssemblyREM(szSourceLine)
                         szSavedMacroName = MiscFunctions.ReplaceMultipleWhiteSpaces(szSavedMacroName)
                         szSavedMacroName = VB.Trim(szSavedMacroName.Replace("defm", ""))
@@ -365,6 +367,7 @@ Partial Public Class cAssembler
                             ' "$", is reported as -34.
                             If MacroExists(False, szSourceFile, MacroCodeLine(0)) Then
                                 colMacroErrors.Add(New cMacroError(-34, nCodeLineNr, szSavedMacroName, szSourceFile), vbNullString)
+                                bDuplicateMacro = True
                             Else
                                 sCurrentMacro = New cMacro(szSourceFile, VB.Trim(MacroCodeLine(0)))
                                 sCurrentMacro.AddCode(SourceLineCode)
@@ -373,6 +376,7 @@ Partial Public Class cAssembler
                         Else
                             If MacroExists(False, szSourceFile, MacroCodeLine(0)) Then
                                 colMacroErrors.Add(New cMacroError(-34, nCodeLineNr, szSavedMacroName, szSourceFile), vbNullString)
+                                bDuplicateMacro = True
                             Else
                                 sCurrentMacro = New cMacro(szSourceFile, szSavedMacroName)
                             End If
@@ -402,9 +406,9 @@ Partial Public Class cAssembler
                         If sCurrentMacro.Name.Contains("$") Then
                             sCurrentMacro.Scope = "~!~GLOBAL~!~"
                         Else
-                            sCurrentMacro.FileDefinedIn = m_oCurrentAssemblySource.FileName
+                            sCurrentMacro.FileDefinedIn = szSourceFile
                         End If
-                        m_cMacros.Add(sCurrentMacro)
+                        If Not bDuplicateMacro Then m_cMacros.Add(sCurrentMacro)
 
                         bMacroDefinitionEnded = True
                         bInMacroDefinitionStarted = False
