@@ -477,10 +477,16 @@ Partial Public Class c6510CPU
 
     Public Sub CopyMemory(ByVal nStartAddr As Integer, ByVal nEndAddr As Integer, ByVal nDestAddr As Integer)
         Dim i As Integer = 0
-        For i = nStartAddr To nEndAddr
-            m_byBuffer(nDestAddr) = m_byBuffer(i)
-            nDestAddr += 1
-        Next i
+        If nDestAddr > nStartAddr And nDestAddr <= nEndAddr Then
+            For i = nEndAddr To nStartAddr Step -1
+                m_byBuffer(nDestAddr + i - nStartAddr) = m_byBuffer(i)
+            Next i
+        Else
+            For i = nStartAddr To nEndAddr
+                m_byBuffer(nDestAddr) = m_byBuffer(i)
+                nDestAddr += 1
+            Next i
+        End If
     End Sub
 
     Public Sub ClearRegisters()
