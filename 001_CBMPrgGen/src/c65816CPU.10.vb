@@ -573,7 +573,7 @@ Partial Public Class c65816CPU
         If Not CarryFlagSet() Then
             nResult -= 1
         End If
-        Dim bPositiveResult As Boolean = nResult > 0
+        Dim bPositiveResult As Boolean = (nResult + (m_AReg And &HF0) - (nValue And &HF0)) >= 0
         If (nResult And &H10) > 0 Then
             nResult = ((nResult - 6) And &HF) Or ((m_AReg And &HF0) - (nValue And &HF0) - &H10)
         Else
@@ -866,8 +866,8 @@ Partial Public Class c65816CPU
 
     Private Sub CompareAbsoluteLongIndexedX(ByVal nReg As Integer)
 
-        Dim nHH As Integer = m_byBuffer(nReg + 2)
-        Dim nHL As Integer = m_byBuffer(nReg + 1)
+        Dim nHH As Integer = m_byBuffer(m_PCReg + 2)
+        Dim nHL As Integer = m_byBuffer(m_PCReg + 1)
         Dim nAddress As Integer = (m_DBReg * &H10000) + (nHH * 256) + nHL + m_XReg
 
         Dim nOriginal As Integer = m_byBuffer(nAddress)
@@ -905,9 +905,9 @@ Partial Public Class c65816CPU
 
     Private Sub CompareDirectPageIndirectLong(ByVal nReg As Integer)
 
-        Dim nLL As Integer = m_byBuffer(m_byBuffer(nReg + 1))
-        Dim nHL As Integer = m_byBuffer(m_byBuffer(nReg + 1) + 1)
-        Dim nHH As Integer = m_byBuffer(m_byBuffer(nReg + 1) + 2)
+        Dim nLL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1))
+        Dim nHL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+        Dim nHH As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2)
 
         Dim nAddress As Integer = (nHH * &H10000) + (nHL * 256) + nLL
 
@@ -926,9 +926,9 @@ Partial Public Class c65816CPU
 
     Private Sub CompareDirectPageIndirectLongIndexedY(ByVal nReg As Integer)
 
-        Dim nLL As Integer = m_byBuffer(m_byBuffer(nReg + 1))
-        Dim nHL As Integer = m_byBuffer(m_byBuffer(nReg + 1) + 1)
-        Dim nHH As Integer = m_byBuffer(m_byBuffer(nReg + 1) + 2)
+        Dim nLL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1))
+        Dim nHL As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1)
+        Dim nHH As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 2)
 
         Dim nAddress As Integer = (nHH * &H10000) + (nHL * 256) + nLL + m_YReg
 
@@ -946,9 +946,9 @@ Partial Public Class c65816CPU
     End Sub
 
     Private Sub CompareStackRelative(ByVal nReg As Integer)
-        Dim nValue As Integer = m_byBuffer(nReg + 1)
+        Dim nValue As Integer = m_byBuffer(m_PCReg + 1)
 
-        Dim nStackValue As Integer = m_byBuffer(nReg - nValue)
+        Dim nStackValue As Integer = m_byBuffer(m_SPReg - nValue)
         Dim nOriginalValue As Integer = nStackValue
 
         If (nReg + 256 - nOriginalValue) > &HFF Then
@@ -964,16 +964,15 @@ Partial Public Class c65816CPU
     End Sub
 
     Private Sub CompareStackRelativeIndIndexY(ByVal nReg As Integer)
-        Dim nValue As Integer = m_byBuffer(nReg + 1)
+        Dim nValue As Integer = m_byBuffer(m_PCReg + 1)
 
-        Dim nLoc As Integer = nReg - nValue - m_YReg
+        Dim nLoc As Integer = m_SPReg - nValue - m_YReg
 
         If nLoc < 0 Then
             nLoc = &H10000 + nLoc
         End If
 
-        nReg = m_byBuffer(nLoc)
-        Dim nOriginalValue As Integer = nReg
+        Dim nOriginalValue As Integer = m_byBuffer(nLoc)
 
         If (nReg + 256 - nOriginalValue) > &HFF Then
             SetCarryFlag()
