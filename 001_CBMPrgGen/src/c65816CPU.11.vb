@@ -300,7 +300,7 @@ Partial Public Class c65816CPU
                     m_SPReg += 1
                     m_YReg = m_YReg Or (CInt(m_byBuffer(m_SPReg)) * 256)
                 End If
-                Set65816Flags(m_YReg)
+                If IndexRegisterSet() Then SetNZFlags(m_YReg) Else Set65816Flags(m_YReg)
                 m_nLastInstructionCycles = 4
                 If Not IndexRegisterSet() Then m_nLastInstructionCycles += 1
             End If
@@ -343,7 +343,7 @@ Partial Public Class c65816CPU
                     m_YReg = m_XReg
                 End If
                 m_nLastInstructionCycles = 2
-                Set65816Flags(m_YReg)
+                If IndexRegisterSet() Then SetNZFlags(m_YReg) Else Set65816Flags(m_YReg)
             End If
         Else
             m_nLastInstructionCycles = 0
@@ -366,7 +366,7 @@ Partial Public Class c65816CPU
                     m_XReg = m_YReg
                 End If
                 m_nLastInstructionCycles = 2
-                Set65816Flags(m_XReg)
+                If IndexRegisterSet() Then SetNZFlags(m_XReg) Else Set65816Flags(m_XReg)
             End If
         Else
             m_nLastInstructionCycles = 0
@@ -384,7 +384,7 @@ Partial Public Class c65816CPU
             Else
                 m_SPReg += 1
                 m_DBReg = CInt(m_byBuffer(m_SPReg))
-                Set65816Flags(m_DBReg)
+                SetNZFlags(m_DBReg)
                 m_nLastInstructionCycles = 4
             End If
         Else
@@ -479,7 +479,7 @@ Partial Public Class c65816CPU
                 byTemp2 = CByte(nScratch)
                 ' Example: A = $12AB becomes $AB12. Flags come from the whole 16-bit result.
                 m_AReg = (CInt(byTemp2) * 256) + CInt(byTemp)
-                Set65816Flags(m_AReg)
+                SetNZFlags(m_AReg)
                 m_nLastInstructionCycles = 3
             End If
         Else
@@ -508,7 +508,7 @@ Partial Public Class c65816CPU
                     ' The 16-bit pull costs one more cycle than the base of 4.
                     m_nLastInstructionCycles += 1
                 End If
-                Set65816Flags(m_XReg)
+                If IndexRegisterSet() Then SetNZFlags(m_XReg) Else Set65816Flags(m_XReg)
             End If
         Else
             m_nLastInstructionCycles = 0
