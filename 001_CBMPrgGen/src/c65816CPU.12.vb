@@ -480,7 +480,7 @@ Partial Public Class c65816CPU
                 Exit Sub
             End If
 
-            If Not In8BitEmuMode() Then
+            If In8BitEmuMode() Then
                 Dim NValue As Byte = m_byBuffer(lAddress)
                 m_byBuffer(lAddress) = m_AReg Or NValue
 
@@ -490,18 +490,18 @@ Partial Public Class c65816CPU
                     ClearZeroFlag()
                 End If
 
-                m_nLastInstructionCycles += 2
             Else
                 Dim NValue As Integer = m_byBuffer(lAddress) + m_byBuffer(lAddress + 1) * 256
                 m_byBuffer(lAddress) = (m_AReg Or NValue) And &HFF
                 m_byBuffer(lAddress + 1) = ((m_AReg Or NValue) And &HFF00) >> 8
 
-                If (m_byBuffer(lAddress) And CShort(m_byBuffer(lAddress + 1) = 0)) <> 0 Then
+                If (m_byBuffer(lAddress) Or m_byBuffer(lAddress + 1)) = 0 Then
                     SetZeroFlag()
                 Else
                     ClearZeroFlag()
                 End If
 
+                m_nLastInstructionCycles += 2
             End If
             ' An extra cycle is counted whenever the low byte of the direct page register is
             ' nonzero.
@@ -529,7 +529,7 @@ Partial Public Class c65816CPU
                 Exit Sub
             End If
 
-            If Not In8BitEmuMode() Then
+            If In8BitEmuMode() Then
                 Dim NValue As Byte = m_byBuffer(lAddress)
                 m_byBuffer(lAddress) = (Not m_AReg) And NValue
 
@@ -540,10 +540,10 @@ Partial Public Class c65816CPU
                 End If
             Else
                 Dim NValue As Integer = m_byBuffer(lAddress) + m_byBuffer(lAddress + 1) * 256
-                m_byBuffer(lAddress) = (m_AReg Or NValue) >> 8
-                m_byBuffer(lAddress + 1) = (m_AReg And NValue And &HFF00) >> 8
+                m_byBuffer(lAddress) = (Not m_AReg) And NValue And &HFF
+                m_byBuffer(lAddress + 1) = ((Not m_AReg) And NValue And &HFF00) >> 8
 
-                If (m_byBuffer(lAddress) And CShort(m_byBuffer(lAddress + 1) = 0)) <> 0 Then
+                If (m_AReg And NValue) = 0 Then
                     SetZeroFlag()
                 Else
                     ClearZeroFlag()
