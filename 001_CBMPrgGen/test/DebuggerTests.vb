@@ -225,4 +225,53 @@ Public Class DebuggerTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Steps 65816 machine code from $2000. In emulation mode asl a keeps A a byte ($81 gives $02
+    ''' and carry). In native 16-bit mode phd / pld give D back, and trb clears the bits of A.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816ShiftsStackAndBitInstructions()
+        Dim oCPU As New c65816CPU(&H2000)
+        Dim aCode() As Byte = Bytes("A9 81 0A")
+        For n As Integer = 0 To aCode.Length - 1
+            oCPU.SetMemory(&H2000 + n, aCode(n))
+        Next
+        For n As Integer = 1 To 2
+            oCPU.ExecuteInstruction(False)
+        Next
+        Assert.Equal(&H2, oCPU.AReg)
+        Assert.Equal(1, oCPU.SRReg And 1)
+
+        ' clc xce rep #$30, lda #$1234 tcd phd, lda #0 tcd pld tdc sta $3000, lda #$000f trb $3002
+        oCPU = New c65816CPU(&H2000)
+        aCode = Bytes("18 FB C2 30 A9 34 12 5B 0B A9 00 00 5B 2B 7B 8D 00 30 A9 0F 00 1C 02 30")
+        For n As Integer = 0 To aCode.Length - 1
+            oCPU.SetMemory(&H2000 + n, aCode(n))
+        Next
+        oCPU.SetMemory(&H3002, &HFF) : oCPU.SetMemory(&H3003, &HFF)
+        For n As Integer = 1 To 13
+            oCPU.ExecuteInstruction(False)
+        Next
+        Assert.Equal(&H2018, oCPU.PCReg)
+        Assert.Equal(Bytes("34 12 F0 FF"), oCPU.GetRAMBuffer(&H3000, &H3003))
+    End Sub
+
+    ''' <summary>
+    ''' The debugger's Copy Memory with the destination inside the source block copies the block,
+    ''' on both emulators: $1000-$1003 holding 1 2 3 4 copied to $1001 gives 1 1 2 3 4.
+    ''' </summary>
+    <Fact>
+    Public Sub CopyMemoryCopiesOntoAnOverlappingDestination()
+        Dim o65816 As New c65816CPU(0)
+        Dim o6510 As New c6510CPU(0)
+        For n As Integer = 0 To 3
+            o65816.SetMemory(&H1000 + n, CByte(n + 1))
+            o6510.SetMemory(&H1000 + n, CByte(n + 1))
+        Next
+        o65816.CopyMemory(&H1000, &H1003, &H1001)
+        o6510.CopyMemory(&H1000, &H1003, &H1001)
+        Assert.Equal(Bytes("01 01 02 03 04"), o65816.GetRAMBuffer(&H1000, &H1004))
+        Assert.Equal(Bytes("01 01 02 03 04"), o6510.GetRAMBuffer(&H1000, &H1004))
+    End Sub
+
 End Class
