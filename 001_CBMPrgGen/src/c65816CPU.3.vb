@@ -817,8 +817,7 @@ Partial Public Class c65816CPU
 
         If nByteIndex < 0 Then nByteIndex = 0
         ' nStillLookingIndex always advances by the full instruction length and drives the address
-        ' column. nByteIndex reaches the next opcode only when the operand bytes were actually
-        ' consumed below.
+        ' column. nByteIndex is set to it after each line, so both stay on the next opcode.
         Dim nStillLookingIndex As Integer = nByteIndex
         Dim nIdx As Integer = nByteIndex
 
@@ -1149,8 +1148,8 @@ Partial Public Class c65816CPU
                 szRet(iLineNumb - 1) = szCurrent
 
                 nStillLookingIndex += uInst.nArgs + 1
-                ' Steps past the opcode byte. The operand bytes were already skipped above.
-                nByteIndex += 1
+                ' The buffer index follows the address, even when the operand bytes were not read.
+                nByteIndex = nStillLookingIndex
                 nIdx += 1
                 iLineNumb += 1
 
