@@ -1313,7 +1313,7 @@ Partial Public Class c65816CPU
                 nSingleLineOffset = (tInstDet.nArgs + 1)
                 nAddress += nSingleLineOffset
 
-                nInstAddress += 1
+                nInstAddress = nAddress
                 nPreIndex += 1
                 nPreInstCount += 1
 
