@@ -669,8 +669,8 @@ Partial Public Class c65816CPU
             Dim nAddress As Integer
             nAddress = m_byBuffer(m_PCReg + 2) * 256 + m_byBuffer(m_PCReg + 1)
 
-            m_AReg = m_AReg And m_byBuffer(nAddress)
-            SetNZFlags(m_AReg)
+            If In8BitEmuMode() Then m_AReg = m_AReg And m_byBuffer(nAddress) Else m_AReg = m_AReg And (m_byBuffer(nAddress + 1) * 256 + m_byBuffer(nAddress))
+            If In8BitEmuMode() Then SetNZFlags(m_AReg) Else Set65816Flags(m_AReg)
             m_nLastInstructionCycles = 4
             If Not In8BitEmuMode() Then m_nLastInstructionCycles += 1
 
