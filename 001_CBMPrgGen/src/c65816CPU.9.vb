@@ -1196,8 +1196,8 @@ Partial Public Class c65816CPU
     ''' <summary>
     ''' This is the (dp),Y form. A pointer is read at the operand byte and the address after it, low
     ''' byte first, and Y is then added. For example, operand $40, with $00 at $40 and $30 at $41
-    ''' and Y=$05, gives $3005. As in ADCIndxInd, m_PCReg moves only on the executing path; here by 2 in
-    ''' 8-bit mode and by 3 otherwise.
+    ''' and Y=$05, gives $3005. As in ADCIndxInd, m_PCReg moves only on the executing path, by 2 in
+    ''' either mode.
     ''' </summary>
     Private Sub ADCIndIndy()
         Dim nEffectiveAddress As Integer
@@ -1253,7 +1253,7 @@ Partial Public Class c65816CPU
                     ' This comes after the 16-bit add so that N and Z reflect the new A.
                     SetNZFlags(m_AReg)
 
-                    m_PCReg += 3
+                    m_PCReg += 2
                     '*  Add memory to Accumulator with Carry	
                 End If
 
