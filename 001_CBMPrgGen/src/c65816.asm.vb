@@ -729,16 +729,16 @@ Partial Public Class c65816CPU
             Exit Sub
          End If
          ' The stack grows downward: each push writes at m_SPReg and then decrements it. This
-         ' path pushes the PC low byte, then the PC high byte, then the status register.
+         ' path pushes the PC high byte, then the PC low byte, then the status register.
          If m_b6502EmulationMode Then
             m_PCReg += 2
             ' A PC past 65535 after the two-byte skip is reported through IllegalInstruction.
             If m_PCReg > 65535 Then
                IllegalInstruction()
             End If
-            m_byBuffer(m_SPReg) = CByte(m_PCReg And 255)
-            m_SPReg -= 1
             m_byBuffer(m_SPReg) = CByte(m_PCReg >> 8)
+            m_SPReg -= 1
+            m_byBuffer(m_SPReg) = CByte(m_PCReg And 255)
             m_SPReg -= 1
             m_byBuffer(m_SPReg) = CByte(m_SRReg)
             m_SPReg -= 1
@@ -751,15 +751,15 @@ Partial Public Class c65816CPU
             m_bKeepRunning = False
             m_nLastInstructionCycles = 7
          Else
-            ' This path pushes the data bank first, then the PC low byte, then the PC high
+            ' This path pushes the data bank first, then the PC high byte, then the PC low
             ' byte, and afterwards clears DB to 0.
             m_byBuffer(m_SPReg) = CByte(m_DBReg And 255)
             m_SPReg -= 1
             ' The return address pushed is two bytes past the opcode.
             m_PCReg += 2
-            m_byBuffer(m_SPReg) = CByte(m_PCReg And 255)
-            m_SPReg -= 1
             m_byBuffer(m_SPReg) = CByte((m_PCReg >> 8) And 255)
+            m_SPReg -= 1
+            m_byBuffer(m_SPReg) = CByte(m_PCReg And 255)
             m_SPReg -= 1
             SetInterruptFlag()
             m_DBReg = 0
