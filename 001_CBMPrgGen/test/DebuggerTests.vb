@@ -274,4 +274,90 @@ Public Class DebuggerTests
         Assert.Equal(Bytes("01 01 02 03 04"), o6510.GetRAMBuffer(&H1000, &H1004))
     End Sub
 
+    ''' <summary>
+    ''' Runs the debugger's program, which stays in bank 0, until it stops (at a brk) and returns
+    ''' its CPU.
+    ''' </summary>
+    Private Function RunToBrk(ByVal frm As frmDebugger) As c65816CPU
+        Dim oCPU As c65816CPU = frm.oEMU
+        Dim nSteps As Integer = 0
+        Do While oCPU.ExecuteInstruction(True)
+            nSteps += 1
+            Assert.True(nSteps < 100 And oCPU.PCReg < &H10000, "no stop at a brk in bank 0")
+        Loop
+        Return oCPU
+    End Function
+
+    ''' <summary>
+    ''' With 16-bit registers, absolute loads and ADC/AND/EOR/ORA take both bytes, the immediate
+    ''' forms are three bytes long, CPX/CPY keep their 16-bit result, BIT # leaves V alone and
+    ''' ADC ($20,X) is two bytes long.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816SixteenBitImmediateAndAbsoluteOperations()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " rep #$30", " longa on", " longi on",
+                                    " ldx data", " ldy data+2", " cpx #$1234", " bne bad", " cpy #$0200", " bcs bad",
+                                    " lda data+4", " and #$0ff0", " eor #$1001", " ora #$2000", " and data+6", " eor data+8",
+                                    " ora data+10", " clc", " adc data+12", " clv", " bit #$4000", " bvs bad", " beq bad",
+                                    " sta $3000", " ldx data+14", " adc ($20,x)", " sta $3002", " brk", "bad brk",
+                                    "data word $1234,$0100,$ff0f,$fff0,$0101,$4000,$0100,0"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = RunToBrk(frm)
+            Assert.Equal(&H100, oCPU.YReg)
+            Assert.Equal(&H7F01, oCPU.AReg)
+            Assert.Equal(Bytes("01 7F 01 7F"), oCPU.GetRAMBuffer(&H3000, &H3003))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' RTI takes the low byte of a stacked return address first, RTS stays in the program bank
+    ''' whatever the data bank, STZ $10,X clears $14 with X=4, and TXS leaves the flags alone.
+    ''' </summary>
+    <Fact>
+    Public Sub Returns65816FromStackedAddressesAndStoresZeroPageIndexed()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " lda #>back", " pha", " lda #<back", " pha", " php", " rti", " brk",
+                                    "back lda #$01", " pha", " plb", " pea home-1", " rts", " brk",
+                                    "home lda #$55", " sta $14", " sta $15", " ldx #$04", " stz $10,x",
+                                    " ldx #$ff", " lda #$01", " txs", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = RunToBrk(frm)
+            Assert.Equal(1, oCPU.AReg)
+            Assert.Equal(Bytes("00 55"), oCPU.GetRAMBuffer(&H14, &H15))
+            Assert.Equal(0, oCPU.SRReg And &H82)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The listing shows BRL $FFFD and BRA $80 as backward branches; in data bank 1 the window up
+    ''' to $FFFF is found, also when it starts fewer than 22 lines before it, and the last page is
+    ''' read from bank 1.
+    ''' </summary>
+    <Fact>
+    Public Sub Lists65816BackwardBranchesAndBankWindows()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " byte $82,$fd,$ff,$80,$80", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = frm.oEMU
+            Dim szListing As String = oCPU.ShowDisassembly(&H2000)
+            Assert.Contains("BRL $2000", szListing)
+            Assert.Contains("BRA $1F85", szListing)
+            oCPU.DBReg = 1
+            oCPU.SetMemory(&H1FFFF, &HEA)
+            Assert.Contains("FFFF ", oCPU.ShowDisassemblyRenderEndWindow(&HFFA5, &HFFFF))
+            Assert.StartsWith("FFF0 ", oCPU.ShowDisassemblyRenderEndWindow(&HFFF0, &HFFFF))
+            Assert.Contains("NOP", oCPU.ShowDisassemblyRenderBackwards(&HFFFF))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
