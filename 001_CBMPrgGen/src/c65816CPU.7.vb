@@ -988,8 +988,8 @@ Partial Public Class c65816CPU
         End If
 
         Dim nReturnAddress As Integer
-        ' The return address is the byte after this three-byte instruction.
-        nReturnAddress = m_PCReg + 3
+        ' The return address is the last byte of this three-byte instruction; RTS adds one.
+        nReturnAddress = m_PCReg + 2
 
         If m_bExecute Then
 
@@ -1003,11 +1003,11 @@ Partial Public Class c65816CPU
                 End If
             End If
 
-            ' The low byte goes to SP and the high byte to SP-1, with SP lowered after each store.
-            ' The stack grows downward, and a matching return must pull the high byte first.
-            m_byBuffer(m_SPReg) = CByte(nReturnAddress And &HFF)
-            m_SPReg -= 1
+            ' The high byte goes to SP and the low byte to SP-1, with SP lowered after each store.
+            ' The stack grows downward, so RTS pulls the low byte first.
             m_byBuffer(m_SPReg) = CByte((nReturnAddress >> 8) And &HFF)
+            m_SPReg -= 1
+            m_byBuffer(m_SPReg) = CByte(nReturnAddress And &HFF)
             m_SPReg -= 1
 
             ' The target is read relative to the old PC, so this must run before PC is
