@@ -315,15 +315,16 @@ Public Class DebuggerTests
 
     ''' <summary>
     ''' RTI takes the low byte of a stacked return address first, RTS stays in the program bank
-    ''' whatever the data bank, STZ $10,X clears $14 with X=4, and TXS leaves the flags alone.
+    ''' whatever the data bank, STZ $10,X clears $14 with X=4, RTS comes back after a JSR, and TXS
+    ''' leaves the flags alone.
     ''' </summary>
     <Fact>
     Public Sub Returns65816FromStackedAddressesAndStoresZeroPageIndexed()
         Dim oProject As Project = NewProject(Constants.targetMachine.C64,
             "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " lda #>back", " pha", " lda #<back", " pha", " php", " rti", " brk",
                                     "back lda #$01", " pha", " plb", " pea home-1", " rts", " brk",
-                                    "home lda #$55", " sta $14", " sta $15", " ldx #$04", " stz $10,x",
-                                    " ldx #$ff", " lda #$01", " txs", " brk"))
+                                    "home lda #$55", " sta $14", " sta $15", " ldx #$04", " stz $10,x", " jsr sub",
+                                    " ldx #$ff", " lda #$01", " txs", " brk", "sub rts"))
         Dim frm As frmDebugger = DebugProject(oProject)
         Try
             Dim oCPU As c65816CPU = RunToBrk(frm)
