@@ -332,7 +332,7 @@ Partial Public Class c65816CPU
                         ' A branch offset up to 128 is read as forward from the following
                         ' instruction. Larger offsets are read as backward. Example: at $1000,
                         ' offset $05 gives $1007 and offset $FB gives $0FFD.
-                        If m_byBuffer(nByteIndex + 1) <= 128 Then
+                        If m_byBuffer(nByteIndex + 1) < 128 Then
                             nHldRelative = m_byBuffer(nByteIndex + 1) + nByteIndex + 2
                         Else
                             nHldRelative = nByteIndex - (254 - m_byBuffer(nByteIndex + 1))
@@ -961,7 +961,7 @@ Partial Public Class c65816CPU
 
                             If nByteIndex < UShort.MaxValue Then
 
-                                If m_byBuffer(nByteIndex + 1) <= 128 Then
+                                If m_byBuffer(nByteIndex + 1) < 128 Then
                                     nHldRelative = m_byBuffer(nByteIndex + 1) + nStillLookingIndex + 2
                                 Else
                                     nHldRelative = nStillLookingIndex - (254 - m_byBuffer(nByteIndex + 1))

@@ -217,7 +217,7 @@ Partial Public Class c65816CPU
                                 '  BPL - 7F Pre Relocate
                                 '  A100   10 81      BPL  $A183
                                 ' selection logic
-                                If m_byBuffer(nInstAddress + 1) <= 128 Then
+                                If m_byBuffer(nInstAddress + 1) < 128 Then
                                     ' a positive branch
                                     nAddress16 = (m_byBuffer(nInstAddress + 1) + nAddress + 2)
                                     ' Forward branch: address after the two-byte instruction plus
@@ -1120,7 +1120,7 @@ Partial Public Class c65816CPU
                                 '  BPL - 7F Pre Relocate
                                 '  A100   10 81      BPL  $A183
                                 ' selection logic
-                                If m_byBuffer(nInstAddress + 1) <= 128 Then
+                                If m_byBuffer(nInstAddress + 1) < 128 Then
                                     ' a positive branch
                                     nAddress16 = (m_byBuffer(nInstAddress + 1) + nAddress + 2)
                                     szInstArg1 = nAddress16.ToString("X4")

@@ -128,7 +128,7 @@ Partial Public Class c65816CPU
                             szDetail = oInst.szInst
                         Case Constants.AddrMode.Rel
                             If nPC < &HFFFF Then
-                                If m_byBuffer(nPC + 1) <= 128 Then
+                                If m_byBuffer(nPC + 1) < 128 Then
                                     nJumpAmt = m_byBuffer(nPC + 1) + nPCSave + 2
                                     byArg = nJumpAmt.ToString("X4")
                                 Else
@@ -355,7 +355,7 @@ Partial Public Class c65816CPU
                                 szDetail = oInst.szInst
                             Case Constants.AddrMode.Rel
                                 If nPC < &HFFFF Then
-                                    If m_byBuffer(nPC + 1) <= 128 Then
+                                    If m_byBuffer(nPC + 1) < 128 Then
                                         nJumpAmt = m_byBuffer(nPC + 1) + nPCSave + 2
                                         byArg = nJumpAmt.ToString("X4")
                                     Else
