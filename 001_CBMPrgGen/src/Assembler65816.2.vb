@@ -196,8 +196,8 @@ Partial Public Class Assembler65816
                 End If
                 If bSourceLine Then
                     nRet = IsVariable(szTempLine)
-                    If nRet = -5000 Then
-                        Return -5000
+                    If nRet = ErrNo.BoundaryError Then
+                        Return ErrNo.BoundaryError
                     ElseIf nRet = AssemblerConstants.AssemblyError.NotAVariable Then
                         'Find out if it's a label?
                         Dim nMoreInputRet As Integer = Islabel(szTempLine)
@@ -331,7 +331,7 @@ Partial Public Class Assembler65816
             AddVar(szVar, szValue)
         Else
             ' A value that fails ValidValue gives -5000, which ParseLine passes straight up.
-            Return -5000
+            Return ErrNo.BoundaryError
         End If
         Return AssemblerConstants.AssemblyError.NoError
     End Function

@@ -283,14 +283,14 @@ Partial Public Class Assembler65816
                     Else
                         If nBytes = 1 Then
                             If nValue < Byte.MinValue Or nValue > Byte.MaxValue Then
-                                Return -5000
+                                Return ErrNo.BoundaryError
                             Else
                                 sOperand.byLOByte = CByte(nValue)
                                 Return nValue
                             End If
                         Else
                             If nValue < 0 Or nValue > 65535 Then
-                                Return -5000
+                                Return ErrNo.BoundaryError
                             Else
                                 ' High and low byte of the value, e.g. 4660 ($1234) stores hi
                                 ' $12 and lo $34.
@@ -307,17 +307,17 @@ Partial Public Class Assembler65816
         Catch ex As System.InvalidCastException
             ' Only the listed exception types become -5000; any other exception reaches the
             ' caller.
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.ArgumentException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
     End Function
 
@@ -329,8 +329,8 @@ Partial Public Class Assembler65816
         Try
             Dim szAddresses() As String = szOperand.Split(","c)
             ' Exactly one comma is required, so "1,2,3" and "1" are both rejected.
-            If szAddresses.Count <> 2 Then Return -5000
-            If szAddresses(0) = "" Or szAddresses(1) = "" Then Return -5000
+            If szAddresses.Count <> 2 Then Return ErrNo.BoundaryError
+            If szAddresses(0) = "" Or szAddresses(1) = "" Then Return ErrNo.BoundaryError
             Dim nSrcAdd As Integer = 0
             Dim nDestAdd As Integer = 0
             Dim sVal1 As String = Trim(szAddresses(0))
@@ -364,7 +364,7 @@ Partial Public Class Assembler65816
                             If nDown >= 0 Then
                                 nSrcAdd = nDown
                             Else
-                                Return -7
+                                Return ErrNo.UnknownLabelOrSymbol
                             End If
                         End If
                     Else
@@ -401,7 +401,7 @@ Partial Public Class Assembler65816
                             If nDestDown >= 0 Then
                                 nDestAdd = nDestDown
                             Else
-                                Return -7
+                                Return ErrNo.UnknownLabelOrSymbol
                             End If
                         End If
                     Else
@@ -413,7 +413,7 @@ Partial Public Class Assembler65816
             End If
 
             If nSrcAdd < 0 Or nDestAdd < 0 Or nSrcAdd > MAX_ADDRESS Or nDestAdd > MAX_ADDRESS Then
-                Return -5000
+                Return ErrNo.BoundaryError
             Else
                 ' The destination bank goes into the low byte and the source bank into the
                 ' high byte. For example, "$01,$7E" stores lo $7E and hi $01.
@@ -422,7 +422,7 @@ Partial Public Class Assembler65816
                 Return 0
             End If
         Catch ex As Exception
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
     End Function
 
@@ -446,14 +446,14 @@ Partial Public Class Assembler65816
             End If
             If nBytes = 1 Then
                 If nValue < Byte.MinValue Or nValue > Byte.MaxValue Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byLOByte = CByte(nValue)
                     Return nValue
                 End If
             Else
                 If nValue < 0 Or nValue > 65535 Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byHIByte = CByte(nValue >> 8)
                     sOperand.byLOByte = CByte(nValue And &HFF)
@@ -461,15 +461,15 @@ Partial Public Class Assembler65816
                 End If
             End If
         Catch ex As System.InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -506,7 +506,7 @@ Partial Public Class Assembler65816
                             If nDown >= 0 Then
                                 nValue = nDown
                             Else
-                                Return -7
+                                Return ErrNo.UnknownLabelOrSymbol
                             End If
                         End If
                     Else
@@ -520,14 +520,14 @@ Partial Public Class Assembler65816
             End If
             If nBytes = 1 Then
                 If nValue < Byte.MinValue Or nValue > Byte.MaxValue Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byLOByte = CByte(nValue)
                     Return nValue
                 End If
             Else
                 If nValue < 0 Or nValue > MAX_ADDRESS Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byHIByte = CByte((nValue >> 8) And &HFF)
                     sOperand.byLOByte = CByte(nValue And &HFF)
@@ -537,15 +537,15 @@ Partial Public Class Assembler65816
                 End If
             End If
         Catch ex As System.InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -601,7 +601,7 @@ Partial Public Class Assembler65816
                                 If nFound >= 0 Then
                                     nValue = nFound
                                 Else
-                                    Return -7
+                                    Return ErrNo.UnknownLabelOrSymbol
                                 End If
                             End If
                         Else
@@ -615,7 +615,7 @@ Partial Public Class Assembler65816
 
             If nBytes = 1 Then
                 If nValue < Byte.MinValue Or nValue > Byte.MaxValue Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byLOByte = CByte(nValue)
                     Return nValue
@@ -629,7 +629,7 @@ Partial Public Class Assembler65816
                 ' From pass 2 on, values outside 0..MAX_ADDRESS return -5000. In pass 1 the
                 ' clamp above has already brought them into range.
                 If (nValue < 0 Or nValue > MAX_ADDRESS) And m_nPass > 1 Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byHIByte = CByte((nValue >> 8) And &HFF)
                     sOperand.byLOByte = CByte(nValue And &HFF)
@@ -637,15 +637,15 @@ Partial Public Class Assembler65816
                 End If
             End If
         Catch ex As System.InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As System.OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function

@@ -22,7 +22,7 @@ Partial Public Class Assembler65816
                 nCurrAddress = Convert.ToInt32(szOp, 16)
                 nDistance = Calc16BitOffset(nAddress, nCurrAddress)
 
-                If nDistance = 1024 * 1024 Then Return -8
+                If nDistance = 1024 * 1024 Then Return ErrNo.BranchOutOfRange
 
             Else
                 szOp = szOperand
@@ -31,7 +31,7 @@ Partial Public Class Assembler65816
                     nCurrAddress = CInt(szOp)
                     nDistance = Calc16BitOffset(nAddress, nCurrAddress)
 
-                    If nDistance = 1024 * 1024 Then Return -8
+                    If nDistance = 1024 * 1024 Then Return ErrNo.BranchOutOfRange
                 Else
                     ' Labels are only known from pass 2 onward. On pass 1 the operand is filled
                     ' with $FF bytes and 0 is returned so that the instruction still reserves its
@@ -40,11 +40,11 @@ Partial Public Class Assembler65816
                         nAddress = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize
                         nCurrAddress = FindLabel(szOp)
 
-                        If nCurrAddress = 0 Then Return -7 ' Label not found
+                        If nCurrAddress = 0 Then Return ErrNo.UnknownLabelOrSymbol ' Label not found
 
                         nDistance = Calc16BitOffset(nAddress, nCurrAddress)
 
-                        If nDistance = 1024 * 1024 * 16 Then Return -8
+                        If nDistance = 1024 * 1024 * 16 Then Return ErrNo.BranchOutOfRange
                     Else
 
                         sOperand.byHIByte = 255
@@ -58,7 +58,7 @@ Partial Public Class Assembler65816
             End If
 
             ' The distance must fit a signed 16-bit value.
-            If nDistance < -32768 Or nDistance > 32767 Then Return -8
+            If nDistance < -32768 Or nDistance > 32767 Then Return ErrNo.BranchOutOfRange
 
             ' The BRL adjustment is applied after the range check and before the distance is split
             ' into bytes.
@@ -72,15 +72,15 @@ Partial Public Class Assembler65816
             Return nDistance
 
         Catch icex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch iox As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch aex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch fex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch oex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -105,7 +105,7 @@ Partial Public Class Assembler65816
                 nCurrAddress = Convert.ToInt32(szOp, 16)
                 nDistance = CalcOffset(nAddress, nCurrAddress)
 
-                If nDistance = 1024 * 4 Then Return -8
+                If nDistance = 1024 * 4 Then Return ErrNo.BranchOutOfRange
 
             Else
                 szOp = szOperand
@@ -114,7 +114,7 @@ Partial Public Class Assembler65816
                     nCurrAddress = CInt(szOp)
                     nDistance = CalcOffset(nAddress, nCurrAddress)
 
-                    If nDistance = 1024 * 4 Then Return -8
+                    If nDistance = 1024 * 4 Then Return ErrNo.BranchOutOfRange
                 Else
                     ' On pass 1 the operand is filled with a $FF placeholder and 0 is returned,
                     ' because labels are not resolved yet.
@@ -122,11 +122,11 @@ Partial Public Class Assembler65816
                         nAddress = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize
                         nCurrAddress = FindLabel(szOp)
 
-                        If nCurrAddress = 0 Then Return -7 ' Label not found
+                        If nCurrAddress = 0 Then Return ErrNo.UnknownLabelOrSymbol ' Label not found
 
                         nDistance = CalcOffset(nAddress, nCurrAddress)
 
-                        If nDistance = 1024 * 4 Then Return -8
+                        If nDistance = 1024 * 4 Then Return ErrNo.BranchOutOfRange
                     Else
 
                         sOperand.byHIByte = 255
@@ -141,22 +141,22 @@ Partial Public Class Assembler65816
 
             ' The result of CalcOffset is checked as an unsigned byte from 0 to 255 and is stored
             ' without further conversion.
-            If nDistance < 0 Or nDistance > 255 Then Return -8
+            If nDistance < 0 Or nDistance > 255 Then Return ErrNo.BranchOutOfRange
 
             sOperand.byLOByte = nDistance
 
             Return nDistance
 
         Catch icex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch iox As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch aex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch fex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch oex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -198,11 +198,11 @@ Partial Public Class Assembler65816
                                 nValue = v
                                 GoTo ValidateValue
                             Else
-                                Return -7
+                                Return ErrNo.UnknownLabelOrSymbol
                             End If
                         End If
 
-                        Return -7 ' Label or constant not found
+                        Return ErrNo.UnknownLabelOrSymbol ' Label or constant not found
                     Else
 
                         sOperand.byHIByte = 255
@@ -219,14 +219,14 @@ ValidateValue:
             ' One-byte operands accept only 0 to 255. Wider operands accept anything up to
             ' MAX_ADDRESS.
             If nBytes = 1 Then
-                If nValue < 0 Or nValue > 255 Then Return -5000
+                If nValue < 0 Or nValue > 255 Then Return ErrNo.BoundaryError
 
                 sOperand.byLOByte = nValue
 
                 Return nValue
 
             Else
-                If nValue < 0 Or nValue > MAX_ADDRESS Then Return -5000
+                If nValue < 0 Or nValue > MAX_ADDRESS Then Return ErrNo.BoundaryError
 
                 ' A 24-bit value is split into bank, high and low bytes. For example, $123456
                 ' gives bank $12, high byte $34 and low byte $56.
@@ -238,15 +238,15 @@ ValidateValue:
             End If
 
         Catch icex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch iox As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch aex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch fex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch oex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function

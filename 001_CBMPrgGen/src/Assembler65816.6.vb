@@ -337,7 +337,7 @@ Partial Public Class Assembler65816
 
             If (Not SetConditionalFlagForIF(szDirective)) Then
                 ' -7 when the ifdef condition cannot be set.
-                Return -7
+                Return ErrNo.UnknownLabelOrSymbol
             Else
                 bContinueLine = False
                 Return NO_ERROR

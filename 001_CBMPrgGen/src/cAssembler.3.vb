@@ -69,14 +69,14 @@ Partial Public Class cAssembler
                             ' value throws FormatException and returns -5000 rather than -7.
                             nVar = Convert.ToInt32(szRetVal)
                         Else
-                            Return -7
+                            Return ErrNo.UnknownLabelOrSymbol
                         End If
 
                         If nVar >= 0 Then
                             ' ** variables that hold decimal numbers are always converted to HEX
                             nValue = nVar
                         Else
-                            Return -7
+                            Return ErrNo.UnknownLabelOrSymbol
                         End If
 
                     End If
@@ -103,7 +103,7 @@ Partial Public Class cAssembler
 
             If nBytes = 1 Then    ' ** one byte operand
                 If (nValue < 0) Or (nValue > 255) Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byLOByte = CByte(nValue)
                     Return nValue    ' ** successful assignment
@@ -116,7 +116,7 @@ Partial Public Class cAssembler
                     If nValue > 65535 Then nValue = 65535
                 End If
                 If ((nValue < 0) Or (nValue > 65535)) And (m_nPass > 1) Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     ' The bytes are stored as the CPU reads them. For example, $FC01 (64513) gives
                     ' HI $FC and LO $01.
@@ -129,15 +129,15 @@ Partial Public Class cAssembler
         Catch ex As InvalidCastException
             ' Every conversion or range exception listed here maps to -5000. Any other exception
             ' type propagates to the caller.
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -195,7 +195,7 @@ Partial Public Class cAssembler
                             ' ** variables that hold decimal numbers are always converted to HEX
                             nValue = nVar
                         Else
-                            Return -7
+                            Return ErrNo.UnknownLabelOrSymbol
                         End If
 
                     End If
@@ -217,14 +217,14 @@ Partial Public Class cAssembler
 
             If nBytes = 1 Then    ' ** one byte operand
                 If (nValue < 0) Or (nValue > 255) Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byLOByte = CByte(nValue)
                     Return nValue    ' ** successful assignment
                 End If
             Else    ' ** else we work with 2 bytes
                 If (nValue < -65535) Or (nValue > 65535) Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 Else
                     sOperand.byHIByte = CByte(nValue >> 8)
                     sOperand.byLOByte = CByte(nValue And 255)
@@ -233,15 +233,15 @@ Partial Public Class cAssembler
             End If
 
         Catch ex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -295,16 +295,16 @@ Partial Public Class cAssembler
                 ' evaluated. Two of the same operator split into three parts and give -53.
                 Dim szSplitOperator() As String = szOperand.Split(New Char() {"*"c})
                 If szSplitOperator.Count > 2 Then
-                    Return -53
+                    Return ErrNo.SyntaxError
                 Else
                     szValue = GetOperandValue(szSplitOperator(1), bLabelIsAddress, bLabelIsReloc, sLabel, False)
                     ' GetOperandValue reports an unknown variable with this marker text. That
                     ' gives -5000, while a known but non-numeric value gives -10.
                     If szValue = "~~INVALID__VAR~~" Then
-                        Return -5000
+                        Return ErrNo.BoundaryError
                     End If
                     If Not IsNumeric(szValue) Then
-                        Return -10
+                        Return ErrNo.InvalidNumber
                     End If
                     ' The result goes straight into CByte with no wrapping, so a product above 255
                     ' throws OverflowException and returns -5000. For example, a byte of 100 times
@@ -314,14 +314,14 @@ Partial Public Class cAssembler
             ElseIf InStr(szOperand, "-") <> 0 Then
                 Dim szSplitOperator() As String = szOperand.Split(New Char() {"-"c})
                 If szSplitOperator.Count > 2 Then
-                    Return -53
+                    Return ErrNo.SyntaxError
                 Else
                     szValue = GetOperandValue(szSplitOperator(1), bLabelIsAddress, bLabelIsReloc, sLabel, False)
                     If szValue = "~~INVALID__VAR~~" Then
-                        Return -5000
+                        Return ErrNo.BoundaryError
                     End If
                     If Not IsNumeric(szValue) Then
-                        Return -10
+                        Return ErrNo.InvalidNumber
                     End If
                     ' Unlike the address validators there is no wrap here. A result below 0, such
                     ' as 10 - 20, throws in CByte and returns -5000 instead of 246.
@@ -330,28 +330,28 @@ Partial Public Class cAssembler
             ElseIf InStr(szOperand, "+") <> 0 Then
                 Dim szSplitOperator() As String = szOperand.Split(New Char() {"+"c})
                 If szSplitOperator.Count > 2 Then
-                    Return -53
+                    Return ErrNo.SyntaxError
                 Else
                     szValue = GetOperandValue(szSplitOperator(1), bLabelIsAddress, bLabelIsReloc, sLabel, False)
                     If szValue = "~~INVALID__VAR~~" Then
-                        Return -5000
+                        Return ErrNo.BoundaryError
                     End If
                     If Not IsNumeric(szValue) Then
-                        Return -10
+                        Return ErrNo.InvalidNumber
                     End If
                     sOperand.byLOByte = CByte(sOperand.byLOByte + Val(szValue))
                 End If
             ElseIf InStr(szOperand, "/") <> 0 Then
                 Dim szSplitOperator() As String = szOperand.Split(New Char() {"/"c})
                 If szSplitOperator.Count > 2 Then
-                    Return -53
+                    Return ErrNo.SyntaxError
                 Else
                     szValue = GetOperandValue(szSplitOperator(1), bLabelIsAddress, bLabelIsReloc, sLabel, False)
                     If szValue = "~~INVALID__VAR~~" Then
-                        Return -5000
+                        Return ErrNo.BoundaryError
                     End If
                     If Not IsNumeric(szValue) Then
-                        Return -10
+                        Return ErrNo.InvalidNumber
                     End If
                     ' VB "/" gives a Double and CByte rounds to even, so a byte of 5 divided by 2
                     ' (2.5) stores 2, and 7 / 2 (3.5) stores 4. Dividing by 0 gives an infinite or
@@ -364,15 +364,15 @@ Partial Public Class cAssembler
             Return 0                    ' ** successful assignment
 
         Catch ex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -455,7 +455,7 @@ Partial Public Class cAssembler
                             ' -5000.
                             nVar = Val(szRetVal)
                         Else
-                            Return -7
+                            Return ErrNo.UnknownLabelOrSymbol
                         End If
 
                         If nVar >= 0 Then
@@ -463,7 +463,7 @@ Partial Public Class cAssembler
                             sOperand.byLOByte = CByte(nValue And 255)
                             Return nValue
                         Else
-                            Return -7
+                            Return ErrNo.UnknownLabelOrSymbol
                         End If
 
                     End If
@@ -474,15 +474,15 @@ Partial Public Class cAssembler
             Return nValue
 
         Catch ex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -556,7 +556,7 @@ Partial Public Class cAssembler
                         If szRetVal <> "VARNOTFOUND" Then     ' ** *** there was a return value, check it
                             nVar = CInt(Val(szRetVal))
                         Else
-                            Return -7
+                            Return ErrNo.UnknownLabelOrSymbol
                         End If
 
                         If nVar >= 0 Then
@@ -564,7 +564,7 @@ Partial Public Class cAssembler
                             sOperand.byLOByte = CByte((nValue And 65280) >> 8)
                             Return nValue
                         Else
-                            Return -7
+                            Return ErrNo.UnknownLabelOrSymbol
                         End If
 
                     End If
@@ -576,15 +576,15 @@ Partial Public Class cAssembler
             Return nValue
 
         Catch ex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function
@@ -614,7 +614,7 @@ Partial Public Class cAssembler
                 nCalcValue = CalcOffset(nPreviousLineAddress, nValue, 0)
                 ' A hex target out of range fails with -8 in every pass.
                 If nCalcValue = 4096 Then
-                    Return -8
+                    Return ErrNo.BranchOutOfRange
                 End If
             Else
                 szAddr = szOperand
@@ -628,7 +628,7 @@ Partial Public Class cAssembler
                         ' Decimal and label targets fail only after pass 2. Earlier passes return
                         ' 0 so that addresses still moving do not stop assembly.
                         If m_nPass > 2 Then
-                            Return -8
+                            Return ErrNo.BranchOutOfRange
                         Else
                             Return 0
                         End If
@@ -650,14 +650,14 @@ Partial Public Class cAssembler
                     ' FindLabel signals an unknown label with -1, which gives -7. This is reached
                     ' only from pass 2 on.
                     If nLabel = -1 Then
-                        Return -7
+                        Return ErrNo.UnknownLabelOrSymbol
                     End If
 
                     nValue = nLabel
                     nCalcValue = CalcOffset(nPreviousLineAddress, nValue, 0)
                     If nCalcValue = 4096 Then
                         If m_nPass > 2 Then
-                            Return -8
+                            Return ErrNo.BranchOutOfRange
                         Else
                             Return 0
                         End If
@@ -676,22 +676,22 @@ Partial Public Class cAssembler
             ' The offset must fit the single operand byte. Anything else is reported as an
             ' out-of-range branch.
             If (nCalcValue < 0) Or (nCalcValue > 255) Then
-                Return -8
+                Return ErrNo.BranchOutOfRange
             End If
 
             sOperand.byLOByte = CByte(nCalcValue)
             Return nCalcValue      ' ** successful assignment
 
         Catch ex As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ex As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
 
     End Function

@@ -75,10 +75,10 @@ Partial Public Class cAssembler
                                 If nVarValue >= 0 Then
                                     nIntOprnd = nVarValue
                                 Else
-                                    Return -7
+                                    Return ErrNo.UnknownLabelOrSymbol
                                 End If
                             Else
-                                Return -7
+                                Return ErrNo.UnknownLabelOrSymbol
                             End If
                         End If
                     Else
@@ -119,27 +119,27 @@ Partial Public Class cAssembler
 
             If nBytes = 1 Then
                 If nIntOprnd < 0 Or nIntOprnd > 255 Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 End If
                 sOperand.byLOByte = CByte(nIntOprnd)
             Else
                 If (nIntOprnd < -65535 Or nIntOprnd > 65535) Then
-                    Return -5000
+                    Return ErrNo.BoundaryError
                 End If
                 sOperand.byHIByte = CByte((nIntOprnd >> 8) And &HFF)
                 sOperand.byLOByte = CByte(nIntOprnd And &HFF)
             End If
             Return nIntOprnd
         Catch InvCastEx As InvalidCastException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch IndexOutOfRangeEx As IndexOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch ArgOutOfRangeEx As ArgumentOutOfRangeException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch FormatEx As FormatException
-            Return -5000
+            Return ErrNo.BoundaryError
         Catch OverflowEx As OverflowException
-            Return -5000
+            Return ErrNo.BoundaryError
         End Try
     End Function
     Private Function ValidValue(ByRef szValue As String, ByRef nAssemblyError As Integer) As Boolean
