@@ -387,8 +387,8 @@ Partial Public Class cAssembler
 		Else
 			' either an expression or a number...
 			szTempLine = CStr(m_oExpression.ParseExpression(szTempLine))
-			' Any parser status other than 1 clears the start address to -1 and still returns 0.
-			If m_oExpression.GetLastParserError <> 1 Then
+			' Any parser status other than NoError clears the start address to -1 and still returns 0.
+			If m_oExpression.GetLastParserError <> ExpressionParser.PARSER_ERROR.NoError Then
 				frmMain.m_nDebuggerStartAddress = -1
 				Return 0
 			ElseIf Integer.TryParse(szTempLine, nValue) Then
@@ -432,7 +432,7 @@ Partial Public Class cAssembler
 		' either an expression or a number...
 		szTempLine = CStr(m_oExpression.ParseExpression(szTempLine))
 		' A failed evaluation is skipped silently and returns 0.
-		If m_oExpression.GetLastParserError <> 1 Then
+		If m_oExpression.GetLastParserError <> ExpressionParser.PARSER_ERROR.NoError Then
 			Return 0
 		Else
 			nValue = Convert.ToInt32(szTempLine, 10)
