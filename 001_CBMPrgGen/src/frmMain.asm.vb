@@ -338,19 +338,19 @@ Partial Public Class Assembler65816
                     Dim szHighByte As String
 
                     Select Case tI.nAddrMode
-                        Case 0
+                        Case Constants.Addressmode.Immediate_8bit_mode
                             szArg = Hex(prg.m_byBuffer(nIdx + 1))
                             If szArg.Length = 1 Then szArg = "0" + szArg
                             szInst = tI.szInst + " #$" + szArg
-                        Case 22
+                        Case Constants.Addressmode.Zero_page_mode
                             szArg = Hex(prg.m_byBuffer(nIdx + 1))
                             If szArg.Length = 1 Then szArg = "0" + szArg
                             szInst = tI.szInst + " $" + szArg
-                        Case 2
+                        Case Constants.Addressmode.Zero_page_X_mode
                             szArg = Hex(prg.m_byBuffer(nIdx + 1))
                             If szArg.Length = 1 Then szArg = "0" + szArg
                             szInst = tI.szInst + " $" + szArg + ",X"
-                        Case 4
+                        Case Constants.Addressmode.Zero_page_Absolute_mode
                             ' The byte at +2 is printed before the byte at +1 because operands are
                             ' stored low byte first, so bytes 00 D4 display as $D400.
                             szLowByte = Hex(prg.m_byBuffer(nIdx + 2))
@@ -358,29 +358,29 @@ Partial Public Class Assembler65816
                             szHighByte = Hex(prg.m_byBuffer(nIdx + 1))
                             If szHighByte.Length = 1 Then szHighByte = "0" + szHighByte
                             szInst = tI.szInst + " $" + szLowByte + szHighByte
-                        Case 5
+                        Case Constants.Addressmode.Absolute_X_mode
                             szLowByte = Hex(prg.m_byBuffer(nIdx + 2))
                             If szLowByte.Length = 1 Then szLowByte = "0" + szLowByte
                             szHighByte = Hex(prg.m_byBuffer(nIdx + 1))
                             If szHighByte.Length = 1 Then szHighByte = "0" + szHighByte
                             szInst = tI.szInst + " $" + szLowByte + szHighByte + ",X"
-                        Case 6
+                        Case Constants.Addressmode.Absolute_Y_mode
                             szLowByte = Hex(prg.m_byBuffer(nIdx + 2))
                             If szLowByte.Length = 1 Then szLowByte = "0" + szLowByte
                             szHighByte = Hex(prg.m_byBuffer(nIdx + 1))
                             If szHighByte.Length = 1 Then szHighByte = "0" + szHighByte
                             szInst = tI.szInst + " $" + szLowByte + szHighByte + ",Y"
-                        Case 8
+                        Case Constants.Addressmode.Indirect_Z_page_X_mode
                             szArg = Hex(prg.m_byBuffer(nIdx + 1))
                             If szArg.Length = 1 Then szArg = "0" + szArg
                             szInst = tI.szInst + " ($" + szArg + ",X)"
-                        Case 9
+                        Case Constants.Addressmode.Indirect_Z_page_Y_mode
                             szArg = Hex(prg.m_byBuffer(nIdx + 1))
                             If szArg.Length = 1 Then szArg = "0" + szArg
                             szInst = tI.szInst + " ($" + szArg + "),Y"
-                        Case 10
+                        Case Constants.Addressmode.Accumulator_mode
                             szInst = tI.szInst
-                        Case 11
+                        Case Constants.Addressmode.Relative_mode
                             If prg.m_byBuffer(nIdx + 1) <= 128 Then
                                 ' Branch offsets count from the byte after the two-byte
                                 ' instruction. Values up to 128 go forward, so at $C000 an operand
@@ -391,15 +391,15 @@ Partial Public Class Assembler65816
                                 szArg = Hex(i - (254 - prg.m_byBuffer(nIdx + 1)))
                             End If
                             szInst = tI.szInst + " $" + szArg
-                        Case 12
+                        Case Constants.Addressmode.Implied_mode
                             szInst = tI.szInst
-                        Case 7
+                        Case Constants.Addressmode.Indirect_Absolute_mode
                             szLowByte = Hex(prg.m_byBuffer(nIdx + 2))
                             If szLowByte.Length = 1 Then szLowByte = "0" + szLowByte
                             szHighByte = Hex(prg.m_byBuffer(nIdx + 1))
                             If szHighByte.Length = 1 Then szHighByte = "0" + szHighByte
                             szInst = tI.szInst + " ($" + szLowByte + szHighByte + ")"
-                        Case 3
+                        Case Constants.Addressmode.Zero_page_Y_mode
                             szArg = Hex(prg.m_byBuffer(nIdx + 1))
                             If szArg.Length = 1 Then szArg = "0" + szArg
                             szInst = tI.szInst + " $" + szArg + ",Y"
