@@ -418,22 +418,22 @@ Partial Public Class Assembler65816
                 ' Operators are tried in the order + - * /, and the first match decides. With y=5,
                 ' "y+2" stores "7". "/" is floating-point division, so "5/2" stores "2.5".
                 If szValue.Contains("+") Then
-                    Dim vals() As String = szValue.Split(CType("+"c, Char))
+                    Dim vals() As String = szValue.Split("+"c)
                     GetVarLabelValue(Trim(vals(0)), nFirst)
                     GetVarLabelValue(Trim(vals(1)), nSecond)
                     szValue = (nFirst + nSecond).ToString()
                 ElseIf szValue.Contains("-") Then
-                    Dim vals() As String = szValue.Split(CType("-"c, Char))
+                    Dim vals() As String = szValue.Split("-"c)
                     GetVarLabelValue(Trim(vals(0)), nFirst)
                     GetVarLabelValue(Trim(vals(1)), nSecond)
                     szValue = (nFirst - nSecond).ToString()
                 ElseIf szValue.Contains("*") Then
-                    Dim vals() As String = szValue.Split(CType("*"c, Char))
+                    Dim vals() As String = szValue.Split("*"c)
                     GetVarLabelValue(Trim(vals(0)), nFirst)
                     GetVarLabelValue(Trim(vals(1)), nSecond)
                     szValue = (nFirst * nSecond).ToString()
                 ElseIf szValue.Contains("/") Then
-                    Dim vals() As String = szValue.Split(CType("/"c, Char))
+                    Dim vals() As String = szValue.Split("/"c)
                     GetVarLabelValue(Trim(vals(0)), nFirst)
                     GetVarLabelValue(Trim(vals(1)), nSecond)
                     szValue = (nFirst / nSecond).ToString()
