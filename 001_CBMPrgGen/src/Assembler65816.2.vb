@@ -45,7 +45,6 @@ Partial Public Class Assembler65816
             ' still be seen. Their result is discarded, and every such line reports NoError.
             If m_bParseLine = False Then
                 'Just check for ifdef, if, else & endif
-                Dim szTmp As String = Trim(szTempLine)
                 nLocalRet = ParseDirectives(Trim(szTempLine), bSourceLine)
                 Return AssemblerConstants.AssemblyError.NoError
             End If
@@ -126,7 +125,6 @@ Partial Public Class Assembler65816
             End If
 
             bSourceLine = True
-            Dim szTmp1 As String = Trim(szTempLine)
             ' ParseDirectives clears bSourceLine when it consumed the line as a directive. Such
             ' lines go no further.
             nLocalRet = ParseDirectives(Trim(szTempLine), bSourceLine)
@@ -242,7 +240,6 @@ Partial Public Class Assembler65816
         Dim nEqPos As Integer = InStr(szRet, "=", CompareMethod.Text)
         'Is there only whitespace between "*=" & "@="?
         If nPos <> 0 And nEqPos <> 0 And nPos < nEqPos Then 'If we have both then
-            Dim nRep As Integer = 1
             Dim szWhiteSpace As String = Mid(szRet, nPos + 1, nEqPos - nPos - 1)
             Dim bWhiteSpaceOnly As Boolean = True
             For Each achar As Char In szWhiteSpace
@@ -250,7 +247,6 @@ Partial Public Class Assembler65816
                     bWhiteSpaceOnly = False
                     Exit For
                 End If
-                nRep += 1
             Next
             If bWhiteSpaceOnly Then
                 'Rebuild the string

@@ -795,8 +795,7 @@ Partial Public Class Assembler65816
 
             ' if we start another file for processing, set error line number to 0
             Me.m_nErrLineNo = 1
-            Dim nMacroErr As Collection = New Microsoft.VisualBasic.Collection
-            nMacroErr = ExtractMacroDefinitions(m_oCurrentAssemblySource.Source)
+            Dim nMacroErr As Collection = ExtractMacroDefinitions(m_oCurrentAssemblySource.Source)
             ' Only the first recognised macro error is logged and returned, and codes other than
             ' -32, -33 and -34 are skipped. By this point the parent is already on the stack.
             If (Not nMacroErr.Count = 0) Then

@@ -115,34 +115,32 @@ Module AssemblerFunction
     ''' "bytes".
     ''' </summary>
     Public Function ContainsDirective(szLine As String) As String
-        Dim sNewLIne As String = szLine
-
-        If InStr(sNewLIne, "byte ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "byte")
-        ElseIf InStr(sNewLIne, "bytes ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "bytes")
-        ElseIf InStr(sNewLIne, "word ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "word")
-        ElseIf InStr(sNewLIne, "words ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "word")
-        ElseIf InStr(sNewLIne, "long ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "long")
-        ElseIf InStr(sNewLIne, "longs ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "longs")
-        ElseIf InStr(sNewLIne, "text ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "text")
-        ElseIf InStr(sNewLIne, "fltp ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "fltp")
-        ElseIf InStr(sNewLIne, "null ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "null")
-        ElseIf InStr(sNewLIne, "ptext ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "ptext")
-        ElseIf InStr(sNewLIne, "bits ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "bits")
-        ElseIf InStr(sNewLIne, "dcb ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "DCB")
-        ElseIf InStr(sNewLIne, "dcw ", CompareMethod.Text) > 0 Then
-            Return ProcessDirective(sNewLIne, "DCW")
+        If InStr(szLine, "byte ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "byte")
+        ElseIf InStr(szLine, "bytes ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "bytes")
+        ElseIf InStr(szLine, "word ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "word")
+        ElseIf InStr(szLine, "words ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "word")
+        ElseIf InStr(szLine, "long ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "long")
+        ElseIf InStr(szLine, "longs ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "longs")
+        ElseIf InStr(szLine, "text ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "text")
+        ElseIf InStr(szLine, "fltp ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "fltp")
+        ElseIf InStr(szLine, "null ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "null")
+        ElseIf InStr(szLine, "ptext ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "ptext")
+        ElseIf InStr(szLine, "bits ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "bits")
+        ElseIf InStr(szLine, "dcb ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "DCB")
+        ElseIf InStr(szLine, "dcw ", CompareMethod.Text) > 0 Then
+            Return ProcessDirective(szLine, "DCW")
         Else
             ' Callers compare against this marker when no keyword is found.
             Return "##NODIRECTIVES##"
@@ -150,15 +148,13 @@ Module AssemblerFunction
 
     End Function
     Public Function ProcessDirective(szLine As String, szDirective As String) As String
-        Dim s As String = szLine
-
         Try
             ' 65 to 90 are ASCII 'A' to 'Z'. On an empty line Chars(0) throws, and the catch
             ' returns the line unchanged.
             If Asc(szLine.Chars(0)) >= 65 And Asc(szLine.Chars(0)) <= 90 Then
                 szDirective = szDirective.ToUpper
             End If
-            Return s
+            Return szLine
         Catch ex As Exception
             Return szLine
         End Try

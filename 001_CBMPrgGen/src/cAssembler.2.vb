@@ -451,8 +451,6 @@ Partial Public Class cAssembler
         Dim mp As New MathParserNet.Parser
 
         Dim bFloat As Boolean = False
-        Dim sResults As List(Of Decimal) = New List(Of Decimal)
-        Dim sbResultString = New StringBuilder
         Dim nResult As Integer
 
         For n = nLow To nHigh Step nStep
@@ -492,8 +490,6 @@ Partial Public Class cAssembler
         Dim mp As New MathParserNet.Parser
 
         Dim bFloat As Boolean = False
-        Dim sResults As List(Of Decimal) = New List(Of Decimal)
-        Dim sbResultString = New StringBuilder
         Dim nResult As Integer
 
         For n = nLow To nHigh Step nStep

@@ -16,7 +16,6 @@ Partial Public Class cAssembler
         Dim szValue As String
         Dim nValue As Integer
         Dim nRelocationValue As Integer = 0
-        Dim bIsVariable As Boolean = False                        ' ** to check if operand is a variable or not
 
         Try
             ' This assumes the operand ends in a two-character index suffix such as ",X" or ",Y".

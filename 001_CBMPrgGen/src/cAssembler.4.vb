@@ -88,7 +88,6 @@ Partial Public Class cAssembler
                     End If
                 End If
             End If
-            Dim bIsOperandLabelOrVar As Boolean = m_bCanRelocateFirstOp Or m_bCanRelocateSecondOp
             ' Low byte selector: "<$1234" stores and returns $34. Both selectors bypass the size
             ' conversion and range checks below.
             If bLowByteIndicator Then

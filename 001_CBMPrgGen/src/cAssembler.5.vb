@@ -150,8 +150,7 @@ Partial Public Class cAssembler
 			' Error line numbers now count from the start of the included file.
 			m_nErrLineNo = 1
 			' Extract macro's if there are any.
-			Dim cMacroErrors As Collection = New Collection
-			cMacroErrors = ExtractMacroDefinitions(m_oCurrentAssemblySource.Source)
+			Dim cMacroErrors As Collection = ExtractMacroDefinitions(m_oCurrentAssemblySource.Source)
 			' Only the first recognised macro error is logged and returned, and the new file stays
 			' current.
 			If cMacroErrors.Count Then
@@ -497,8 +496,7 @@ Partial Public Class cAssembler
 		szTempLine = Trim(Replace(szTempLine, "incbin", "", 1, -1, CompareMethod.Text))
 
 		' Find out how many parameters we've got
-		Dim cParams As List(Of String) = New List(Of String)
-		cParams = MiscFunctions.GetIncParams(szTempLine)
+		Dim cParams As List(Of String) = MiscFunctions.GetIncParams(szTempLine)
 
 		Dim szParms() As String = cParams.ToArray
 

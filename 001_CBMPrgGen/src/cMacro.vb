@@ -130,8 +130,7 @@ Public Class cMacro
             End If
             k = k + 1
         Next
-        Dim szCode As New Collection
-        szCode = GetCode()
+        Dim szCode As Collection = GetCode()
 
         ' We have to do the following 2 steps:
         ' 1. look for cheap label

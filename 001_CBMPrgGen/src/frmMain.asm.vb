@@ -138,8 +138,7 @@ Partial Public Class Assembler65816
     End Function
     Private Function RestoreAssemblyStack() As Boolean
         If m_lAssemblyStack.Count > 0 Then
-            Dim temp As New cAssemblyFile
-            temp = m_lAssemblyStack.Pop
+            Dim temp As cAssemblyFile = m_lAssemblyStack.Pop
 
             ' Taken from the file being left, before Source is overwritten with the popped one.
             m_nBreakpointOffset = m_oCurrentAssemblySource.Size
