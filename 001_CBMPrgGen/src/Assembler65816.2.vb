@@ -279,8 +279,8 @@ Partial Public Class Assembler65816
                 'Assume it's a label, ignore it
                 Return AssemblerConstants.AssemblyError.NotAVariable
             End If
-            Dim szEg As String = Left(szTempLine, nPos - 1)
-            If FindInstruction(szEg) Then
+            Dim szFirstWord As String = Left(szTempLine, nPos - 1)
+            If FindInstruction(szFirstWord) Then
                 'Let this go through to the label parser - which will @ decode instruction
                 Return AssemblerConstants.AssemblyError.NotAVariable
             End If
@@ -357,32 +357,32 @@ Partial Public Class Assembler65816
             ' a start of 2049 and 16 bytes emitted, it gets 2065.
             Return AddLabel(szTempLine, CInt(m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize))
         End If
-        Dim szEg As String = Left(szLine, nPos - 1)
-        If FindInstruction(szEg) Then
+        Dim szFirstWord As String = Left(szLine, nPos - 1)
+        If FindInstruction(szFirstWord) Then
             Return AssemblerConstants.AssemblyError.NotAVariable    'Let this go through to the label parser - which will @ decode instruction
         End If
-        If szEg = "null" Or szEg = "ptext" Or szEg = "text" Or szEg = "byte" _
-            Or szEg = "bytes" Or szEg = "word" Or szEg = "words" Or szEg = "fltp" Or szEg = "bits" _
-            Or szEg = "DCB" Or szEg = "DCW" Or szEg = "export" Or szEg = "debug" Or szEg = "saveblock" Then
+        If szFirstWord = "null" Or szFirstWord = "ptext" Or szFirstWord = "text" Or szFirstWord = "byte" _
+            Or szFirstWord = "bytes" Or szFirstWord = "word" Or szFirstWord = "words" Or szFirstWord = "fltp" Or szFirstWord = "bits" _
+            Or szFirstWord = "DCB" Or szFirstWord = "DCW" Or szFirstWord = "export" Or szFirstWord = "debug" Or szFirstWord = "saveblock" Then
             Return AssemblerConstants.AssemblyError.NotAVariable    'Let this go through to the label parser - which will @ decode instruction
         End If
-        If IsNumeric(szEg) Then
+        If IsNumeric(szFirstWord) Then
             Return AssemblerConstants.AssemblyError.NotAVariable    'Let this go through to the label parser - which will @ decode instruction
         End If
         Dim bFound As Boolean = False
         ' FindVariable returns "" when nothing is found. A variable of the same name makes the
         ' label invalid.
-        If Not FindVariable(szEg, bFound) = "" Then
+        If Not FindVariable(szFirstWord, bFound) = "" Then
             Return AssemblerConstants.AssemblyError.InvalidVarLabel 'Just means we found a variable + label with the same name
         End If
         ' The label goes in first, then the remainder of the line is decoded as an instruction at
         ' the same address.
         Dim szNewLabel As String = Right(szLine, Len(szLine) - nPos)
 
-        If AddLabel(szEg, CInt(m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize)) <> AssemblerConstants.AssemblyError.DuplicateLabel Then
+        If AddLabel(szFirstWord, CInt(m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize)) <> AssemblerConstants.AssemblyError.DuplicateLabel Then
 
-            If szEg.StartsWith("@") = False Then
-                m_szCurrentScope = szEg
+            If szFirstWord.StartsWith("@") = False Then
+                m_szCurrentScope = szFirstWord
             End If
             'Then reparse this part of the line
             Return DecodeInstruction(szNewLabel)

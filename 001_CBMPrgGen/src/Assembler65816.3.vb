@@ -263,18 +263,18 @@ Partial Public Class Assembler65816
             ' the If without a Return and so return 0, not the character code.
             If nStringPos Then
                 'We are looking at a double-end-quoted string instead of a single-end-quoted character
-                Dim Chard As String = Mid(szOperand, nStringPos + 1, 1)
+                Dim szChar As String = Mid(szOperand, nStringPos + 1, 1)
                 ' Asc gives the code of the character in the current Windows code page. When
                 ' nothing follows the quote, Mid returns an empty string, Asc throws
                 ' ArgumentException, and the result is -5000.
-                sOperand.byLOByte = Asc(Chard)
+                sOperand.byLOByte = Asc(szChar)
             Else
                 nStringPos = InStr(szOperand, "'")
                 If nStringPos Then
                     'We are looking at a PETSCII quoted character
-                    Dim Chard As String = Mid(szOperand, nStringPos + 1, 1)
+                    Dim szChar As String = Mid(szOperand, nStringPos + 1, 1)
                     'Need to convert to CBM char
-                    sOperand.byLOByte = oCharTrans.ASCIItoCBM(Chard, False)
+                    sOperand.byLOByte = oCharTrans.ASCIItoCBM(szChar, False)
                 Else
                     nValue = GetOperand(szOperand)
                     ' -31 is an error code from GetOperand and is returned unchanged.

@@ -122,8 +122,8 @@ Public Class cKickAssembler
                     Next
 
 
-                    For Each errerl In lstErrors
-                        Dim splitStr() As String = Split(errerl, ";")
+                    For Each szErrorLine In lstErrors
+                        Dim splitStr() As String = Split(szErrorLine, ";")
                         Dim szLine As String = ""
                         Dim szFilename As String = ""
                         If splitStr(0).ToUpper = "ERROR" Then
@@ -244,7 +244,7 @@ Public Class cKickAssembler
     ''' </summary>
     Public Sub DumpC64DebuggerInfo()
         Try
-            Dim nic As New System.Text.StringBuilder
+            Dim sbDebugInfo As New System.Text.StringBuilder
             Dim szParams As String = My.Settings.cfgC64DebuggerParams
             Dim szFileName As String = ""
 
@@ -267,11 +267,11 @@ Public Class cKickAssembler
                             For Each brk In frmMain.m_cBreakpoints
                                 ' Disabled breakpoints and those with value 0 are left out.
                                 If brk.bEnabled And brk.nValue <> 0 Then
-                                    nic.AppendLine(brk.ToC64DebuggerString)
+                                    sbDebugInfo.AppendLine(brk.ToC64DebuggerString)
                                 End If
                             Next brk
-                            nic.AppendLine("")
-                            System.IO.File.WriteAllText(szFileName, nic.ToString)
+                            sbDebugInfo.AppendLine("")
+                            System.IO.File.WriteAllText(szFileName, sbDebugInfo.ToString)
                         End If
                         '=======================================================================
                     End If
@@ -283,23 +283,23 @@ Public Class cKickAssembler
 
             If szParams.ToLower.Contains("-vicesymbols") Then
                 'Create a new file
-                nic.Length = 0
+                sbDebugInfo.Length = 0
                 ' This file is written empty, because the builder was just cleared and no
                 ' breakpoint text is carried into it.
                 szFileName = frmMain.m_project.Location + "C64DebuggerSmbls.dbg"
-                System.IO.File.WriteAllText(szFileName, nic.ToString)
+                System.IO.File.WriteAllText(szFileName, sbDebugInfo.ToString)
             End If
 
             If szParams.ToLower.Contains("-watch") Then
-                nic.Length = 0
+                sbDebugInfo.Length = 0
                 If frmMain.m_lWatchList.Count > 0 Then
                     For Each watch As cWatch In frmMain.m_lWatchList
                         ' Addresses are written as at least four hex digits, so 1024 gives "0400".
-                        nic.AppendLine(watch.m_nAddress.ToString("X4") + " " + watch.m_szLabel)
+                        sbDebugInfo.AppendLine(watch.m_nAddress.ToString("X4") + " " + watch.m_szLabel)
                     Next
                 End If
                 szFileName = frmMain.m_project.Location + "C64DebuggerWatches.dbg"
-                System.IO.File.WriteAllText(szFileName, nic.ToString)
+                System.IO.File.WriteAllText(szFileName, sbDebugInfo.ToString)
             End If
         Catch ex As Exception
 

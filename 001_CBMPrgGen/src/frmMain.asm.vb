@@ -104,20 +104,20 @@ Partial Public Class Assembler65816
                     Dim nChunk As Integer = 0
 
 
-                    Dim x As String = ""
+                    Dim szParameters As String = ""
                     Dim nParams As Integer = chunks.Count
-                    If nParams = 1 Then x = "" Else x = ""
+                    If nParams = 1 Then szParameters = "" Else szParameters = ""
                     For Each elem In chunks
                         If nChunk <> 0 Then
                             ' Arguments are joined with no separator after trimming, so "MAC a, b"
                             ' yields "a,b" and spaces inside the argument list are lost.
-                            x += Trim(elem)
+                            szParameters += Trim(elem)
                         End If
                         nChunk += 1
                     Next
 
                     m_lMacroLines.Clear()
-                    nErrCode = cM.GetExpandedCode(x, m_lMacroLines, nErrCode, szLabel, m_nPass)
+                    nErrCode = cM.GetExpandedCode(szParameters, m_lMacroLines, nErrCode, szLabel, m_nPass)
                     If szLabel <> "" Then
                         ' The label goes in front of the second expanded line, padded to the label
                         ' column. This needs at least two lines in m_lMacroLines.
