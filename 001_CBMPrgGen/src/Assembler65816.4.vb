@@ -8,7 +8,7 @@ Partial Public Class Assembler65816
     Private Function ValidIndirectXorYOperand65816(ByVal szOperand As String, ByVal nBytes As Integer, ByRef sOperand As Constants.tOperand24) As Integer
         Dim nTmp As Integer
         Dim nValue As Integer
-        Dim nContent As String
+        Dim szContent As String
         Dim szVar As String
 
         ' Any parse or conversion failure, such as a hex value too large for Int32, ends in
@@ -19,20 +19,20 @@ Partial Public Class Assembler65816
             szOperand = Left(szOperand, szOperand.Length - 2)
             If szOperand.StartsWith("$") Then
                 'Hex-Zahl 
-                nContent = szOperand.Remove(0, 1)
-                nValue = Convert.ToInt32(nContent, 16)
+                szContent = szOperand.Remove(0, 1)
+                nValue = Convert.ToInt32(szContent, 16)
             Else
-                nContent = szOperand
-                If IsNumeric(nContent) Then
+                szContent = szOperand
+                If IsNumeric(szContent) Then
                     'Dezimal-Zahl 
-                    nValue = CInt(nContent)
+                    nValue = CInt(szContent)
                 Else
                     ' A negative result from FindLabel means no label of that name.
-                    nTmp = FindLabel(nContent)
+                    nTmp = FindLabel(szContent)
                     If nTmp >= 0 Then
                         nValue = nTmp
                     Else
-                        szVar = FindVariable(nContent, False)
+                        szVar = FindVariable(szContent, False)
                         ' An unknown variable resolves to 0 and is accepted. The
                         ' UnknownLabelOrSymbol branch is reached only for a variable whose value
                         ' is negative.
@@ -90,7 +90,7 @@ Partial Public Class Assembler65816
     Private Function ValidIndirectXorYOperand(ByVal szOperand As String, ByVal nBytes As Integer, ByRef sOperand As Constants.tOperand24) As Integer
         Dim nTmp As Integer
         Dim nValue As Integer
-        Dim nContent As String
+        Dim szContent As String
         Dim szVar As String
 
         Try
@@ -102,19 +102,19 @@ Partial Public Class Assembler65816
 
             If szOperand.StartsWith("$") Then
                 'Hex-Zahl 
-                nContent = szOperand.Remove(0, 1)
-                nValue = Convert.ToInt32(nContent, 16)
+                szContent = szOperand.Remove(0, 1)
+                nValue = Convert.ToInt32(szContent, 16)
             Else
-                nContent = szOperand
-                If IsNumeric(nContent) Then
+                szContent = szOperand
+                If IsNumeric(szContent) Then
                     'Dezimal-Zahl 
-                    nValue = CInt(nContent)
+                    nValue = CInt(szContent)
                 Else
-                    nTmp = FindLabel(nContent)
+                    nTmp = FindLabel(szContent)
                     If nTmp >= 0 Then
                         nValue = nTmp
                     Else
-                        szVar = FindVariable(nContent, False)
+                        szVar = FindVariable(szContent, False)
                         If szVar <> "VARNOTFOUND" Then
                             nTmp = CInt(Val(szVar))
                         Else
@@ -207,11 +207,11 @@ Partial Public Class Assembler65816
                 ' Operators are tested in the order *, -, +, / and only the first one found is
                 ' applied. A second occurrence of it is a syntax error. Only the right-hand part
                 ' is evaluated, because the left part is the character already converted above.
-                Dim nParts As String() = szOperand.Split("*")
-                If nParts.Count > 2 Then
+                Dim szParts As String() = szOperand.Split("*")
+                If szParts.Count > 2 Then
                     Return ErrNo.SyntaxError
                 End If
-                szValue = GetOperandValue(nParts(1), bIsWord, bIsByte, szTmp)
+                szValue = GetOperandValue(szParts(1), bIsWord, bIsByte, szTmp)
                 ' This marker from GetOperandValue maps to BoundaryError.
                 If szValue = "~~INVALID__VAR~~" Then
                     Return ErrNo.BoundaryError
@@ -223,11 +223,11 @@ Partial Public Class Assembler65816
 
             ElseIf InStr(szOperand, "-") <> 0 Then
 
-                Dim nParts As String() = szOperand.Split("-")
-                If nParts.Count > 2 Then
+                Dim szParts As String() = szOperand.Split("-")
+                If szParts.Count > 2 Then
                     Return ErrNo.SyntaxError
                 End If
-                szValue = GetOperandValue(nParts(1), bIsWord, bIsByte, szTmp)
+                szValue = GetOperandValue(szParts(1), bIsWord, bIsByte, szTmp)
                 If szValue = "~~INVALID__VAR~~" Then
                     Return ErrNo.BoundaryError
                 End If
@@ -238,11 +238,11 @@ Partial Public Class Assembler65816
 
             ElseIf InStr(szOperand, "+") <> 0 Then
 
-                Dim nParts As String() = szOperand.Split("+")
-                If nParts.Count > 2 Then
+                Dim szParts As String() = szOperand.Split("+")
+                If szParts.Count > 2 Then
                     Return ErrNo.SyntaxError
                 End If
-                szValue = GetOperandValue(nParts(1), bIsWord, bIsByte, szTmp)
+                szValue = GetOperandValue(szParts(1), bIsWord, bIsByte, szTmp)
                 If szValue = "~~INVALID__VAR~~" Then
                     Return ErrNo.BoundaryError
                 End If
@@ -253,11 +253,11 @@ Partial Public Class Assembler65816
 
             ElseIf InStr(szOperand, "/") <> 0 Then
 
-                Dim nParts As String() = szOperand.Split("/")
-                If nParts.Count > 2 Then
+                Dim szParts As String() = szOperand.Split("/")
+                If szParts.Count > 2 Then
                     Return ErrNo.SyntaxError
                 End If
-                szValue = GetOperandValue(nParts(1), bIsWord, bIsByte, szTmp)
+                szValue = GetOperandValue(szParts(1), bIsWord, bIsByte, szTmp)
                 If szValue = "~~INVALID__VAR~~" Then
                     Return ErrNo.BoundaryError
                 End If
@@ -286,7 +286,7 @@ Partial Public Class Assembler65816
     Private Function ValidImmediateLOOperand(ByVal szOperand As String, ByRef sOperand As Constants.tOperand24) As Integer
 
         Dim nValue As Integer
-        Dim nContent As String
+        Dim szContent As String
         Dim nTmp As Integer
         Dim szVar As String
 
@@ -300,33 +300,33 @@ Partial Public Class Assembler65816
 
             If szOperand.StartsWith("$") Then
                 'Hexzahl 
-                nContent = szOperand.Remove(0, 1)
-                nValue = Convert.ToInt32(nContent, 16)
+                szContent = szOperand.Remove(0, 1)
+                nValue = Convert.ToInt32(szContent, 16)
                 ' Only bits 0-7 are kept, so $1234 gives $34. The high byte is cleared.
                 sOperand.byLOByte = nValue And 255
                 sOperand.byHIByte = 0
             Else
-                nContent = szOperand
-                If IsNumeric(nContent) Then
+                szContent = szOperand
+                If IsNumeric(szContent) Then
                     'Dezimal-Zahl 
-                    nValue = CInt(nContent)
+                    nValue = CInt(szContent)
                     ' This path sets only the low byte, and byHIByte keeps whatever the caller
                     ' passed in.
                     sOperand.byLOByte = nValue And 255
                 Else
                     If m_nPass >= 2 Then
-                        If nContent.Chars(0) = "#" Then
-                            nContent = Right(nContent, Len(nContent) - 1)
+                        If szContent.Chars(0) = "#" Then
+                            szContent = Right(szContent, Len(szContent) - 1)
                         End If
-                        If IsNumeric(nContent) Then
+                        If IsNumeric(szContent) Then
                             'Dezimal-Zahl 
-                            nValue = CInt(nContent)
+                            nValue = CInt(szContent)
                         Else
-                            nTmp = FindLabel(nContent)
+                            nTmp = FindLabel(szContent)
                             If nTmp >= 0 Then
                                 sOperand.byLOByte = nTmp And 255
                             Else
-                                szVar = FindVariable(nContent, False)
+                                szVar = FindVariable(szContent, False)
                                 If szVar <> "VARNOTFOUND" Then
                                     nTmp = CInt(Val(szVar))
                                 Else
@@ -368,7 +368,7 @@ Partial Public Class Assembler65816
     Private Function ValidImmediateHIOperand(ByVal szOperand As String, ByRef sOperand As Constants.tOperand24) As Integer
 
         Dim nValue As Integer
-        Dim nContent As String
+        Dim szContent As String
         Dim nTmp As Integer
         Dim szVar As String
 
@@ -381,32 +381,32 @@ Partial Public Class Assembler65816
 
             If szOperand.StartsWith("$") Then
                 'Hexzahl
-                nContent = szOperand.Remove(0, 1)
-                nValue = Convert.ToInt32(nContent, 16)
+                szContent = szOperand.Remove(0, 1)
+                nValue = Convert.ToInt32(szContent, 16)
                 ' Bits 8-15 are moved down, so $1234 gives $12. The result goes into byLOByte
                 ' because an immediate operand is one byte.
                 sOperand.byLOByte = (nValue And 65280) >> 8
                 sOperand.byHIByte = 0
             Else
-                nContent = szOperand
-                If IsNumeric(nContent) Then
+                szContent = szOperand
+                If IsNumeric(szContent) Then
                     'Dezimal-Zahl 
-                    nValue = CInt(nContent)
+                    nValue = CInt(szContent)
                     sOperand.byLOByte = (nValue And 65280) >> 8
                 Else
                     If m_nPass >= 2 Then
-                        If nContent.Chars(0) = "#" Then
-                            nContent = Right(nContent, Len(nContent) - 1)
+                        If szContent.Chars(0) = "#" Then
+                            szContent = Right(szContent, Len(szContent) - 1)
                         End If
-                        If IsNumeric(nContent) Then
+                        If IsNumeric(szContent) Then
                             'Dezimal-Zahl 
-                            nValue = CInt(nContent)
+                            nValue = CInt(szContent)
                         Else
-                            nTmp = FindLabel(nContent)
+                            nTmp = FindLabel(szContent)
                             If nTmp >= 0 Then
                                 sOperand.byLOByte = (nTmp And 65280) >> 8
                             Else
-                                szVar = FindVariable(nContent, False)
+                                szVar = FindVariable(szContent, False)
                                 If szVar <> "VARNOTFOUND" Then
                                     nTmp = CInt(Val(szVar))
                                 Else
@@ -451,7 +451,7 @@ Partial Public Class Assembler65816
     ''' </summary>
     Private Function ValidPEROperand(ByVal szOperand As String, ByVal nBytes As Integer, ByRef sOperand As Constants.tOperand24) As Integer
 
-        Dim nContent As String
+        Dim szContent As String
         Dim nOffsetInBytes As Integer
         Dim nSourceAddress As Integer = 0
         Dim nDestinationAddress As Integer = 0
@@ -460,22 +460,22 @@ Partial Public Class Assembler65816
 
             If szOperand.StartsWith("$") Then
                 'Hex-Zahl
-                nContent = szOperand.Replace("$", "")
+                szContent = szOperand.Replace("$", "")
                 ' The source is the current location: the program's start address plus the bytes
                 ' emitted so far.
                 nSourceAddress = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize
-                nDestinationAddress = Convert.ToInt32(nContent, 16)
+                nDestinationAddress = Convert.ToInt32(szContent, 16)
             Else
-                nContent = szOperand
-                If IsNumeric(nContent) Then
+                szContent = szOperand
+                If IsNumeric(szContent) Then
                     'Dezimal-Zahl 
                     nSourceAddress = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize
-                    nDestinationAddress = CInt(nContent)
+                    nDestinationAddress = CInt(szContent)
                 Else
                     If m_nPass >= 2 Then
                         ' The source address is the current location; the destination is looked up as a label.
                         nSourceAddress = m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize
-                        nDestinationAddress = FindLabel(nContent)
+                        nDestinationAddress = FindLabel(szContent)
                         If nDestinationAddress >= 0 Then
                         Else
                             Return ErrNo.UnknownLabelOrSymbol

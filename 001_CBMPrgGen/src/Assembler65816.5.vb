@@ -480,7 +480,7 @@ ValidateValue:
     End Function
 
     Private Function ExtractMacroDefinitions(ByRef szLines() As String) As Collection
-        Dim bEndMacro As Boolean = False
+        Dim bInMacro As Boolean = False
         Dim bMacroCompleted As Boolean = False
         Dim cMacroErrors As New Collection
         Dim nLineNo As Integer = 1
@@ -520,8 +520,8 @@ ValidateValue:
                 If ocLine.StartsWith("##") Then
                     szFile = Replace(ocLine, "##", "", 1, -1, CompareMethod.Text)
                     Dim nPos As Integer = InStr(szFile, "}", CompareMethod.Text)
-                    Dim szComment As String = Left(szFile, nPos)
-                    szFile = szFile.Replace(szComment, "")
+                    Dim szRemove As String = Left(szFile, nPos)
+                    szFile = szFile.Replace(szRemove, "")
                 End If
 
                 Dim bDefmFound As Boolean = ocLine.StartsWith("defm", StringComparison.InvariantCultureIgnoreCase)
@@ -560,10 +560,10 @@ ValidateValue:
                         End If
                     End If
 
-                    bEndMacro = True
+                    bInMacro = True
                     nStartLine = nLineNo
                     macro1.NameLineNumber = nStartLine
-                ElseIf bEndMacro And Not ocLine.Trim.StartsWith("endm", StringComparison.InvariantCultureIgnoreCase) Then
+                ElseIf bInMacro And Not ocLine.Trim.StartsWith("endm", StringComparison.InvariantCultureIgnoreCase) Then
                     macro1.AddCode(ocLine)
                 End If
 
@@ -584,7 +584,7 @@ ValidateValue:
 
                     bMacroCompleted = True
                     bMacroStarted = False
-                    bEndMacro = False
+                    bInMacro = False
                 End If
 
                 nLineNo += 1

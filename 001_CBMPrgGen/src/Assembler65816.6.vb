@@ -795,11 +795,11 @@ Partial Public Class Assembler65816
 
             ' if we start another file for processing, set error line number to 0
             Me.m_nErrLineNo = 1
-            Dim nMacroErr As Collection = ExtractMacroDefinitions(m_oCurrentAssemblySource.Source)
+            Dim cMacroErrors As Collection = ExtractMacroDefinitions(m_oCurrentAssemblySource.Source)
             ' Only the first recognised macro error is logged and returned, and codes other than
             ' -32, -33 and -34 are skipped. By this point the parent is already on the stack.
-            If (Not nMacroErr.Count = 0) Then
-                For Each error_loop As cMacroError In nMacroErr
+            If (Not cMacroErrors.Count = 0) Then
+                For Each error_loop As cMacroError In cMacroErrors
 
                     Select Case error_loop.m_nError
 

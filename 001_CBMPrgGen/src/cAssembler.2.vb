@@ -539,9 +539,9 @@ Partial Public Class cAssembler
                 If InStr(isbyte, "+") > 0 Or InStr(isbyte, "-") > 0 Or InStr(isbyte, "/") > 0 Or InStr(isbyte, "*") > 0 Then
 
                     Dim nIdx As Integer
-                    Dim nElements(0 To 1) As String
-                    nElements(0) = ""
-                    nElements(1) = ""
+                    Dim szElements(0 To 1) As String
+                    szElements(0) = ""
+                    szElements(1) = ""
 
                     If InStr(isbyte, "+") > 0 Then
                         Return AssemblyError.FuncArgCountError
@@ -553,15 +553,15 @@ Partial Public Class cAssembler
 
                     If InStr(isbyte, "*") > 0 Then
                         ' With more than one "*", only the first two parts are used.
-                        nElements = Split(isbyte, "*")
+                        szElements = Split(isbyte, "*")
                     End If
 
                     If InStr(isbyte, "/") > 0 Then
                         Return AssemblyError.FuncArgCountError
                     End If
 
-                    Dim szNum As String = nElements(0)
-                    Dim szByte As String = nElements(1)
+                    Dim szNum As String = szElements(0)
+                    Dim szByte As String = szElements(1)
 
                     If szNum = "" Or szByte = "" Then
                         Return AssemblyError.ArgumentError

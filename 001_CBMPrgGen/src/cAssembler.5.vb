@@ -561,8 +561,8 @@ Partial Public Class cAssembler
 		If nFileStartIndex + nFileLength > nFileSize Then
 			Return -25
 		End If
-		Dim nFileStream As New FileStream(szFilename, FileMode.Open, FileAccess.Read)
-		Dim nBinaryFileReader As New BinaryReader(nFileStream)
+		Dim oFileStream As New FileStream(szFilename, FileMode.Open, FileAccess.Read)
+		Dim oBinaryFileReader As New BinaryReader(oFileStream)
 		Dim blnFoundEOF As Boolean = True
 		' Now read in the binary data from the file
 		Try
@@ -570,7 +570,7 @@ Partial Public Class cAssembler
 			Dim nLoop As Integer
 			' Need to check this start address against the length of the file...
 			For nLoop = 0 To nFileStartIndex - 1
-				nBinaryFileReader.ReadByte()
+				oBinaryFileReader.ReadByte()
 			Next
 
 			nLoop = 0
@@ -578,15 +578,15 @@ Partial Public Class cAssembler
 			' where the EndOfStreamException ends the loop.
 			If nFileLength = 0 Then nFileLength = 70000 ' If nFileLength = 0 the use all data
 			Do While blnFoundEOF And nLoop < nFileLength
-				Push(nBinaryFileReader.ReadByte, True)
+				Push(oBinaryFileReader.ReadByte, True)
 				nLoop = nLoop + 1
 			Loop
 		Catch e As EndOfStreamException
 			blnFoundEOF = False
 		End Try
 
-		nBinaryFileReader.Close()
-		nFileStream.Close()
+		oBinaryFileReader.Close()
+		oFileStream.Close()
 
 		Return 0
 	End Function

@@ -136,13 +136,13 @@ Public Class cMacro
         ' 1. look for cheap label
         ' 2. do the paramters replacement
 
-        Dim szCodeLine1 As String
+        Dim szUniqueName As String
         Dim nCodeline As Integer
         Dim szCheapLabels As New Collection
         Dim myCheapLabel As cCheapLabel
-        Dim szCodeCopy As String
+        Dim szReplaceLabel As String
 
-        szCodeLine1 = m_szUniqueName
+        szUniqueName = m_szUniqueName
         For Each szCodeLine As String In szCode
             ' Tabs become spaces and runs of spaces collapse, so Split puts a label in element 0
             ' and an indented line yields an empty element 0.
@@ -162,15 +162,15 @@ Public Class cMacro
 
                                     ' Example: "@loop" with label ID 42 becomes "~~~loop{00042}".
                                     If szLineArray(0).StartsWith("@") Then
-                                        szCodeCopy = szLineArray(0) & "{" & CBMPrgGen.frmMain.GetLabelID.ToString("d5") & "}"
-                                        szCodeCopy = szCodeCopy.Replace("@", "~~~")
-                                        szCheapLabels.Add(New cCheapLabel(szCodeLine1, szLineArray(0), szCodeCopy))
+                                        szReplaceLabel = szLineArray(0) & "{" & CBMPrgGen.frmMain.GetLabelID.ToString("d5") & "}"
+                                        szReplaceLabel = szReplaceLabel.Replace("@", "~~~")
+                                        szCheapLabels.Add(New cCheapLabel(szUniqueName, szLineArray(0), szReplaceLabel))
                                     Else
                                         ' A label renamed by an earlier expansion drops its
                                         ' 7-character "{nnnnn}" suffix and takes the current ID.
                                         If szLineArray(0).StartsWith("~~~") Then
-                                            szCodeCopy = Left(szLineArray(0), Len(szLineArray(0)) - 7) & "{" & CBMPrgGen.frmMain.GetLabelID.ToString("d5") & "}"
-                                            szCheapLabels.Add(New cCheapLabel(szCodeLine1, szLineArray(0), szCodeCopy))
+                                            szReplaceLabel = Left(szLineArray(0), Len(szLineArray(0)) - 7) & "{" & CBMPrgGen.frmMain.GetLabelID.ToString("d5") & "}"
+                                            szCheapLabels.Add(New cCheapLabel(szUniqueName, szLineArray(0), szReplaceLabel))
                                         End If
 
                                     End If
