@@ -335,7 +335,7 @@ Partial Public Class Assembler65816
             Dim nDestAdd As Integer = 0
             Dim sVal1 As String = Trim(szAddresses(0))
             Dim sVal2 As String = Trim(szAddresses(1))
-            Dim nDown As Integer
+            Dim nSrcFound As Integer
             If sVal1.StartsWith("$") Then
                 sVal1 = sVal1.Remove(0, 1)
                 nSrcAdd = Convert.ToInt32(sVal1, 16)
@@ -348,21 +348,21 @@ Partial Public Class Assembler65816
                         ' Labels are tried first, and FindLabel signals a miss with a negative
                         ' result. The name is then looked up as a variable, and an unknown
                         ' name resolves to 0 rather than an error.
-                        nDown = FindLabel(sLabelOrVar)
-                        If nDown >= 0 Then
-                            nSrcAdd = nDown
+                        nSrcFound = FindLabel(sLabelOrVar)
+                        If nSrcFound >= 0 Then
+                            nSrcAdd = nSrcFound
                         Else
                             Dim bTempBool As Boolean = False
                             Dim sRet As String = FindVariable(sLabelOrVar, bTempBool)
                             ' FindVariable reports a miss with the text "VARNOTFOUND". Any
                             ' other text is read with Val, so a non-numeric value gives 0.
                             If sRet <> "VARNOTFOUND" Then
-                                nDown = Val(sRet)
+                                nSrcFound = Val(sRet)
                             Else
-                                nDown = 0
+                                nSrcFound = 0
                             End If
-                            If nDown >= 0 Then
-                                nSrcAdd = nDown
+                            If nSrcFound >= 0 Then
+                                nSrcAdd = nSrcFound
                             Else
                                 Return ErrNo.UnknownLabelOrSymbol
                             End If
@@ -387,19 +387,19 @@ Partial Public Class Assembler65816
                     nDestAdd = CInt(sLabelOrVar)
                 Else
                     If m_nPass > 1 Then
-                        Dim nDestDown As Integer = FindLabel(sLabelOrVar)
-                        If nDestDown >= 0 Then
-                            nDestAdd = nDestDown
+                        Dim nDestFound As Integer = FindLabel(sLabelOrVar)
+                        If nDestFound >= 0 Then
+                            nDestAdd = nDestFound
                         Else
                             Dim bTempBool As Boolean = False
                             Dim sRet As String = FindVariable(sLabelOrVar, bTempBool)
                             If sRet <> "VARNOTFOUND" Then
-                                nDestDown = Val(sRet)
+                                nDestFound = Val(sRet)
                             Else
-                                nDestDown = 0
+                                nDestFound = 0
                             End If
-                            If nDestDown >= 0 Then
-                                nDestAdd = nDestDown
+                            If nDestFound >= 0 Then
+                                nDestAdd = nDestFound
                             Else
                                 Return ErrNo.UnknownLabelOrSymbol
                             End If
@@ -492,19 +492,19 @@ Partial Public Class Assembler65816
                     nValue = CInt(sLabelOrVar)
                 Else
                     If m_nPass > 1 Then
-                        Dim nDown As Integer = FindLabel(sLabelOrVar)
-                        If nDown >= 0 Then
-                            nValue = nDown
+                        Dim nFound As Integer = FindLabel(sLabelOrVar)
+                        If nFound >= 0 Then
+                            nValue = nFound
                         Else
                             Dim bTempBool As Boolean = False
                             Dim sRet As String = FindVariable(sLabelOrVar, bTempBool)
                             If sRet <> "VARNOTFOUND" Then
-                                nDown = Val(sRet)
+                                nFound = Val(sRet)
                             Else
-                                nDown = 0
+                                nFound = 0
                             End If
-                            If nDown >= 0 Then
-                                nValue = nDown
+                            If nFound >= 0 Then
+                                nValue = nFound
                             Else
                                 Return ErrNo.UnknownLabelOrSymbol
                             End If
