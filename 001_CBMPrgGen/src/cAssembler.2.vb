@@ -215,7 +215,7 @@ Partial Public Class cAssembler
             Return AssemblyError.NoError
         End If
 
-        Dim bImmediate As Boolean = False
+        Dim bParenthesised As Boolean = False
 
         ' Every parenthesis is removed so a bare name can match a variable or label below, and
         ' they are put back at the end: "(ptr)" becomes "(4096)". Only whole-argument matches are
@@ -223,7 +223,7 @@ Partial Public Class cAssembler
         If szArgument.StartsWith("(") Then
             szArgument = szArgument.Replace("(", "")
             szArgument = szArgument.Replace(")", "")
-            bImmediate = True
+            bParenthesised = True
         End If
 
         Dim bHasBNConst As Boolean = False
@@ -268,7 +268,7 @@ Partial Public Class cAssembler
             Next
         End If
 
-        If bImmediate = True Then
+        If bParenthesised = True Then
             szArgument = "(" & szArgument & ")"
         End If
 
@@ -526,56 +526,56 @@ Partial Public Class cAssembler
         Next
 
         '' data can be symbol or numeric
-        For Each isbyte As String In params
+        For Each szParam As String In params
 
-            If IsNumeric(isbyte) Then
-                Dim nByte As Integer = Val(isbyte)
+            If IsNumeric(szParam) Then
+                Dim nByte As Integer = Val(szParam)
 
                 For m = 1 To nByte
                     Push(0, False)
                 Next
 
             Else
-                If InStr(isbyte, "+") > 0 Or InStr(isbyte, "-") > 0 Or InStr(isbyte, "/") > 0 Or InStr(isbyte, "*") > 0 Then
+                If InStr(szParam, "+") > 0 Or InStr(szParam, "-") > 0 Or InStr(szParam, "/") > 0 Or InStr(szParam, "*") > 0 Then
 
                     Dim nIdx As Integer
                     Dim szElements(0 To 1) As String
                     szElements(0) = ""
                     szElements(1) = ""
 
-                    If InStr(isbyte, "+") > 0 Then
+                    If InStr(szParam, "+") > 0 Then
                         Return AssemblyError.FuncArgCountError
                     End If
 
-                    If InStr(isbyte, "-") > 0 Then
+                    If InStr(szParam, "-") > 0 Then
                         Return AssemblyError.FuncArgCountError
                     End If
 
-                    If InStr(isbyte, "*") > 0 Then
+                    If InStr(szParam, "*") > 0 Then
                         ' With more than one "*", only the first two parts are used.
-                        szElements = Split(isbyte, "*")
+                        szElements = Split(szParam, "*")
                     End If
 
-                    If InStr(isbyte, "/") > 0 Then
+                    If InStr(szParam, "/") > 0 Then
                         Return AssemblyError.FuncArgCountError
                     End If
 
-                    Dim szNum As String = szElements(0)
-                    Dim szByte As String = szElements(1)
+                    Dim szValue As String = szElements(0)
+                    Dim szCount As String = szElements(1)
 
-                    If szNum = "" Or szByte = "" Then
+                    If szValue = "" Or szCount = "" Then
                         Return AssemblyError.ArgumentError
                     End If
 
                     Dim nByte As Integer = 0
                     Dim nNum As Integer = 0
 
-                    If GetVarLabelValue(szNum, nByte) = False Then
-                        nByte = GetValueWithBase(szNum)
+                    If GetVarLabelValue(szValue, nByte) = False Then
+                        nByte = GetValueWithBase(szValue)
                     End If
 
-                    If GetVarLabelValue(szByte, nNum) = False Then
-                        nNum = GetValueWithBase(szByte)
+                    If GetVarLabelValue(szCount, nNum) = False Then
+                        nNum = GetValueWithBase(szCount)
                     End If
 
                     For m = 1 To nNum
@@ -585,8 +585,8 @@ Partial Public Class cAssembler
                 Else
                     Dim nByte As Integer = 0
 
-                    If GetVarLabelValue(isbyte, nByte) = False Then
-                        nByte = GetValueWithBase(isbyte)
+                    If GetVarLabelValue(szParam, nByte) = False Then
+                        nByte = GetValueWithBase(szParam)
                     End If
 
                     For m = 1 To nByte
