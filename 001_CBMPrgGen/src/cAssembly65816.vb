@@ -12,7 +12,6 @@ Partial Public Class Assembler65816
     ''' </summary>
     Private Function ParseLONGA(ByVal szTempLine As String) As Integer
         Dim nIndex As Integer
-        Dim nReturnCode As Integer
         Dim nPC As Integer
 
         nIndex = InStr(szTempLine, ";", CompareMethod.Text)
@@ -31,8 +30,7 @@ Partial Public Class Assembler65816
                 m_bLongAActive = False
             End If
         Else
-            nReturnCode = -56
-            Return nReturnCode
+            Return -56
         End If
         ' The switch takes effect at the next byte to be emitted. For example, start $2000 with
         ' $10 bytes already assembled gives $2010.
@@ -52,7 +50,6 @@ Partial Public Class Assembler65816
     ''' </summary>
     Private Function ParseZPOpt(ByVal szTempLine As String) As Integer
         Dim nIndex As Integer
-        Dim nReturnCode As Integer
 
         nIndex = InStr(szTempLine, ";", CompareMethod.Text)
         If nIndex <> 0 Then
@@ -68,8 +65,7 @@ Partial Public Class Assembler65816
                 m_bOptimiseZP = False
             End If
         Else
-            nReturnCode = -48
-            Return nReturnCode
+            Return -48
         End If
         Return 0
     End Function
@@ -80,7 +76,6 @@ Partial Public Class Assembler65816
     ''' </summary>
     Private Function ParseNoWarn(ByVal szTempLine As String) As Integer
         Dim nIndex As Integer
-        Dim nReturnCode As Integer
 
         nIndex = InStr(szTempLine, ";", CompareMethod.Text)
         If nIndex <> 0 Then
@@ -96,8 +91,7 @@ Partial Public Class Assembler65816
                 frmMain.m_bWarnings = False
             End If
         Else
-            nReturnCode = -50
-            Return nReturnCode
+            Return -50
         End If
         Return 0
     End Function
@@ -106,7 +100,6 @@ Partial Public Class Assembler65816
     ''' for a missing file, -25 for a bad range and -26 when the data would pass MAX_ADDRESS.
     ''' </summary>
     Private Function ParseIncBin(ByVal szTempLine As String) As Integer
-        Dim nReturnCode As Integer
         Dim nIndex As Integer
         Dim szFilename As String = ""
         Dim i As Integer = 0
@@ -115,8 +108,7 @@ Partial Public Class Assembler65816
 
         'Needs to start with a PROGRAM directive
         If Not m_bGotStartAddress Then
-            nReturnCode = -6
-            Return nReturnCode
+            Return -6
         End If
 
         'Remove any comments
@@ -130,8 +122,7 @@ Partial Public Class Assembler65816
         Dim slines() As String = (szTempLine).Split(CChar(","))
 
         If (slines.GetUpperBound(0) + 1) = 0 Then
-            nReturnCode = -25
-            Return nReturnCode
+            Return -25
         End If
 
         'Extract file to be included
@@ -154,8 +145,7 @@ Partial Public Class Assembler65816
 
 
             If Not System.IO.File.Exists(szFilename) Then
-                nReturnCode = -24
-                Return nReturnCode
+                Return -24
             End If
 
             ' One extra argument is a byte offset into the file, and a second adds a byte count. A
@@ -178,22 +168,18 @@ Partial Public Class Assembler65816
             ' The 65816 addresses 24 bits, so the current end of program plus the bytes to include
             ' must stay within $FFFFFF.
             If (m_cPrograms(m_nCurrentPrg).m_nStartAddress + m_cPrograms(m_nCurrentPrg).m_nSize + nLength) > MAX_ADDRESS Then
-                nReturnCode = -26
-                Return nReturnCode
+                Return -26
             End If
 
             If nStartAddress < 0 Or nEndAddress < 0 Then
-                nReturnCode = -25
-                Return nReturnCode
+                Return -25
             End If
             If nStartAddress > nFileLength Or nEndAddress > nFileLength Then
-                nReturnCode = -25
-                Return nReturnCode
+                Return -25
             End If
 
             If nStartAddress + nEndAddress > nFileLength Then
-                nReturnCode = -25
-                Return nReturnCode
+                Return -25
             End If
 
             Dim fs As New System.IO.FileStream(szFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read)

@@ -105,8 +105,6 @@ Partial Public Class Assembler65816
 
 
                     Dim szParameters As String = ""
-                    Dim nParams As Integer = chunks.Count
-                    If nParams = 1 Then szParameters = "" Else szParameters = ""
                     For Each elem In chunks
                         If nChunk <> 0 Then
                             ' Arguments are joined with no separator after trimming, so "MAC a, b"
