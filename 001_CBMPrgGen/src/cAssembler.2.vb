@@ -538,7 +538,6 @@ Partial Public Class cAssembler
             Else
                 If InStr(szParam, "+") > 0 Or InStr(szParam, "-") > 0 Or InStr(szParam, "/") > 0 Or InStr(szParam, "*") > 0 Then
 
-                    Dim nIdx As Integer
                     Dim szElements(0 To 1) As String
                     szElements(0) = ""
                     szElements(1) = ""
@@ -612,7 +611,6 @@ Partial Public Class cAssembler
         Dim bLBrace As Boolean = False
         Dim bRBrace As Boolean = False
         Dim bModifier As Boolean = False
-        Dim szOutString As String
         Dim nCodeCount As Integer = 1
         Dim szCount As String = ""
         Dim szCtrlStar As String = ""

@@ -598,7 +598,6 @@ Partial Public Class cAssembler
                                           ByVal nReloc As Integer) As Integer
 
         Dim szAddr As String
-        Dim nAddr As Integer
         Dim nValue As Integer = 0
         Dim nCalcValue As Integer = 0
         Dim nPreviousLineAddress As Integer = 0
