@@ -291,7 +291,7 @@ Partial Public Class DlgConfig
             Dim cEmu As System.Collections.Specialized.StringCollection = DebugEventHandler.GetEmulatorSettings(EmuTarget(nEmu))
             stTargetEmuParams(nEmu).EmuNameAndPath = SettingItem(cEmu, Constants.EmuSettings.EmuNameAndPath)
             stTargetEmuParams(nEmu).EmuAutoPrgAndPath = SettingItem(cEmu, Constants.EmuSettings.EmuAutoPrgAndPath)
-            stTargetEmuParams(nEmu).cx = SettingItem(cEmu, Constants.EmuSettings.EmuParams)
+            stTargetEmuParams(nEmu).EmuParameters = SettingItem(cEmu, Constants.EmuSettings.EmuParams)
             stTargetEmuParams(nEmu).EmuCloseIfRunning = SettingItem(cEmu, Constants.EmuSettings.EmuCloseIfRunniing)
             stTargetEmuParams(nEmu).EmuWaitBeforeLaunch = SettingItem(cEmu, Constants.EmuSettings.EmuWaitBeforeLaunch)
             stTargetEmuParams(nEmu).bValid = True
@@ -492,7 +492,7 @@ Partial Public Class DlgConfig
         For nEmu As Integer = emuC64 To emuX16
             Dim cEmu As System.Collections.Specialized.StringCollection = DebugEventHandler.GetEmulatorSettings(EmuTarget(nEmu))
             cEmu.Clear()
-            cEmu.AddRange({stTargetEmuParams(nEmu).EmuNameAndPath, stTargetEmuParams(nEmu).EmuAutoPrgAndPath, stTargetEmuParams(nEmu).cx,
+            cEmu.AddRange({stTargetEmuParams(nEmu).EmuNameAndPath, stTargetEmuParams(nEmu).EmuAutoPrgAndPath, stTargetEmuParams(nEmu).EmuParameters,
                            stTargetEmuParams(nEmu).EmuCloseIfRunning, stTargetEmuParams(nEmu).EmuWaitBeforeLaunch})
         Next
         My.Settings.cfgRebuildSourceBeforeEmuLaunch = My.Forms.frmCfgEmu.chkRebuildSource.Checked
@@ -675,7 +675,7 @@ Partial Public Class DlgConfig
             .txtEmuPath.Text = stTargetEmuParams(nEmu).EmuNameAndPath
             .txtEmuPath.ForeColor = If(.txtEmuPath.Text = My.Settings.cfgEmuDefaultPath, Color.Gray, Color.Black)
             .txtAuto.Text = stTargetEmuParams(nEmu).EmuAutoPrgAndPath
-            .txtEmuParams.Text = stTargetEmuParams(nEmu).cx
+            .txtEmuParams.Text = stTargetEmuParams(nEmu).EmuParameters
             .chkKillEmu.Checked = stTargetEmuParams(nEmu).EmuCloseIfRunning.ToLower = "true"
             .txtDelay.Text = stTargetEmuParams(nEmu).EmuWaitBeforeLaunch
             .m_bIgnoreChange = False
@@ -687,7 +687,7 @@ Partial Public Class DlgConfig
             ' An emptied path is stored as the prompt, as the page shows it.
             stTargetEmuParams(nEmu).EmuNameAndPath = If(Trim(.txtEmuPath.Text) = "", My.Settings.cfgEmuDefaultPath, Trim(.txtEmuPath.Text))
             stTargetEmuParams(nEmu).EmuAutoPrgAndPath = .txtAuto.Text
-            stTargetEmuParams(nEmu).cx = .txtEmuParams.Text
+            stTargetEmuParams(nEmu).EmuParameters = .txtEmuParams.Text
             stTargetEmuParams(nEmu).EmuCloseIfRunning = .chkKillEmu.Checked.ToString.ToLower
             stTargetEmuParams(nEmu).EmuWaitBeforeLaunch = If(IsNumeric(.txtDelay.Text), .txtDelay.Text, "0")
         End With

@@ -12,7 +12,7 @@ Public Class DlgSetRegisters
     Public txtYReg As New TextBox
     Public txtPC As New TextBox
     Public txtSRReg As New TextBox
-    Public txttSP As New TextBox
+    Public txtSP As New TextBox
     Public txtDPReg As New TextBox
     Public txtDBReg As New TextBox
     Private lblDPReg As New Label
@@ -33,7 +33,7 @@ Public Class DlgSetRegisters
         For Each oPair As KeyValuePair(Of String, TextBox) In New KeyValuePair(Of String, TextBox)() {
                 New KeyValuePair(Of String, TextBox)("A", txtAcc), New KeyValuePair(Of String, TextBox)("X", txtXReg),
                 New KeyValuePair(Of String, TextBox)("Y", txtYReg), New KeyValuePair(Of String, TextBox)("PC", txtPC),
-                New KeyValuePair(Of String, TextBox)("SR", txtSRReg), New KeyValuePair(Of String, TextBox)("SP", txttSP),
+                New KeyValuePair(Of String, TextBox)("SR", txtSRReg), New KeyValuePair(Of String, TextBox)("SP", txtSP),
                 New KeyValuePair(Of String, TextBox)("DP", txtDPReg), New KeyValuePair(Of String, TextBox)("DB", txtDBReg)}
             Dim lbl As Label = If(oPair.Value Is txtDPReg, lblDPReg, If(oPair.Value Is txtDBReg, lblDBReg, New Label))
             lbl.Text = oPair.Key

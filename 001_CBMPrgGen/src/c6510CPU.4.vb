@@ -10,9 +10,9 @@ Partial Public Class c6510CPU
 
     Public Function ShowDisassemblyRenderBackwards(ByVal nStartAddress As Integer, ByVal nTargetAddress As Integer) As String
         Dim nBuffPointer As Integer = nStartAddress
-        Dim szDissassembly As String = ""
+        Dim szDisassembly As String = ""
         Dim nLocalPCReg As Integer = nStartAddress
-        szDissassembly = ""
+        szDisassembly = ""
         Dim szLabel As String = ""
         Dim sz1 As String = "BD"
         Dim sz2 As String = "00"
@@ -24,7 +24,7 @@ Partial Public Class c6510CPU
         Dim szLbl As String = ""
         Dim nInstructionCount As Integer = 1
         Dim bExit As Boolean = False
-        Dim nSrollBack As Integer = 1
+        Dim nScrollBack As Integer = 1
 
         Try
             m_szBuffer.Length = 0
@@ -211,10 +211,10 @@ Partial Public Class c6510CPU
                         End If
                     Next
 
-                    szDissassembly = String.Format("{0}   {1} {2} {3} {4} {5}", _
+                    szDisassembly = String.Format("{0}   {1} {2} {3} {4} {5}", _
                                                    szAddress, sz1, sz2, sz3, szLabel, szOpArg)
 
-                    m_szBuffer.AppendLine(szDissassembly)
+                    m_szBuffer.AppendLine(szDisassembly)
 
                     nLocalPCReg = nLocalPCReg + (tOp.nArgs + 1)     ' Set to next line
                     nBuffPointer += 1
@@ -225,8 +225,8 @@ Partial Public Class c6510CPU
                 If nLocalPCReg = nTargetAddress Then
                     bExit = True
                 Else
-                    nLocalPCReg = nStartAddress - nSrollBack
-                    nSrollBack += 1
+                    nLocalPCReg = nStartAddress - nScrollBack
+                    nScrollBack += 1
                 End If
             Loop Until bExit = True
         Catch ex As Exception

@@ -261,7 +261,7 @@ Partial Public Class c6510CPU
         Try
 
             Dim szElementName As String = ""
-            Dim szInnerText As Byte() = New Byte(0) {}
+            Dim byMemoryDump As Byte() = New Byte(0) {}
             Dim szLabel As String = ""
             Dim nLabelValue As Integer
             Dim nAddress As Integer = 0
@@ -313,15 +313,15 @@ Partial Public Class c6510CPU
                         cWatch.m_szComment = szWatchCom
                         m_lWatchList.Add(cWatch)
                     Case "MemoryDump"
-                        szInnerText = Convert.FromBase64String(reader.ReadInnerXml)
+                        byMemoryDump = Convert.FromBase64String(reader.ReadInnerXml)
                 End Select
             End While
             reader.Close()
             End Using
 
             Dim p As Integer
-            For p = 0 To szInnerText.Count - 1
-                m_byBuffer(p) = szInnerText(p)
+            For p = 0 To byMemoryDump.Count - 1
+                m_byBuffer(p) = byMemoryDump(p)
             Next
 
             Return 1
@@ -428,17 +428,17 @@ Partial Public Class c6510CPU
     Private Sub AddDefaultWatches()
         If My.Settings.cfgDefaultWatches <> "empty" And My.Settings.cfgDefaultWatchesEnabled Then
             Dim szVarList() As String = My.Settings.cfgDefaultWatches.Split(";"c)
-            Dim m_nAddress As Integer = 0
+            Dim nAddress As Integer = 0
 
             For Each var As String In szVarList
                 If var.StartsWith("$") Then
                     var = var.Replace("$", "")
-                    m_nAddress = Convert.ToInt32(var, 16)
+                    nAddress = Convert.ToInt32(var, 16)
                 Else
-                    m_nAddress = Convert.ToInt32(var, 10)
+                    nAddress = Convert.ToInt32(var, 10)
                 End If
 
-                m_lWatchList.Add(New WatchInfo(m_nAddress, "", ""))
+                m_lWatchList.Add(New WatchInfo(nAddress, "", ""))
             Next
         End If
     End Sub

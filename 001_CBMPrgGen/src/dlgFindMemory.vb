@@ -93,12 +93,12 @@ Public Class dlgFindMemory
             End If
 
             ' Each value takes its own "$" prefix, e.g. "$FF 10" gives 255 and 10.
-            For Each idx As String In szVals
-                If idx(0) = "$" Then
-                    idx = Microsoft.VisualBasic.Right(idx, idx.Length - 1)
-                    nVal = Convert.ToInt32(idx, 16)
+            For Each szVal As String In szVals
+                If szVal(0) = "$" Then
+                    szVal = Microsoft.VisualBasic.Right(szVal, szVal.Length - 1)
+                    nVal = Convert.ToInt32(szVal, 16)
                 Else
-                    nVal = Convert.ToInt32(idx, 10)
+                    nVal = Convert.ToInt32(szVal, 10)
                 End If
 
                 ' Each value must fit in one byte.
@@ -115,8 +115,8 @@ Public Class dlgFindMemory
             If bOK Then
                 ReDim byBytesToFind(oBytes.Count - 1)
                 Dim nBytes As Integer = 0
-                For Each idx As Byte In oBytes
-                    byBytesToFind(nBytes) = idx
+                For Each byValue As Byte In oBytes
+                    byBytesToFind(nBytes) = byValue
                     nBytes += 1
                 Next
             End If

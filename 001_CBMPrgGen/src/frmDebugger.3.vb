@@ -25,12 +25,12 @@ Partial Public Class frmDebugger
         Dim fi As New System.IO.FileInfo(name)
         ' The limit is 10% above the file size, for example a 65000-byte file gives 71500. The
         ' Double product is rounded when converted to Long.
-        Dim ML As Long = fi.Length * 1.1
+        Dim nMaxLength As Long = fi.Length * 1.1
 
         Dim oSnapShot As New cSnapShot
         ' Every check runs before the first write, so a rejected or unreadable snapshot leaves the
         ' emulated memory untouched.
-        If Not oSnapShot.Load(name, ML) Then
+        If Not oSnapShot.Load(name, nMaxLength) Then
             MessageBox.Show("Error loading snapshot file '" & name & "'.", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If

@@ -56,7 +56,7 @@ Partial Public Class frmDebugger
         dlg.txtSRReg.Text = "$" & nOldSRReg.ToString(strRenderFormat)
 
         Dim nOldSPReg As Integer = oEMU.SPReg
-        dlg.txttSP.Text = "$" & nOldSPReg.ToString(strRenderFormat)
+        dlg.txtSP.Text = "$" & nOldSPReg.ToString(strRenderFormat)
 
         Dim nOldDPReg As Integer
         Dim nOldDBReg As Integer
@@ -124,13 +124,13 @@ Partial Public Class frmDebugger
                 frmTranscript.Log("SR " & dlg.txtSRReg.Text)
             End If
 
-            If dlg.txttSP.Text.StartsWith("$") Then
-                oEMU.SPReg = Val(Convert.ToInt32(dlg.txttSP.Text.Replace("$", ""), 16))
+            If dlg.txtSP.Text.StartsWith("$") Then
+                oEMU.SPReg = Val(Convert.ToInt32(dlg.txtSP.Text.Replace("$", ""), 16))
             Else
-                oEMU.SPReg = Val(Convert.ToInt32(dlg.txttSP.Text, 10))
+                oEMU.SPReg = Val(Convert.ToInt32(dlg.txtSP.Text, 10))
             End If
             If nOldSPReg <> oEMU.SPReg Then
-                frmTranscript.Log("SP " & dlg.txttSP.Text)
+                frmTranscript.Log("SP " & dlg.txtSP.Text)
             End If
             ' Refreshed here because SP was just written and the stack view is built from it.
             frmStack.txtStack.Text = oEMU.ShowStack(My.Settings.cfgDbgShowStackAsWords)
@@ -204,15 +204,15 @@ Partial Public Class frmDebugger
             nRenderCount = 16
         End If
 
-        For nLIn As Integer = e.ChangedRange.Start.iLine To e.ChangedRange.End.iLine
-            Dim nCount As Integer = Me.fctbSource(nLIn).Count
+        For nLine As Integer = e.ChangedRange.Start.iLine To e.ChangedRange.End.iLine
+            Dim nCount As Integer = Me.fctbSource(nLine).Count
             ' Math.Min keeps the red range inside lines shorter than the split column.
-            Dim nR As Range = New Range(Me.fctbSource, 0, nLIn, Math.Min(nCount, nRenderCount), nLIn)
-            nR.SetStyle(RedStyle)
+            Dim oRedRange As Range = New Range(Me.fctbSource, 0, nLine, Math.Min(nCount, nRenderCount), nLine)
+            oRedRange.SetStyle(RedStyle)
 
             If nCount > nRenderCount Then
-                Dim nR1 As Range = New Range(Me.fctbSource, nRenderCount, nLIn, nCount, nLIn)
-                nR1.SetStyle(BlueStyle)
+                Dim oBlueRange As Range = New Range(Me.fctbSource, nRenderCount, nLine, nCount, nLine)
+                oBlueRange.SetStyle(BlueStyle)
             End If
         Next
     End Sub
@@ -364,30 +364,30 @@ Partial Public Class frmDebugger
         ' Any exception while painting markers is swallowed, so the line is just drawn without
         ' them.
         Try
-            Dim strR As String = ""
-            Dim strR2 As String = ""
+            Dim szLineAddress As String = ""
+            Dim szPCAddress As String = ""
             Dim nDefaultBank As Integer
 
-            strR = ""
-            strR2 = ""
+            szLineAddress = ""
+            szPCAddress = ""
 
             ' The first four characters of the line are compared as text with PC's low 16 bits in
             ' 4-digit hex. For example, PC $01C000 gives "C000".
-            strR = Strings.Left(fctbSource.Item(e.LineIndex).Text, 4)
-            strR2 = Convert.ToInt32(oEMU.PCReg And 65535).ToString("X4")
+            szLineAddress = Strings.Left(fctbSource.Item(e.LineIndex).Text, 4)
+            szPCAddress = Convert.ToInt32(oEMU.PCReg And 65535).ToString("X4")
 
             ' While running, the current-line box is drawn only when live update is on and no JSR
             ' is being stepped over. The box is offset differently from the stopped state.
             If m_bPrgRunning = True Then
                 If chkUpdate.Checked = True AndAlso m_bSteppingOverJSR = False Then
-                    If strR = strR2 Then
+                    If szLineAddress = szPCAddress Then
                         Using oPen As New Pen(Color.Red, 1.0F)
                             e.Graphics.DrawRectangle(oPen, 15, e.LineRect.Top, 440, 15)
                         End Using
                     End If
                 End If
             Else
-                If strR = strR2 Then
+                If szLineAddress = szPCAddress Then
                     Using oPen As New Pen(Color.Red, 1.0F)
                         e.Graphics.DrawRectangle(oPen, 25, e.LineRect.Top, 440, 15)
                     End Using
@@ -403,13 +403,13 @@ Partial Public Class frmDebugger
                 nDefaultBank = 0
                 If m_b65816Mode = True Then
                     nDefaultBank = oEMU.DBReg
-                    strR = nDefaultBank.ToString("X2") & strR
+                    szLineAddress = nDefaultBank.ToString("X2") & szLineAddress
                 End If
 
                 For Each oBPt As cBreakpoint In m_cBreakpoints
                     ' One-shot breakpoints get no marker. Only the first matching breakpoint is
                     ' drawn: a filled ball if enabled, an outline if disabled.
-                    If strR = Convert.ToInt32(oBPt.nValue).ToString("X" & strR.Length) AndAlso oBPt.bOneShot = False Then
+                    If szLineAddress = Convert.ToInt32(oBPt.nValue).ToString("X" & szLineAddress.Length) AndAlso oBPt.bOneShot = False Then
                         If oBPt.bEnabled = True Then
                             ' draw a red ball
                             Using oBrush As New Drawing2D.LinearGradientBrush(New Rectangle(0, e.LineRect.Top, 12, 12), Color.LightPink, Color.Red, 45F)

@@ -22,7 +22,7 @@ Public Class frmDisAss
         m_bSourceIs65816 = bSourceIs65816
     End Sub
 
-    Private Sub frmPreview_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmDisAss_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The leading line break also means the buffer text starts on the second line.
         FastColoredTextBox1.Text = vbCrLf       'Stops the font going zoom-wacko on first render
         FastColoredTextBox1.Text &= m_szBuffer
@@ -41,7 +41,7 @@ Public Class frmDisAss
 
     Private Sub RefreshSearchCombo()
         ToolStripComboBox1.Items.Clear()
-        Dim sorta As List(Of String) = New List(Of String)
+        Dim symbolsAndMacros As List(Of String) = New List(Of String)
         Dim symbols As List(Of String) = New List(Of String)
         Dim macros As List(Of String) = New List(Of String)
         ' 0 puts sorted symbols before sorted macros, 1 does the reverse, and 2 merges both into
@@ -91,16 +91,16 @@ Public Class frmDisAss
             Case 2
                 If cLabels IsNot Nothing Then
                     For Each olbl As cLabel In cLabels
-                        sorta.Add(olbl.GetLabel)
+                        symbolsAndMacros.Add(olbl.GetLabel)
                     Next
                 End If
                 If CMacros IsNot Nothing Then
                     For Each omac As cMacro In CMacros
-                        sorta.Add(omac.Name)
+                        symbolsAndMacros.Add(omac.Name)
                     Next
                 End If
-                sorta.Sort()
-                For Each s As String In sorta
+                symbolsAndMacros.Sort()
+                For Each s As String In symbolsAndMacros
                     ToolStripComboBox1.Items.Add(s)
                 Next
         End Select

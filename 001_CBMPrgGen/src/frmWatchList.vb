@@ -14,26 +14,26 @@ Public Class frmWatchList
             AWatches = txtDefaults.Lines
 
             If Not txtDefaults.Text.Trim() = "" Then
-                For Each iWathchaddress As String In AWatches
+                For Each sWatchAddress As String In AWatches
                     Dim address As Integer = 0
-                    If Not Trim(iWathchaddress) = "" Then
-                        If iWathchaddress.StartsWith("$") Then
-                            iWathchaddress = iWathchaddress.Replace("$", "")
-                            address = Convert.ToInt32(iWathchaddress, 16)
+                    If Not Trim(sWatchAddress) = "" Then
+                        If sWatchAddress.StartsWith("$") Then
+                            sWatchAddress = sWatchAddress.Replace("$", "")
+                            address = Convert.ToInt32(sWatchAddress, 16)
                             ' Replace dropped every "$", so one is put back and hex entries reload
                             ' as hex.
-                            iWathchaddress = "$" + iWathchaddress
+                            sWatchAddress = "$" + sWatchAddress
                         Else
-                            address = Convert.ToInt32(iWathchaddress, 10)
+                            address = Convert.ToInt32(sWatchAddress, 10)
                         End If
 
                         ' Base-16 parsing can yield negatives, e.g. "FFFFFFFF" gives -1, so the
                         ' lower bound matters too.
                         If (address < 0) Or (address > 65535) Then
-                            MessageBox.Show(iWathchaddress + " is not a valid watch address (0-65535)", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(sWatchAddress + " is not a valid watch address (0-65535)", My.Settings.cfgAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             bIsValid = False
                         Else
-                            sDefaults += iWathchaddress + ";"
+                            sDefaults += sWatchAddress + ";"
                         End If
                     End If
                 Next

@@ -30,8 +30,8 @@ Public Class frmWatches
             ' The address is the four hex digits after the first colon of the caret line, e.g.
             ' ":C000" gives 49152. A parse or index failure falls into the empty Catch and removes
             ' nothing.
-            Dim wWAddress As Integer = Convert.ToInt32(Strings.Left(sWatch.Remove(0, idx + 1), 4), 16)
-            m_oParent.oEMU.RemoveWatch(wWAddress)
+            Dim nAddress As Integer = Convert.ToInt32(Strings.Left(sWatch.Remove(0, idx + 1), 4), 16)
+            m_oParent.oEMU.RemoveWatch(nAddress)
             ' Rebuild in the current mode so removing a watch keeps the display format.
             txtWatchList.Text = m_oParent.oEMU.ShowWatchList(ShowAsWordsToolStripMenuItemWatches.Checked)
             txtWatchList.SelectionLength = 0
