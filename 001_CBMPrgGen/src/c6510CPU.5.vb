@@ -797,7 +797,7 @@ Partial Public Class c6510CPU
                 End If
             End If
             'Push PC+2 ( next address -1 ) onto the stack
-            m_byBuffer(&H100 + m_SPReg) = ((CInt(nPushVal) >> 8) And &HFF)
+            m_byBuffer(&H100 + m_SPReg) = ((nPushVal >> 8) And &HFF)
             m_SPReg = (m_SPReg - 1) And &HFF
             m_byBuffer(&H100 + m_SPReg) = nPushVal And &HFF
             m_SPReg = (m_SPReg - 1) And &HFF

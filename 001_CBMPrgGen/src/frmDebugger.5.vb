@@ -76,18 +76,18 @@ Partial Public Class frmDebugger
             ' parse in that base makes Convert.ToInt32 throw before the later registers are
             ' written.
             If dlg.txtAcc.Text.StartsWith("$") Then
-                oEMU.AReg = Val(Convert.ToInt32(dlg.txtAcc.Text.Replace("$", ""), 16))
+                oEMU.AReg = Convert.ToInt32(dlg.txtAcc.Text.Replace("$", ""), 16)
             Else
-                oEMU.AReg = Val(Convert.ToInt32(dlg.txtAcc.Text, 10))
+                oEMU.AReg = Convert.ToInt32(dlg.txtAcc.Text, 10)
             End If
             If nOldAReg <> oEMU.AReg Then
                 frmTranscript.Log("A " & dlg.txtAcc.Text)
             End If
 
             If dlg.txtPC.Text.StartsWith("$") Then
-                oEMU.PCReg = Val(Convert.ToInt32(dlg.txtPC.Text.Replace("$", ""), 16))
+                oEMU.PCReg = Convert.ToInt32(dlg.txtPC.Text.Replace("$", ""), 16)
             Else
-                oEMU.PCReg = Val(Convert.ToInt32(dlg.txtPC.Text, 10))
+                oEMU.PCReg = Convert.ToInt32(dlg.txtPC.Text, 10)
             End If
             If nOldPC <> oEMU.PCReg Then
                 frmTranscript.Log("PC " & dlg.txtPC.Text)
@@ -98,36 +98,36 @@ Partial Public Class frmDebugger
             ScrollBarEx1.Value = oEMU.PCReg
 
             If dlg.txtXReg.Text.StartsWith("$") Then
-                oEMU.XReg = Val(Convert.ToInt32(dlg.txtXReg.Text.Replace("$", ""), 16))
+                oEMU.XReg = Convert.ToInt32(dlg.txtXReg.Text.Replace("$", ""), 16)
             Else
-                oEMU.XReg = Val(Convert.ToInt32(dlg.txtXReg.Text, 10))
+                oEMU.XReg = Convert.ToInt32(dlg.txtXReg.Text, 10)
             End If
             If nOldXReg <> oEMU.XReg Then
                 frmTranscript.Log("X " & dlg.txtXReg.Text)
             End If
 
             If dlg.txtYReg.Text.StartsWith("$") Then
-                oEMU.YReg = Val(Convert.ToInt32(dlg.txtYReg.Text.Replace("$", ""), 16))
+                oEMU.YReg = Convert.ToInt32(dlg.txtYReg.Text.Replace("$", ""), 16)
             Else
-                oEMU.YReg = Val(Convert.ToInt32(dlg.txtYReg.Text, 10))
+                oEMU.YReg = Convert.ToInt32(dlg.txtYReg.Text, 10)
             End If
             If nOldYReg <> oEMU.YReg Then
                 frmTranscript.Log("Y " & dlg.txtYReg.Text)
             End If
 
             If dlg.txtSRReg.Text.StartsWith("$") Then
-                oEMU.SRReg = Val(Convert.ToInt32(dlg.txtSRReg.Text.Replace("$", ""), 16))
+                oEMU.SRReg = Convert.ToInt32(dlg.txtSRReg.Text.Replace("$", ""), 16)
             Else
-                oEMU.SRReg = Val(Convert.ToInt32(dlg.txtSRReg.Text, 10))
+                oEMU.SRReg = Convert.ToInt32(dlg.txtSRReg.Text, 10)
             End If
             If nOldSRReg <> oEMU.SRReg Then
                 frmTranscript.Log("SR " & dlg.txtSRReg.Text)
             End If
 
             If dlg.txtSP.Text.StartsWith("$") Then
-                oEMU.SPReg = Val(Convert.ToInt32(dlg.txtSP.Text.Replace("$", ""), 16))
+                oEMU.SPReg = Convert.ToInt32(dlg.txtSP.Text.Replace("$", ""), 16)
             Else
-                oEMU.SPReg = Val(Convert.ToInt32(dlg.txtSP.Text, 10))
+                oEMU.SPReg = Convert.ToInt32(dlg.txtSP.Text, 10)
             End If
             If nOldSPReg <> oEMU.SPReg Then
                 frmTranscript.Log("SP " & dlg.txtSP.Text)
@@ -137,18 +137,18 @@ Partial Public Class frmDebugger
 
             If m_b65816Mode = True Then
                 If dlg.txtDPReg.Text.StartsWith("$") Then
-                    oEMU.DPReg = Val(Convert.ToInt32(dlg.txtDPReg.Text.Replace("$", ""), 16))
+                    oEMU.DPReg = Convert.ToInt32(dlg.txtDPReg.Text.Replace("$", ""), 16)
                 Else
-                    oEMU.DPReg = Val(Convert.ToInt32(dlg.txtDPReg.Text, 10))
+                    oEMU.DPReg = Convert.ToInt32(dlg.txtDPReg.Text, 10)
                 End If
                 If nOldDPReg <> oEMU.DPReg Then
                     frmTranscript.Log("DP " & dlg.txtDPReg.Text)
                 End If
 
                 If dlg.txtDBReg.Text.StartsWith("$") Then
-                    oEMU.DBReg = Val(Convert.ToInt32(dlg.txtDBReg.Text.Replace("$", ""), 16))
+                    oEMU.DBReg = Convert.ToInt32(dlg.txtDBReg.Text.Replace("$", ""), 16)
                 Else
-                    oEMU.DBReg = Val(Convert.ToInt32(dlg.txtDBReg.Text, 10))
+                    oEMU.DBReg = Convert.ToInt32(dlg.txtDBReg.Text, 10)
                 End If
                 If nOldDBReg <> oEMU.DBReg Then
                     frmTranscript.Log("DB " & dlg.txtDBReg.Text)
@@ -409,7 +409,7 @@ Partial Public Class frmDebugger
                 For Each oBPt As cBreakpoint In m_cBreakpoints
                     ' One-shot breakpoints get no marker. Only the first matching breakpoint is
                     ' drawn: a filled ball if enabled, an outline if disabled.
-                    If szLineAddress = Convert.ToInt32(oBPt.nValue).ToString("X" & szLineAddress.Length) AndAlso oBPt.bOneShot = False Then
+                    If szLineAddress = oBPt.nValue.ToString("X" & szLineAddress.Length) AndAlso oBPt.bOneShot = False Then
                         If oBPt.bEnabled = True Then
                             ' draw a red ball
                             Using oBrush As New Drawing2D.LinearGradientBrush(New Rectangle(0, e.LineRect.Top, 12, 12), Color.LightPink, Color.Red, 45F)
