@@ -73,10 +73,7 @@ Partial Public Class c6510CPU
                         szLastWatchLabel = xmlTRL.ReadString()
                         wiNew.m_szVarLab = szLastWatchLabel
                     Case "WatchComment"
-                        Dim szLastWatchComment As String
-
-                        szLastWatchComment = xmlTRL.ReadString()
-                        wiNew.m_szComment = szLastWatchComment.Trim
+                        wiNew.m_szComment = xmlTRL.ReadString().Trim
                         ' Only addresses 0 to 65535 go in the watch list. Out-of-range ones are
                         ' reported by their label name after the whole file has been read.
                         If (wiNew.m_nAddress < 0 Or

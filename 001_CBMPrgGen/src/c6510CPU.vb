@@ -265,8 +265,6 @@ Partial Public Class c6510CPU
             Dim szLabel As String = ""
             Dim nLabelValue As Integer
             Dim nAddress As Integer = 0
-            Dim szWatchLab As String = ""
-            Dim szWatchCom As String = ""
 
             DeleteBreakpoints()
             DeleteWatches()
@@ -306,11 +304,9 @@ Partial Public Class c6510CPU
                         nAddress = Convert.ToInt32(reader.ReadString)
                         cWatch = New WatchInfo(nAddress, "", "")
                     Case "WatchLabel"
-                        szWatchLab = reader.ReadString
-                        cWatch.m_szVarLab = szWatchLab
+                        cWatch.m_szVarLab = reader.ReadString
                     Case "WatchComment"
-                        szWatchCom = reader.ReadString
-                        cWatch.m_szComment = szWatchCom
+                        cWatch.m_szComment = reader.ReadString
                         m_lWatchList.Add(cWatch)
                     Case "MemoryDump"
                         byMemoryDump = Convert.FromBase64String(reader.ReadInnerXml)
