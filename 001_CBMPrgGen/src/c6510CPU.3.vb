@@ -531,7 +531,7 @@ Partial Public Class c6510CPU
                 ' index 30 leaves nCurrLine at 29: the large change shows indices 8 to 29,
                 ' otherwise 29 to 50. A forward window that reaches past index 200 throws, and
                 ' the previous listing is returned.
-                If bLargeChange And nCurrLine >= 21 Then
+                If bLargeChange And nCurrLine >= HALF_LINE_NUMBER Then
 
                     For x = nCurrLine - (HALF_LINE_NUMBER) To nCurrLine
                         m_szBuffer.AppendLine(aListOfLines(x))
@@ -1158,7 +1158,7 @@ Partial Public Class c6510CPU
         Try
 
             ' Filling starts at the top index, so the start address ends up as the last line.
-            Dim i As Integer = 22
+            Dim i As Integer = TEXTBOX_MAX_LINES
 
 
             Do
@@ -1371,7 +1371,7 @@ Partial Public Class c6510CPU
 
         ' Index 0 is skipped. Nothing entries left by an early stop are written as empty
         ' lines.
-        For x As Integer = 1 To 22
+        For x As Integer = 1 To TEXTBOX_MAX_LINES
             m_szBuffer.AppendLine(aListOfLines(x))
         Next
 

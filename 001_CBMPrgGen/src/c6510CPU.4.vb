@@ -43,28 +43,28 @@ Partial Public Class c6510CPU
                     ' Fetch instruction value
                     Select Case tOp.nAddrMode
                         ' Immediate
-                        Case 0
+                        Case Constants.tAddrModes.Immediate
                             If nBuffPointer < &HFFFF Then
                                 szByteAddress = m_byBuffer(nBuffPointer + 1).ToString("X2")
                                 szOpArg = tOp.szInst & " #$" & szByteAddress
                             End If
 
                             ' ZeroPage
-                        Case 1
+                        Case Constants.tAddrModes.ZeroPage
                             If nBuffPointer < &HFFFF Then
                                 szByteAddress = m_byBuffer(nBuffPointer + 1).ToString("X2")
                                 szOpArg = tOp.szInst & " $" & szByteAddress
                             End If
 
                             ' Zeropage,X
-                        Case 2
+                        Case Constants.tAddrModes.ZeroPageX
                             If nBuffPointer < &HFFFF Then
                                 szByteAddress = m_byBuffer(nBuffPointer + 1).ToString("X2")
                                 szOpArg = tOp.szInst & " $" & szByteAddress & ",X"
                             End If
 
                             ' Absolute
-                        Case 4
+                        Case Constants.tAddrModes.Absolute
                             If nBuffPointer < &HFFFE Then
                                 ' This will be a 16 bit word, so need two bytes
                                 szByteAddress = m_byBuffer(nBuffPointer + 2).ToString("X2")
@@ -79,7 +79,7 @@ Partial Public Class c6510CPU
                             End If
 
                             ' Absolute,X
-                        Case 5
+                        Case Constants.tAddrModes.AbsoluteX
                             If nBuffPointer < &HFFFE Then
                                 ' This will be a 16 bit word, so need two bytes
                                 szByteAddress = m_byBuffer(nBuffPointer + 2).ToString("X2")
@@ -88,7 +88,7 @@ Partial Public Class c6510CPU
                             End If
 
                             ' Absolute,Y
-                        Case 6
+                        Case Constants.tAddrModes.AbsoluteY
                             If nBuffPointer < &HFFFE Then
                                 ' This will be a 16 bit word, so need two bytes
                                 szByteAddress = m_byBuffer(nBuffPointer + 2).ToString("X2")
@@ -97,26 +97,26 @@ Partial Public Class c6510CPU
                             End If
 
                             ' (Indirect,X)
-                        Case 8
+                        Case Constants.tAddrModes.IndexedIndirect
                             If nBuffPointer < &HFFFF Then
                                 szByteAddress = m_byBuffer(nBuffPointer + 1).ToString("X2")
                                 szOpArg = tOp.szInst & " ($" & szByteAddress & ",X)"
                             End If
 
                             ' (Indirect),Y
-                        Case 9
+                        Case Constants.tAddrModes.IndirectIndexed
                             If nBuffPointer < &HFFFF Then
                                 szByteAddress = m_byBuffer(nBuffPointer + 1).ToString("X2")
                                 szOpArg = tOp.szInst & " ($" & szByteAddress & "),Y"
                             End If
 
-                            ' Implied 
-                        Case 10
+                            ' Accumulator
+                        Case Constants.tAddrModes.Accumulator
                             szOpArg = tOp.szInst
 
                             ' Relative 
                             ' Sign extend the offset and calculate address
-                        Case 11
+                        Case Constants.tAddrModes.Relative
                             If nBuffPointer < &HFFFF Then
                                 ' Check for negative
                                 If m_byBuffer(nBuffPointer + 1) < 128 Then
@@ -134,12 +134,12 @@ Partial Public Class c6510CPU
                                 End If
                             End If
 
-                            ' Accumulator
-                        Case 12
+                            ' Implied
+                        Case Constants.tAddrModes.Implicit
                             szOpArg = tOp.szInst
 
                             ' Indirect
-                        Case 7
+                        Case Constants.tAddrModes.Indirect
                             If nBuffPointer < &HFFFE Then
                                 ' This will be a 16 bit word, so need two bytes
                                 szByteAddress = m_byBuffer(nBuffPointer + 2).ToString("X2")
@@ -147,7 +147,7 @@ Partial Public Class c6510CPU
                                 szOpArg = tOp.szInst & " ($" & szByteAddress & szByteAddress2 & ")"
                             End If
 
-                        Case 3
+                        Case Constants.tAddrModes.ZeroPageY
                             If nBuffPointer < &HFFFF Then
                                 szByteAddress = m_byBuffer(nBuffPointer + 1).ToString("X2")
                                 szOpArg = tOp.szInst & " $" & szByteAddress & ",Y"
