@@ -480,7 +480,7 @@ Partial Public Class frmDebugger
             RestoreToolStripMenuItem_Click(sender, e)
         Else
             If My.Settings.cfgDbgWatchlistPos.X = -1 Then
-                frmWatches.Location = New Point(Me.Location.X + 100, Me.Location.Y + gnRenderAdjust)
+                frmWatches.Location = New Point(Me.Location.X + 100, Me.Location.Y + 10)
                 frmWatches.Size = New Size(400, 200)
             Else
                 frmWatches.Location = My.Settings.cfgDbgWatchlistPos
@@ -530,13 +530,13 @@ Partial Public Class frmDebugger
 #Region " Window Menu "
 
     ''' <summary>
-    ''' Docks every helper along the right edge of this form, 50 pixels apart starting at
-    ''' gnRenderAdjust. For example, a form at (100,100) with width 800 puts the watches at
+    ''' Docks every helper along the right edge of this form, 50 pixels apart starting at 10.
+    ''' For example, a form at (100,100) with width 800 puts the watches at
     ''' (900,110) and the transcript at (900,310).
     ''' </summary>
     Private Sub RestoreToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RestoreToolStripMenuItem.Click
 
-        frmWatches.Location = New Point(Me.Location.X + Me.Width, Me.Location.Y + gnRenderAdjust)
+        frmWatches.Location = New Point(Me.Location.X + Me.Width, Me.Location.Y + 10)
         frmStack.Location = New Point(Me.Location.X + Me.Width, Me.Location.Y + 60)
         frmBreakpoints.Location = New Point(Me.Location.X + Me.Width, Me.Location.Y + 110)
         frmStateManager.Location = New Point(Me.Location.X + Me.Width, Me.Location.Y + 160)

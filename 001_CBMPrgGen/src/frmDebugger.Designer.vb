@@ -818,7 +818,7 @@ Partial Class frmDebugger
         Me.lblReturn.AutoSize = True
         Me.lblReturn.Location = New System.Drawing.Point(6, 95)
         Me.lblReturn.Name = "lblReturn"
-        Me.lblReturn.Size = New System.Drawing.Size(gnRenderAdjust, 13)
+        Me.lblReturn.Size = New System.Drawing.Size(10, 13)
         Me.lblReturn.TabIndex = 27
         Me.lblReturn.Text = " "
         '
