@@ -625,7 +625,7 @@ Partial Public Class c6510CPU
         Dim cRLines(nNumLines) As String
         Dim nAdjust As Integer = 0
         Dim szSA As String = ""
-        Dim nPG As Integer = 0
+        Dim nStartOffset As Integer = 0
 
         Try
 
@@ -655,7 +655,7 @@ Partial Public Class c6510CPU
                 szSA = nStartAddress.ToString("X4")
 
                 nCount = 0
-                ' Only the first nNumLines slots are searched. nCountStart + nPG reaches
+                ' Only the first nNumLines slots are searched. nCountStart + nStartOffset reaches
                 ' nStartAddress after at most 50 retries, and the first line then matches, which
                 ' bounds the outer loop.
                 For nIdx As Integer = 0 To nNumLines - 1
@@ -673,10 +673,10 @@ Partial Public Class c6510CPU
 
                     ' Let's try offsetting our start address until
                     ' NOTE: This isn't going to pick up self-modifying code
-                    nPG += 1
+                    nStartOffset += 1
                     ' Each retry offsets from the first start, not the previous one, so alignments
                     ' are tried one byte apart in order.
-                    nStartRender = nCountStart + nPG
+                    nStartRender = nCountStart + nStartOffset
                 End If
 
             Loop Until bFoundMe
