@@ -328,10 +328,10 @@ Module GitHubLib
             Using repo = New LibGit2Sharp.Repository(m_szRepo)
                 Dim latestCommit As LibGit2Sharp.Commit = repo.Commits.Last
                 For Each nextchanged As LibGit2Sharp.PatchEntryChanges In repo.Diff.Compare(Of LibGit2Sharp.Patch)()
-                    Dim reject As String = nextchanged.Path.ToLower
-                    reject = Replace(reject, "/", "\")
-                    If reject = FileName.ToLower() Then
-                        Console.WriteLine($"{reject} {nextchanged.Status.ToString} {nextchanged.Patch}")
+                    Dim szPath As String = nextchanged.Path.ToLower
+                    szPath = Replace(szPath, "/", "\")
+                    If szPath = FileName.ToLower() Then
+                        Console.WriteLine($"{szPath} {nextchanged.Status.ToString} {nextchanged.Patch}")
                         Console.WriteLine(nextchanged.LinesAdded, nextchanged.LinesDeleted)
                         Return nextchanged
                     End If

@@ -556,9 +556,9 @@ Public Class cDiskImage
             Dim BlocksRead As Integer = 0
             Dim MaxBlocks As Integer = RawData.Length \ SectorSize
 
-            Dim bev As Boolean = False
+            Dim Finished As Boolean = False
             Dim I As Integer
-            Do While Not bev
+            Do While Not Finished
                 If BlocksRead >= MaxBlocks OrElse Not IsValidBlock(TestTrack, TestSector) Then
                     Exit Do
                 End If
@@ -586,7 +586,7 @@ Public Class cDiskImage
                     For I = 0 To LastLen - 2
                         Result(BufferPos + I) = RawData(TestSectorPos + 2 + I)
                     Next
-                    bev = True
+                    Finished = True
                 End If
             Loop
 
@@ -825,8 +825,8 @@ Public Class cDiskImage
             DataLen = 0
             Blocks = 0
             Dim MaxBlocks As Integer = RawData.Length \ SectorSize
-            Dim bev As Boolean = False
-            Do While Not bev
+            Dim Finished As Boolean = False
+            Do While Not Finished
                 ' Stops at an invalid link or after as many blocks as the image holds, so a
                 ' looping chain cannot hang.
                 If Blocks >= MaxBlocks OrElse Not IsValidBlock(TestTrack, TestSector) Then
@@ -842,7 +842,7 @@ Public Class cDiskImage
                     DataLen = DataLen + 254
                 Else
                     DataLen = DataLen + RawData(TestSectorPos + 1) - 2
-                    bev = True
+                    Finished = True
                 End If
             Loop
         End If
@@ -854,23 +854,23 @@ Public Class cDiskImage
     End Sub
 
     ''' <summary>
-    ''' Anz below 254 marks the last block: link track 0 and byte 1 set to Anz + 1, the index of
+    ''' Count below 254 marks the last block: link track 0 and byte 1 set to Count + 1, the index of
     ''' its last data byte. Otherwise
     ''' bytes 0-1 take NextFreeTrack/NextFreeSector, which the caller has to set first. Data
-    ''' goes to bytes 2 to Anz + 1 of the block.
+    ''' goes to bytes 2 to Count + 1 of the block.
     ''' </summary>
-    Public Sub WriteBlock(ByVal Data() As Byte, ByVal Offset As Integer, ByVal Anz As Integer, ByVal Track As Integer, ByVal Sector As Integer)
+    Public Sub WriteBlock(ByVal Data() As Byte, ByVal Offset As Integer, ByVal Count As Integer, ByVal Track As Integer, ByVal Sector As Integer)
         Dim SectorPos As Integer
         SectorPos = CalcSector(Track, Sector) * SectorSize
-        If Anz < 254 Then
+        If Count < 254 Then
             RawData(SectorPos) = 0
-            RawData(SectorPos + 1) = CByte(Anz + 1)
+            RawData(SectorPos + 1) = CByte(Count + 1)
         Else
             RawData(SectorPos) = NextFreeTrack
             RawData(SectorPos + 1) = NextFreeSector
         End If
 
-        For I As Integer = 0 To Anz - 1
+        For I As Integer = 0 To Count - 1
             RawData(SectorPos + 2 + I) = Data(Offset + I)
         Next
 
