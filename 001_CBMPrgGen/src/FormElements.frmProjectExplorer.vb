@@ -1052,7 +1052,7 @@ Public Class frmProjectExplorer
                 simpProps.Modified = file1.LastWriteTime.ToShortDateString & " " & file1.LastWriteTime.ToShortTimeString
                 simpProps.Created = file1.CreationTime.ToShortDateString & " " & file1.CreationTime.ToShortTimeString
                 ' Size is an Integer, so CInt throws for a file longer than 2,147,483,647 bytes.
-                simpProps.Size = CInt(file1.Length.ToString)
+                simpProps.Size = CInt(file1.Length)
                 ' GetFileTypeFromName returns an Integer, so the grid shows the enum's number, not
                 ' its name.
                 simpProps.Type = CStr(GetFileTypeFromName(node.Name))

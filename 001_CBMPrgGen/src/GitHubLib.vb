@@ -186,7 +186,7 @@ Module GitHubLib
                 If IsNothing(foundBranch) Then
                     Return "No branch"
                 End If
-                LibGit2Sharp.Commands.Checkout(CType(repo, LibGit2Sharp.IRepository), foundBranch)
+                LibGit2Sharp.Commands.Checkout(repo, foundBranch)
             End Using
             Return "Switched to branch " & szBranchName
         Catch ex As Exception

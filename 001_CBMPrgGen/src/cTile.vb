@@ -40,9 +40,9 @@ Public Class cTile
     Public Sub New(ByVal byXSize As Byte, ByVal byYSize As Byte)
         m_byXSize = byXSize
         m_byYSize = byYSize
-        ReDim m_byCharCodes(CInt((byXSize - 1)), CInt((byYSize - 1)))
-        For x As Integer = 0 To CInt((byXSize - 1))
-            For y As Integer = 0 To CInt(byYSize - 1)
+        ReDim m_byCharCodes(byXSize - 1, byYSize - 1)
+        For x As Integer = 0 To byXSize - 1
+            For y As Integer = 0 To byYSize - 1
                 ' -1 marks a cell with no code; Clear resets cells to the same value.
                 m_byCharCodes(x, y) = -1
             Next
@@ -50,11 +50,11 @@ Public Class cTile
     End Sub
 
     Public Sub SetCode(ByVal byXPos As Byte, ByVal byYPos As Byte, ByVal byCharCode As Integer)
-        m_byCharCodes(CInt(byXPos), CInt(byYPos)) = byCharCode
+        m_byCharCodes(byXPos, byYPos) = byCharCode
     End Sub
 
     Public Function GetCode(ByVal byXPos As Byte, ByVal byYPos As Byte) As Integer
-        Return m_byCharCodes(CInt(byXPos), CInt(byYPos))
+        Return m_byCharCodes(byXPos, byYPos)
     End Function
 
     Public Function Copy() As cTile
@@ -65,8 +65,8 @@ Public Class cTile
     End Function
 
     Public Sub Clear()
-        For x As Integer = 0 To CInt(m_byXSize - 1)
-            For y As Integer = 0 To CInt(m_byYSize - 1)
+        For x As Integer = 0 To m_byXSize - 1
+            For y As Integer = 0 To m_byYSize - 1
                 m_byCharCodes(x, y) = -1
             Next
         Next
@@ -77,21 +77,21 @@ Public Class cTile
     ''' </summary>
     Public Sub ShiftLeft()
         Dim nTemp As Integer
-        For y As Integer = 0 To CInt(m_byYSize - 1)
+        For y As Integer = 0 To m_byYSize - 1
             nTemp = m_byCharCodes(0, y)
-            For x As Integer = 1 To CInt(m_byXSize - 1)
+            For x As Integer = 1 To m_byXSize - 1
                 m_byCharCodes(x - 1, y) = m_byCharCodes(x, y)
             Next
-            m_byCharCodes(CInt(m_byXSize - 1), y) = nTemp
+            m_byCharCodes(m_byXSize - 1, y) = nTemp
         Next
     End Sub
 
     Public Sub ShiftRight()
         Dim nTemp As Integer
-        For y As Integer = 0 To CInt(m_byYSize - 1)
-            nTemp = m_byCharCodes(CInt(m_byXSize - 1), y)
+        For y As Integer = 0 To m_byYSize - 1
+            nTemp = m_byCharCodes(m_byXSize - 1, y)
             ' Runs right to left so each cell is read before it is overwritten.
-            For x As Integer = CInt(m_byXSize - 1) To 1 Step -1
+            For x As Integer = m_byXSize - 1 To 1 Step -1
                 m_byCharCodes(x, y) = m_byCharCodes(x - 1, y)
             Next
             m_byCharCodes(0, y) = nTemp
@@ -100,37 +100,37 @@ Public Class cTile
 
     Public Sub ShiftDown()
         Dim anTemp(1) As Integer
-        ReDim anTemp(CInt(m_byXSize))
+        ReDim anTemp(m_byXSize)
 
-        For x As Integer = 0 To CInt(m_byXSize - 1)
-            anTemp(x) = m_byCharCodes(x, CInt(m_byYSize - 1))
+        For x As Integer = 0 To m_byXSize - 1
+            anTemp(x) = m_byCharCodes(x, m_byYSize - 1)
         Next
         ' Runs bottom-up so each row is copied before it is overwritten.
-        For y As Integer = CInt(m_byYSize - 1) To 1 Step -1
-            For x As Integer = 0 To CInt(m_byXSize - 1)
+        For y As Integer = m_byYSize - 1 To 1 Step -1
+            For x As Integer = 0 To m_byXSize - 1
                 m_byCharCodes(x, y) = m_byCharCodes(x, y - 1)
             Next
         Next
-        For x As Integer = 0 To CInt(m_byXSize - 1)
+        For x As Integer = 0 To m_byXSize - 1
             m_byCharCodes(x, 0) = anTemp(x)
         Next
     End Sub
 
     Public Sub ShiftUp()
         Dim anTemp(1) As Integer
-        ReDim anTemp(CInt(m_byXSize))
+        ReDim anTemp(m_byXSize)
 
-        For x As Integer = 0 To CInt(m_byXSize - 1)
+        For x As Integer = 0 To m_byXSize - 1
             anTemp(x) = m_byCharCodes(x, 0)
         Next
         ' Stops at size-2 because the last row is filled from the saved top row.
-        For y As Integer = 0 To CInt(m_byYSize - 2)
-            For x As Integer = 0 To CInt(m_byXSize - 1)
+        For y As Integer = 0 To m_byYSize - 2
+            For x As Integer = 0 To m_byXSize - 1
                 m_byCharCodes(x, y) = m_byCharCodes(x, y + 1)
             Next
         Next
-        For x As Integer = 0 To CInt(m_byXSize - 1)
-            m_byCharCodes(x, CInt(m_byYSize - 1)) = anTemp(x)
+        For x As Integer = 0 To m_byXSize - 1
+            m_byCharCodes(x, m_byYSize - 1) = anTemp(x)
         Next
     End Sub
 

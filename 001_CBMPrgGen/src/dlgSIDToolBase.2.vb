@@ -129,7 +129,7 @@ Partial Public Class dlgSIDToolBase
         End If
         m_cSID.byResonance = nValue
         m_Sid.Write(23, nValue)
-        txtFilter.Text = CType(nValue, Byte).ToString
+        txtFilter.Text = nValue.ToString
     End Sub
 
     Private Sub TrackBar2_Scroll(sender As Object, e As EventArgs)

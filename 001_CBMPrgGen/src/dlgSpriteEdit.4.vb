@@ -181,7 +181,7 @@ Partial Public Class dlgSpriteEdit
         If m_nCurrentSprite < 1 Or m_nCurrentSprite > m_oSprites.Count Then Return
 
         m_lDrawList.Add(m_nCurrentSprite)
-        For Each szLink As String In CStr(CurrentSprite().Links).Split(","c)
+        For Each szLink As String In CurrentSprite().Links.Split(","c)
             Dim nLink As Integer = Val(szLink)
             If nLink >= 1 And nLink <= m_oSprites.Count And Not m_lDrawList.Contains(nLink) Then
                 m_lDrawList.Add(nLink)
