@@ -138,8 +138,7 @@ Public Class ColourGen
         m_brshLightBlue.Dispose()
         m_brshLightGray.Dispose()
 
-        Dim nSysPalIndex As Integer = nCurrentPalette
-        Select Case nSysPalIndex
+        Select Case nCurrentPalette
             Case 0
                 ' FCE2
                 ' Set up solid brushes for drawing
@@ -517,8 +516,7 @@ Public Class ColourGen
     Public Function GetBrush(ByVal byColour As Byte, Optional ByVal byLuminance As Byte = 7) As SolidBrush
 
         ' frmMain.m_project must be assigned before this is called.
-        Dim tgtMch As Constants.targetMachine = frmMain.m_project.TargetMachineType
-        Select Case tgtMch
+        Select Case frmMain.m_project.TargetMachineType
             Case Constants.targetMachine.C64dtv2, Constants.targetMachine.C64dtv3
                 ' byColour above 15 or byLuminance above 7 throws here, unlike the default path,
                 ' which falls back to black.

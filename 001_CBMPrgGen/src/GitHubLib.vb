@@ -233,10 +233,9 @@ Module GitHubLib
         Try
             Using repo = New LibGit2Sharp.Repository(m_szRepo)
                 Dim signature As New LibGit2Sharp.Signature(User, EmailAddress, DateTime.Now)
-                Dim eee As LibGit2Sharp.Signature = signature
                 Dim fn As String = MiscFunctions.GetFileMinusLocation(PathAndFileName)
                 repo.Index.Remove(fn)
-                repo.Commit(Comment, signature, eee)
+                repo.Commit(Comment, signature, signature)
             End Using
             Return "Removed " & PathAndFileName
         Catch ex As Exception
