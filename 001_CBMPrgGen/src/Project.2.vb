@@ -56,13 +56,13 @@ Partial Public Class Project
                 cBASICLineNumberTable.Clear()
 
                 ' With no saved build order, the list is rebuilt from every included file of type
-                ' 2 or 12. It is then sorted by start address further down.
+                ' Assembly or KickAssembler. It is then sorted by start address further down.
                 If frmMain.m_project.DetermineBuildOrder = 0 Then
                     m_cBuildList.Clear()
 
                     For Each src As SourceFile In m_Source
 
-                        If src.IncludeInBuild = True And (src.FileType = 2 Or src.FileType = 12) Then
+                        If src.IncludeInBuild = True And (src.FileType = Constants.sourceFileType.Assembly Or src.FileType = Constants.sourceFileType.KickAssembler) Then
                             m_cBuildList.Add(src.FullName)
                         End If
                     Next
@@ -126,7 +126,7 @@ Partial Public Class Project
 
                         If s.IncludeInBuild = True Then
                             Select Case s.FileType
-                                Case 1
+                                Case Constants.sourceFileType.BASIC
                                     ' In batch mode the keys are just 1, 2, 3 in m_Source order.
                                     ' BASIC files are therefore built in project order, not by
                                     ' line number.
@@ -144,7 +144,7 @@ Partial Public Class Project
 
                         If s.IncludeInBuild = True Then
                             Select Case s.FileType
-                                Case 1
+                                Case Constants.sourceFileType.BASIC
                                     nFirstLineNumber = GetFirstBASICLineNumber(s)
                                     If nFirstLineNumber = MAX_LINE_NUMBER Then
                                         While cBASICLineNumberTable.ContainsKey(nFirstLineNumber)
@@ -658,13 +658,13 @@ Partial Public Class Project
 
         For Each s As SourceFile In m_Source
             If s.IncludeInBuild = True Then
-                ' Types 2, 12 and 10 count as assembly, and types 1 and 15 as BASIC. The result is
-                ' True, with an error shown, only when both kinds are included.
-                If s.FileType = 2 Or s.FileType = 12 Or s.FileType = 10 Then
+                ' Assembly, KickAssembler and Assembly65816 count as assembly, and BASIC and PBASIC
+                ' as BASIC. The result is True, with an error shown, only when both kinds are included.
+                If s.FileType = Constants.sourceFileType.Assembly Or s.FileType = Constants.sourceFileType.KickAssembler Or s.FileType = Constants.sourceFileType.Assembly65816 Then
                     bAsmSourceIncluded = True
                 End If
 
-                If s.FileType = 1 Or s.FileType = 15 Then
+                If s.FileType = Constants.sourceFileType.BASIC Or s.FileType = Constants.sourceFileType.PBASIC Then
                     bBasicSourceIncluded = True
                 End If
 
