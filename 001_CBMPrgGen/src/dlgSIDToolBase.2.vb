@@ -25,13 +25,13 @@ Partial Public Class dlgSIDToolBase
         ' Attack goes in the upper four bits and decay in the lower four of register 5. For
         ' example, attack 9 and decay 3 give 147. Both handlers rebuild the whole byte from both
         ' controls, so changing one never loses the other.
-        m_Sid.Write(5, CType((Me.udV1Attack.Value * (16I)) + Me.udV1Decay.Value, Byte))
+        m_Sid.Write(Constants.SID.AttackDecay, CType((Me.udV1Attack.Value * (16I)) + Me.udV1Decay.Value, Byte))
         m_cSID.Voices(1).byAD = CType((Me.udV1Attack.Value * (16I)) + Me.udV1Decay.Value, Byte)
         m_bSettingsChanged = True
     End Sub
 
     Private Sub udDecay_ValueChanged(sender As Object, e As EventArgs) Handles udV1Decay.ValueChanged
-        m_Sid.Write(5, CType((Me.udV1Attack.Value * (16I)) + Me.udV1Decay.Value, Byte))
+        m_Sid.Write(Constants.SID.AttackDecay, CType((Me.udV1Attack.Value * (16I)) + Me.udV1Decay.Value, Byte))
         m_cSID.Voices(1).byAD = CType((Me.udV1Attack.Value * (16I)) + Me.udV1Decay.Value, Byte)
         m_bSettingsChanged = True
     End Sub
@@ -39,13 +39,13 @@ Partial Public Class dlgSIDToolBase
     Private Sub udSustain_ValueChanged(sender As Object, e As EventArgs) Handles udV1Sustain.ValueChanged
         ' Sustain and release share register 6 in the same upper and lower nibble layout as attack
         ' and decay.
-        m_Sid.Write(6, CType((Me.udV1Sustain.Value * (16I)) + Me.udV1Release.Value, Byte))
+        m_Sid.Write(Constants.SID.SustainRelease, CType((Me.udV1Sustain.Value * (16I)) + Me.udV1Release.Value, Byte))
         m_cSID.Voices(1).bySR = CType((Me.udV1Sustain.Value * (16I)) + Me.udV1Release.Value, Byte)
         m_bSettingsChanged = True
     End Sub
 
     Private Sub udRelease_ValueChanged(sender As Object, e As EventArgs) Handles udV1Release.ValueChanged
-        m_Sid.Write(6, CType((Me.udV1Sustain.Value * (16I)) + Me.udV1Release.Value, Byte))
+        m_Sid.Write(Constants.SID.SustainRelease, CType((Me.udV1Sustain.Value * (16I)) + Me.udV1Release.Value, Byte))
         m_cSID.Voices(1).bySR = CType((Me.udV1Sustain.Value * (16I)) + Me.udV1Release.Value, Byte)
         m_bSettingsChanged = True
     End Sub
@@ -128,7 +128,7 @@ Partial Public Class dlgSIDToolBase
             nValue = CType(nValue Or 1UL, Byte)
         End If
         m_cSID.byResonance = nValue
-        m_Sid.Write(23, nValue)
+        m_Sid.Write(Constants.SID.FilterRes, nValue)
         txtFilter.Text = nValue.ToString
     End Sub
 
@@ -173,7 +173,7 @@ Partial Public Class dlgSIDToolBase
         End If
 
         m_cSID.byModeVolume = nValue
-        m_Sid.Write(24, nValue)
+        m_Sid.Write(Constants.SID.FilterModeVolume, nValue)
         txtMode.Text = nValue.ToString
     End Sub
 
@@ -213,8 +213,8 @@ Partial Public Class dlgSIDToolBase
             m_cSID.Voices(1).byFreqLo = Val(ts(2))
             m_cSID.Voices(1).byFreqHi = Val(ts(1))
             ' Register 0 takes the low frequency byte and register 1 takes the high byte.
-            m_Sid.Write(0, CType(Val(ts(2)), Byte))
-            m_Sid.Write(1, CType(Val(ts(1)), Byte))
+            m_Sid.Write(Constants.SID.FreqLo, CType(Val(ts(2)), Byte))
+            m_Sid.Write(Constants.SID.FreqHi, CType(Val(ts(1)), Byte))
         End If
     End Sub
 
@@ -231,8 +231,8 @@ Partial Public Class dlgSIDToolBase
             ts = Me.txtV1NoteInfo.Text.Split(" ")
             m_cSID.Voices(1).byFreqLo = Val(ts(2))
             m_cSID.Voices(1).byFreqHi = Val(ts(1))
-            m_Sid.Write(0, CType(Val(ts(2)), Byte))
-            m_Sid.Write(1, CType(Val(ts(1)), Byte))
+            m_Sid.Write(Constants.SID.FreqLo, CType(Val(ts(2)), Byte))
+            m_Sid.Write(Constants.SID.FreqHi, CType(Val(ts(1)), Byte))
         End If
     End Sub
 
@@ -262,22 +262,22 @@ Partial Public Class dlgSIDToolBase
 
         Select Case nSIDVoiceOut
             Case 1
-                m_Sid.Write(0, nOut)
-                m_Sid.Write(1, nHi)
+                m_Sid.Write(Constants.SID.FreqLo, nOut)
+                m_Sid.Write(Constants.SID.FreqHi, nHi)
                 m_cSID.Voices(1).byFreqHi = nHi
                 m_cSID.Voices(1).byFreqLo = nOut
                 nSIDVoice = 1
             Case 2
                 ' Each voice's registers sit 7 above the previous voice's, so voice 2 uses 7 and 8
                 ' and voice 3 uses 14 and 15.
-                m_Sid.Write(0 + 7, nOut)
-                m_Sid.Write(1 + 7, nHi)
+                m_Sid.Write(Constants.SID.EmuVoice2Base + Constants.SID.FreqLo, nOut)
+                m_Sid.Write(Constants.SID.EmuVoice2Base + Constants.SID.FreqHi, nHi)
                 m_cSID.Voices(2).byFreqHi = nHi
                 m_cSID.Voices(2).byFreqLo = nOut
                 nSIDVoice = 2
             Case 3
-                m_Sid.Write(0 + 7 + 7, nOut)
-                m_Sid.Write(1 + 7 + 7, nHi)
+                m_Sid.Write(Constants.SID.EmuVoice3Base + Constants.SID.FreqLo, nOut)
+                m_Sid.Write(Constants.SID.EmuVoice3Base + Constants.SID.FreqHi, nHi)
                 m_cSID.Voices(3).byFreqHi = nHi
                 m_cSID.Voices(3).byFreqLo = nOut
                 nSIDVoice = 3

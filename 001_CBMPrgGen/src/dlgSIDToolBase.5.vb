@@ -105,7 +105,7 @@ Partial Public Class dlgSIDToolBase
             Case 2 : chk = {chkV2Noise, chkV2Pulse, chkV2Saw, chkV2Tri, chkV2Ring, chkV2Sync, chkV2Output}
             Case Else : chk = {chkV3Noise, chkV3Pulse, chkV3Saw, chkV3Tri, chkV3Ring, chkV3Sync, chkV3Output}
         End Select
-        Dim nBits() As Integer = {128, 64, 32, 16, 4, 2, 1}
+        Dim nBits() As Integer = {Constants.SID.wNoise, Constants.SID.wPulse, Constants.SID.wSaw, Constants.SID.wTri, Constants.SID.wRing, Constants.SID.wSync, Constants.SID.wGate}
         Dim nValue As Integer = 0
         For i As Integer = 0 To 6
             If chk(i).Checked Then nValue = nValue Or nBits(i)
@@ -115,7 +115,7 @@ Partial Public Class dlgSIDToolBase
 
     Private Sub RefreshVoiceControl(ByVal nVoice As Integer)
         Dim byControl As Byte = GetControlValue(nVoice)
-        m_Sid.Write(VoiceBase(nVoice) + 4, byControl)
+        m_Sid.Write(VoiceBase(nVoice) + Constants.SID.Waveform, byControl)
         m_cSID.Voices(nVoice).byControl = byControl
         Select Case nVoice
             Case 1 : m_nV1GateOldValue = byControl And 1
@@ -128,8 +128,8 @@ Partial Public Class dlgSIDToolBase
     Private Sub RefreshEnvelope(ByVal nVoice As Integer, ByVal udAttack As NumericUpDown, ByVal udDecay As NumericUpDown, ByVal udSustain As NumericUpDown, ByVal udRelease As NumericUpDown)
         Dim byAD As Byte = CByte(udAttack.Value * 16 + udDecay.Value)
         Dim bySR As Byte = CByte(udSustain.Value * 16 + udRelease.Value)
-        m_Sid.Write(VoiceBase(nVoice) + 5, byAD)
-        m_Sid.Write(VoiceBase(nVoice) + 6, bySR)
+        m_Sid.Write(VoiceBase(nVoice) + Constants.SID.AttackDecay, byAD)
+        m_Sid.Write(VoiceBase(nVoice) + Constants.SID.SustainRelease, bySR)
         m_cSID.Voices(nVoice).byAD = byAD
         m_cSID.Voices(nVoice).bySR = bySR
         m_bSettingsChanged = True
@@ -139,8 +139,8 @@ Partial Public Class dlgSIDToolBase
     ''' Writes the 12-bit pulse width and shows it as a percentage of 4095.
     ''' </summary>
     Private Sub RefreshPulse(ByVal nVoice As Integer, ByVal udHi As NumericUpDown, ByVal udLo As NumericUpDown, ByVal txtPercent As TextBox)
-        m_Sid.Write(VoiceBase(nVoice) + 2, CByte(udLo.Value))
-        m_Sid.Write(VoiceBase(nVoice) + 3, CByte(udHi.Value))
+        m_Sid.Write(VoiceBase(nVoice) + Constants.SID.PulseWidth7to0, CByte(udLo.Value))
+        m_Sid.Write(VoiceBase(nVoice) + Constants.SID.PulseWidth11to8, CByte(udHi.Value))
         m_cSID.Voices(nVoice).byPulseLo = CByte(udLo.Value)
         m_cSID.Voices(nVoice).byPulseHi = CByte(udHi.Value)
         txtPercent.Text = Format((udHi.Value * 256 + udLo.Value) * 100 / 4095, "0.0")
@@ -159,7 +159,7 @@ Partial Public Class dlgSIDToolBase
         m_cSID.Voices(nVoice).byFreqLo = CByte(Val(ts(2)))
         m_cSID.Voices(nVoice).byFreqHi = CByte(Val(ts(1)))
         m_Sid.Write(VoiceBase(nVoice), CByte(Val(ts(2))))
-        m_Sid.Write(VoiceBase(nVoice) + 1, CByte(Val(ts(1))))
+        m_Sid.Write(VoiceBase(nVoice) + Constants.SID.FreqHi, CByte(Val(ts(1))))
         m_bSettingsChanged = True
     End Sub
 
@@ -170,8 +170,8 @@ Partial Public Class dlgSIDToolBase
         Dim nValue As Integer = tbFilter.Value
         m_cSID.byFilterLo = CByte(nValue And 7)
         m_cSID.byFilterHi = CByte(nValue >> 3)
-        m_Sid.Write(21, m_cSID.byFilterLo)
-        m_Sid.Write(22, m_cSID.byFilterHi)
+        m_Sid.Write(Constants.SID.CutoffLo, m_cSID.byFilterLo)
+        m_Sid.Write(Constants.SID.CutoffHi, m_cSID.byFilterHi)
         txtFilterValue.Text = nValue.ToString
         txtFilterLo.Text = m_cSID.byFilterLo.ToString
         txtFilterHi.Text = m_cSID.byFilterHi.ToString
@@ -203,10 +203,10 @@ Partial Public Class dlgSIDToolBase
         Dim byControl As Byte = GetControlValue(nVoice) And &HFE
         If bGate Then
             m_Sid.Write(VoiceBase(nVoice), CByte(nFreq And &HFF))
-            m_Sid.Write(VoiceBase(nVoice) + 1, CByte(nFreq >> 8))
+            m_Sid.Write(VoiceBase(nVoice) + Constants.SID.FreqHi, CByte(nFreq >> 8))
             byControl = byControl Or 1
         End If
-        m_Sid.Write(VoiceBase(nVoice) + 4, byControl)
+        m_Sid.Write(VoiceBase(nVoice) + Constants.SID.Waveform, byControl)
     End Sub
 
 #End Region
@@ -356,8 +356,8 @@ Partial Public Class dlgSIDToolBase
         WriteAllRegisters()
         For nVoice As Integer = 1 To 3
             Dim byControl As Byte = GetControlValue(nVoice)
-            m_Sid.Write(VoiceBase(nVoice) + 4, byControl And &HFE)
-            m_Sid.Write(VoiceBase(nVoice) + 4, byControl)
+            m_Sid.Write(VoiceBase(nVoice) + Constants.SID.Waveform, byControl And &HFE)
+            m_Sid.Write(VoiceBase(nVoice) + Constants.SID.Waveform, byControl)
         Next
     End Sub
 
@@ -457,7 +457,7 @@ Partial Public Class dlgSIDToolBase
                                         {chkV2Noise, chkV2Pulse, chkV2Saw, chkV2Tri, chkV2Ring, chkV2Sync, chkV2Output},
                                         {chkV3Noise, chkV3Pulse, chkV3Saw, chkV3Tri, chkV3Ring, chkV3Sync, chkV3Output}}
         Dim cboNotes(,) As ComboBox = {{cboV1Note, cboV1Octave}, {cboV2Note, cboV2Octave}, {cboV3Note, cboV3Octave}}
-        Dim nBits() As Integer = {128, 64, 32, 16, 4, 2, 1}
+        Dim nBits() As Integer = {Constants.SID.wNoise, Constants.SID.wPulse, Constants.SID.wSaw, Constants.SID.wTri, Constants.SID.wRing, Constants.SID.wSync, Constants.SID.wGate}
         For nVoice As Integer = 0 To 2
             With oSID.Voices(nVoice + 1)
                 Dim nValues() As Integer = {.byAD >> 4, .byAD And 15, .bySR >> 4, .bySR And 15, .byPulseHi, .byPulseLo}
@@ -516,22 +516,22 @@ Partial Public Class dlgSIDToolBase
                 Dim lWrites As New List(Of Integer())
                 If chkNotes.Checked Then
                     lWrites.Add({nBase, oVoice.byFreqLo})
-                    lWrites.Add({nBase + 1, oVoice.byFreqHi})
+                    lWrites.Add({nBase + Constants.SID.FreqHi, oVoice.byFreqHi})
                 End If
-                lWrites.Add({nBase + 2, oVoice.byPulseLo})
-                lWrites.Add({nBase + 3, oVoice.byPulseHi})
-                lWrites.Add({nBase + 5, oVoice.byAD})
-                lWrites.Add({nBase + 6, oVoice.bySR})
-                lWrites.Add({nBase + 4, oVoice.byControl})
+                lWrites.Add({nBase + Constants.SID.PulseWidth7to0, oVoice.byPulseLo})
+                lWrites.Add({nBase + Constants.SID.PulseWidth11to8, oVoice.byPulseHi})
+                lWrites.Add({nBase + Constants.SID.AttackDecay, oVoice.byAD})
+                lWrites.Add({nBase + Constants.SID.SustainRelease, oVoice.bySR})
+                lWrites.Add({nBase + Constants.SID.Waveform, oVoice.byControl})
                 lParts.Add(New KeyValuePair(Of String, List(Of Integer()))("Voice " & nVoice, lWrites))
             End If
         Next
         If chkFilter.Checked Then
             lParts.Add(New KeyValuePair(Of String, List(Of Integer()))("Filter", New List(Of Integer()) From {
-                       New Integer() {21, m_cSID.byFilterLo}, New Integer() {22, m_cSID.byFilterHi}, New Integer() {23, m_cSID.byResonance}}))
+                       New Integer() {Constants.SID.CutoffLo, m_cSID.byFilterLo}, New Integer() {Constants.SID.CutoffHi, m_cSID.byFilterHi}, New Integer() {Constants.SID.FilterRes, m_cSID.byResonance}}))
         End If
         If chkVolume.Checked Then
-            lParts.Add(New KeyValuePair(Of String, List(Of Integer()))("Mode and volume", New List(Of Integer()) From {New Integer() {24, m_cSID.byModeVolume}}))
+            lParts.Add(New KeyValuePair(Of String, List(Of Integer()))("Mode and volume", New List(Of Integer()) From {New Integer() {Constants.SID.FilterModeVolume, m_cSID.byModeVolume}}))
         End If
 
         If bBASIC Then
