@@ -139,7 +139,7 @@ Public Class ColourGen
         m_brshLightGray.Dispose()
 
         Select Case nCurrentPalette
-            Case 0
+            Case Constants.ColourPalette.VICE
                 ' FCE2
                 ' Set up solid brushes for drawing
                 m_brshBlack = New SolidBrush(Color.FromArgb(&HFF000000))
@@ -158,7 +158,7 @@ Public Class ColourGen
                 m_brshLightGreen = New SolidBrush(Color.FromArgb(&HFF59FE59))
                 m_brshLightBlue = New SolidBrush(Color.FromArgb(&HFF5F53FE))
                 m_brshLightGray = New SolidBrush(Color.FromArgb(&HFFA4A7A2))
-            Case 1
+            Case Constants.ColourPalette.Pepto
                 ' Peptos C64 palette
                 ' Set up solid brushes for drawing
                 m_brshBlack = New SolidBrush(Color.FromArgb(&HFF000000))
@@ -177,7 +177,7 @@ Public Class ColourGen
                 m_brshLightGreen = New SolidBrush(Color.FromArgb(&HFF9AD284))
                 m_brshLightBlue = New SolidBrush(Color.FromArgb(&HFF6C5EB5))
                 m_brshLightGray = New SolidBrush(Color.FromArgb(&HFF959595))
-            Case 2
+            Case Constants.ColourPalette.User
                 ' User specified palette from registry
                 ' Set up solid brushes for drawing
                 m_brshBlack = New SolidBrush(My.Settings.cfgClrBlack)
@@ -205,7 +205,7 @@ Public Class ColourGen
     ''' </summary>
     Public Sub New()
         Select Case My.Settings.cfgPalette
-            Case 0 ' FCE2
+            Case Constants.ColourPalette.VICE ' FCE2
                 ' Set up solid brushes for drawing
                 m_brshBlack = New SolidBrush(Color.FromArgb(&HFF000000))
                 m_brshWhite = New SolidBrush(Color.FromArgb(&HFFFDFEFC)) ' Seems to render the most accurately for some reason
@@ -223,7 +223,7 @@ Public Class ColourGen
                 m_brshLightGreen = New SolidBrush(Color.FromArgb(&HFF59FE59))
                 m_brshLightBlue = New SolidBrush(Color.FromArgb(&HFF5F53FE))
                 m_brshLightGray = New SolidBrush(Color.FromArgb(&HFFA4A7A2))
-            Case 1 ' Peptos C64 palette
+            Case Constants.ColourPalette.Pepto ' Peptos C64 palette
                 ' Set up solid brushes for drawing
                 m_brshBlack = New SolidBrush(Color.FromArgb(&HFF000000))
                 m_brshWhite = New SolidBrush(Color.FromArgb(&HFFFFFFFF))
@@ -241,7 +241,7 @@ Public Class ColourGen
                 m_brshLightGreen = New SolidBrush(Color.FromArgb(&HFF9AD284))
                 m_brshLightBlue = New SolidBrush(Color.FromArgb(&HFF6C5EB5))
                 m_brshLightGray = New SolidBrush(Color.FromArgb(&HFF959595))
-            Case 2 ' User specified palette from registry
+            Case Constants.ColourPalette.User ' User specified palette from registry
                 ' Set up solid brushes for drawing
                 m_brshBlack = New SolidBrush(My.Settings.cfgClrBlack)
                 m_brshWhite = New SolidBrush(My.Settings.cfgClrWhite)
@@ -269,7 +269,7 @@ Public Class ColourGen
     ''' All 16 colour getters below follow this rule.
     ''' </summary>
     Public Function BlackBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrBlack)
         Else
             Return m_brshBlack
@@ -282,13 +282,13 @@ Public Class ColourGen
     ''' 16 setters below follow this rule.
     ''' </summary>
     Public Sub SetBlackBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrBlack = brsh
         End If
     End Sub
 
     Public Function WhiteBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrWhite)
         Else
             Return m_brshWhite
@@ -296,13 +296,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetWhiteBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrWhite = brsh
         End If
     End Sub
 
     Public Function RedBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrRed)
         Else
             Return m_brshRed
@@ -310,13 +310,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetRedBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrRed = brsh
         End If
     End Sub
 
     Public Function CyanBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrCyan)
         Else
             Return m_brshCyan
@@ -324,13 +324,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetCyanBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrCyan = brsh
         End If
     End Sub
 
     Public Function PurpleBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrPurple)
         Else
             Return m_brshPurple
@@ -338,13 +338,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetPurpleBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrPurple = brsh
         End If
     End Sub
 
     Public Function GreenBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrGreen)
         Else
             Return m_brshGreen
@@ -352,13 +352,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetGreenBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrGreen = brsh
         End If
     End Sub
 
     Public Function BlueBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrBlue)
         Else
             Return m_brshBlue
@@ -366,13 +366,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetBlueBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrBlue = brsh
         End If
     End Sub
 
     Public Function YellowBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrYellow)
         Else
             Return m_brshYellow
@@ -380,13 +380,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetYellowBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrYellow = brsh
         End If
     End Sub
 
     Public Function OrangeBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrOrange)
         Else
             Return m_brshOrange
@@ -394,13 +394,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetOrangeBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrOrange = brsh
         End If
     End Sub
 
     Public Function BrownBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrBrown)
         Else
             Return m_brshBrown
@@ -408,7 +408,7 @@ Public Class ColourGen
     End Function
 
     Public Sub SetBrownBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrBrown = brsh
         End If
     End Sub
@@ -418,7 +418,7 @@ Public Class ColourGen
     ''' GetColourNameFromIndex calls this index "Light red".
     ''' </summary>
     Public Function OrangeRedBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrLightRed)
         Else
             Return m_brshOrangeRed
@@ -429,13 +429,13 @@ Public Class ColourGen
     ''' Stores into cfgClrLightRed, the same setting OrangeRedBrush reads.
     ''' </summary>
     Public Sub SetOrangeRedBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrLightRed = brsh
         End If
     End Sub
 
     Public Function DarkGrayBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrDarkGray)
         Else
             Return m_brshDarkGray
@@ -443,7 +443,7 @@ Public Class ColourGen
     End Function
 
     Public Sub SetDarkGrayBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrDarkGray = brsh
         End If
     End Sub
@@ -452,7 +452,7 @@ Public Class ColourGen
     ''' The medium grey at index 12 is read from cfgClrMediumGray.
     ''' </summary>
     Public Function GrayBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrMediumGray)
         Else
             Return m_brshGray
@@ -460,13 +460,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetGrayBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrMediumGray = brsh
         End If
     End Sub
 
     Public Function LightGreenBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrLightGreen)
         Else
             Return m_brshLightGreen
@@ -474,13 +474,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetLightGreenBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrLightGreen = brsh
         End If
     End Sub
 
     Public Function LightBlueBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrLightBlue)
         Else
             Return m_brshLightBlue
@@ -488,13 +488,13 @@ Public Class ColourGen
     End Function
 
     Public Sub SetLightBlueBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrLightBlue = brsh
         End If
     End Sub
 
     Public Function LightGrayBrush() As SolidBrush
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             Return New SolidBrush(My.Settings.cfgClrLightGray)
         Else
             Return m_brshLightGray
@@ -502,7 +502,7 @@ Public Class ColourGen
     End Function
 
     Public Sub SetLightGrayBrush(ByVal brsh As Color)
-        If My.Settings.cfgPalette = 2 Then
+        If My.Settings.cfgPalette = Constants.ColourPalette.User Then
             My.Settings.cfgClrLightGray = brsh
         End If
     End Sub

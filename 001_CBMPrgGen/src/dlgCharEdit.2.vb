@@ -331,13 +331,13 @@ Partial Public Class dlgCharEdit
         ' A palette setting other than 0-2 returns an empty string. The user palette has no colour
         ' names, so only the index is shown.
         Select Case My.Settings.cfgPalette
-            Case 0
+            Case Constants.ColourPalette.VICE
                 sCommon = "VICE palette, "
                 sSpecific = "Index: " & nColour.ToString & " (" & frmMain.m_oColourGen.GetColourNameFromIndex(nColour) & ")"
-            Case 1
+            Case Constants.ColourPalette.Pepto
                 sCommon = "Pepto palette, "
                 sSpecific = "Index: " & nColour.ToString & " (" & frmMain.m_oColourGen.GetColourNameFromIndex(nColour) & ")"
-            Case 2
+            Case Constants.ColourPalette.User
                 sCommon = "User palette, "
                 sSpecific = "Index: " & nColour.ToString
         End Select

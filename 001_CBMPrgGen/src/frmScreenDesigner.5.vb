@@ -390,15 +390,15 @@ Partial Public Class frmScreenDesigner
 
         Select Case My.Settings.cfgPalette
 
-            Case 0
+            Case Constants.ColourPalette.VICE
                 szPalette = "VICE palette, "
                 szNameIndex = "Index: " & nColour.ToString() & " (" & frmMain.m_oColourGen.GetColourNameFromIndex(nColour) & ")"
 
-            Case 1
+            Case Constants.ColourPalette.Pepto
                 szPalette = "Pepto palette, "
                 szNameIndex = "Index: " & nColour.ToString() & " (" & frmMain.m_oColourGen.GetColourNameFromIndex(nColour) & ")"
 
-            Case 2
+            Case Constants.ColourPalette.User
                 szPalette = "User palette, "
                 szNameIndex = "Index: " & nColour.ToString()
 
