@@ -566,7 +566,7 @@ Partial Public Class dlgSIDToolBase
                 If chkComment.Checked Then lLines.Add(szComment & oPart.Key)
                 For Each w As Integer() In oPart.Value
                     lLines.Add("        LDA #$" & w(1).ToString("X2"))
-                    lLines.Add("        STA " & If(bVar, szVar & "+" & w(0), "$" & (&HD400 + w(0)).ToString("X4")))
+                    lLines.Add("        STA " & If(bVar, szVar & "+" & w(0), "$" & (SID_BASE + w(0)).ToString("X4")))
                 Next
             Next
             lLines.Add("        RTS")

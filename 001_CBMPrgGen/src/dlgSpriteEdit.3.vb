@@ -171,10 +171,10 @@ Partial Public Class dlgSpriteEdit
     Private Sub dlgSpriteEdit_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Select Case (e.KeyCode)
             Case Keys.Escape
-                lblStatus.Text = "Mode : Select (click a sprite in the 'Sprites' pad for 'draw' mode)"
+                lblStatus.Text = SZ_MODE_SELECT
                 ' Escape returns to select mode; an ID of -1 clears the sprite picked from the
                 ' pad.
-                m_nDrawMode = 1
+                m_nDrawMode = modeSelect
                 m_nSpriteID = -1
             Case Keys.Delete
                 RemoveSprite()
