@@ -258,7 +258,6 @@ Partial Public Class CCharSet
 
     Public Function LoadXMLFile(ByVal szFilename As String) As Boolean
         Dim oReader As XmlTextReader = New XmlTextReader(szFilename)
-        Dim nNodeType As XmlNodeType
         Dim szNodeName As String = ""
         Dim nCharCode As Integer
         Dim nRow As Integer = 0
@@ -272,8 +271,7 @@ Partial Public Class CCharSet
 
         Try
         Do While oReader.Read()
-            nNodeType = oReader.NodeType
-            Select Case nNodeType
+            Select Case oReader.NodeType
                 Case XmlNodeType.Element
                     szNodeName = oReader.Name
                 Case XmlNodeType.Text

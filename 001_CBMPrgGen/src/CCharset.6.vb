@@ -295,8 +295,7 @@ Public Class CharBmpExporter
                         ' In multicolour, each bit pair is one pixel two dots wide. That is why
                         ' the loop steps by 2 and each fill is 2×1.
                         For nPxX = 0 To 7 Step 2
-                            Dim z = Mid(sBit, nPxX + 1, 2)
-                            Select Case z
+                            Select Case Mid(sBit, nPxX + 1, 2)
                                 Case "00"
                                     gfx.DrawRectangle(Pens.White, nCol * 8 + nPxX, nRow * 8 + nPxY, 2, 1)
                                 Case "01"
