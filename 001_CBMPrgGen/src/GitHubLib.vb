@@ -286,22 +286,22 @@ Module GitHubLib
         Next
         Dim l1 As Integer = 0
         Dim l2 As Integer = 0
-        For Each lnes As PatchLines In pd.PlusDetails
-            For i = 0 To lnes.Lines.Count - 1
+        For Each oHunk As PatchLines In pd.PlusDetails
+            For i = 0 To oHunk.Lines.Count - 1
                 Try
-                    If lnes.Lines(i).Action <> "" Then
-                        If lnes.Lines(i).Action = "\" Then
-                            li1.Insert(lnes.StartLine - 1 + i + l1, New PatchLine("\", lnes.Lines(i).Line))
+                    If oHunk.Lines(i).Action <> "" Then
+                        If oHunk.Lines(i).Action = "\" Then
+                            li1.Insert(oHunk.StartLine - 1 + i + l1, New PatchLine("\", oHunk.Lines(i).Line))
                             l2 += 1
-                        ElseIf lnes.Lines(i).Action = "-" And li1(lnes.StartLine - 1 + i + l1).Line <> lnes.Lines(i).Line Then
-                            li1.Insert(lnes.StartLine - 1 + i + l1, New PatchLine("-", lnes.Lines(i).Line))
+                        ElseIf oHunk.Lines(i).Action = "-" And li1(oHunk.StartLine - 1 + i + l1).Line <> oHunk.Lines(i).Line Then
+                            li1.Insert(oHunk.StartLine - 1 + i + l1, New PatchLine("-", oHunk.Lines(i).Line))
                             l2 += 1
-                        ElseIf lnes.Lines(i).Action = " " And li1(lnes.StartLine - 1 + i + l1).Line = lnes.Lines(i).Line Then
+                        ElseIf oHunk.Lines(i).Action = " " And li1(oHunk.StartLine - 1 + i + l1).Line = oHunk.Lines(i).Line Then
 
-                        ElseIf lnes.Lines(i).Action = "+" And li1(lnes.StartLine - 1 + i + l1).Line = lnes.Lines(i).Line Then
-                            li1(lnes.StartLine - 1 + i + l1).Action = "+"
+                        ElseIf oHunk.Lines(i).Action = "+" And li1(oHunk.StartLine - 1 + i + l1).Line = oHunk.Lines(i).Line Then
+                            li1(oHunk.StartLine - 1 + i + l1).Action = "+"
                         Else
-                            li1.Insert(lnes.StartLine - 1 + i + l1, New PatchLine("+", lnes.Lines(i).Line))
+                            li1.Insert(oHunk.StartLine - 1 + i + l1, New PatchLine("+", oHunk.Lines(i).Line))
                             l2 += 1
                         End If
 
