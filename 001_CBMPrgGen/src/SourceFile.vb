@@ -68,8 +68,9 @@ Public Class SourceFile
         m_Type = type
         m_bOpen = bFileOpen
         m_bFileSaved = True
-        ' Types 5, 11 and 4 keep the default False for the build flag whatever the setting says.
-        If Not (type = 5 Or type = 11 Or type = 4) Then
+        ' Text, SIDSettings and Binary files keep the default False for the build flag whatever the
+        ' setting says.
+        If Not (type = Constants.sourceFileType.Text Or type = Constants.sourceFileType.SIDSettings Or type = Constants.sourceFileType.Binary) Then
             m_bIncludeInBuild = My.Settings.cfgAutoAddFilesToBuild
         End If
         m_lCollapsedBlocks = New List(Of Integer)
