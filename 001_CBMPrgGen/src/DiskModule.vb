@@ -25,7 +25,6 @@ Module DiskModule
         ' An empty name has no extension, so it falls to Case Else and a D64 image named "disk" is
         ' created.
         if FName = "" then FName= "disk"
-        dim RC as boolean = True
         DiskImage = New cDiskImage
         select case System.IO.Path.GetExtension(FName).ToUpper
             Case ".D64" : DiskImage.EmptyD64(FName, szDiskName)
@@ -34,7 +33,7 @@ Module DiskModule
             Case ".D81" : DiskImage.EmptyD81(FName, szDiskName)
             Case Else : DiskImage.EmptyD64(FName, szDiskName)
         End Select
-        Return RC
+        Return True
     End Function
 
     Public Function LoadFromDisk(ByVal FName As String) As Byte()
