@@ -16,7 +16,7 @@ Module WindowEventHandler
         End If
     End Sub
 
-    Public Sub Test()
+    Public Sub TraceDocuments()
         For Each doc As DockContent In frmMain.DockPanel1.Documents
             Trace.WriteLine(doc.ToString)
         Next
