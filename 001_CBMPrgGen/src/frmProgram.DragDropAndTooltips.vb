@@ -228,9 +228,9 @@ Partial Public Class frmProgram
         Dim szHexStr As String = "---"
         Dim szCharStr As String = "---"
         Dim nValue As Integer = 0
-        Dim as_str As String = "Oct : "
-        Dim bu_str As String = "Dec : "
-        Dim cd_str As String = "Hex : "
+        Dim szOctPrefix As String = "Oct : "
+        Dim szDecPrefix As String = "Dec : "
+        Dim szHexPrefix As String = "Hex : "
 
         Dim szToolTipTitle As String
         Dim szCombinedTooltip As String
@@ -253,11 +253,11 @@ Partial Public Class frmProgram
                     szValue = szValue.Replace("$", "")
                     nValue = Convert.ToInt32(szValue, 16)
                     szBinStr = GetBinaryString(nValue)
-                    szOctStr = as_str & Convert.ToString(nValue, 8)
-                    szDecStr = bu_str & Convert.ToString(nValue, 10)
+                    szOctStr = szOctPrefix & Convert.ToString(nValue, 8)
+                    szDecStr = szDecPrefix & Convert.ToString(nValue, 10)
                     ' Hex is echoed as typed, so its case is kept. The other branches build hex
                     ' with Convert, which gives lower case ("10" shows Hex a).
-                    szHexStr = cd_str & szValue
+                    szHexStr = szHexPrefix & szValue
                     szCharStr = GetCharVal(nValue)
                     szToolTipTitle = "Value"
 
@@ -265,9 +265,9 @@ Partial Public Class frmProgram
                     szValue = szValue.Replace("%", "")
                     nValue = Convert.ToInt32(szValue, 2)
                     szBinStr = GetBinaryString(nValue)
-                    szOctStr = as_str & Convert.ToString(nValue, 8)
-                    szDecStr = bu_str & Convert.ToString(nValue, 10)
-                    szHexStr = cd_str & Convert.ToString(nValue, 16)
+                    szOctStr = szOctPrefix & Convert.ToString(nValue, 8)
+                    szDecStr = szDecPrefix & Convert.ToString(nValue, 10)
+                    szHexStr = szHexPrefix & Convert.ToString(nValue, 16)
                     szCharStr = GetCharVal(nValue)
                     szToolTipTitle = "Value"
 
@@ -275,18 +275,18 @@ Partial Public Class frmProgram
                     szValue = szValue.Replace("@", "")
                     nValue = Convert.ToInt32(szValue, 8)
                     szBinStr = GetBinaryString(nValue)
-                    szOctStr = as_str & szValue
-                    szDecStr = bu_str & Convert.ToString(nValue, 10)
-                    szHexStr = cd_str & Convert.ToString(nValue, 16)
+                    szOctStr = szOctPrefix & szValue
+                    szDecStr = szDecPrefix & Convert.ToString(nValue, 10)
+                    szHexStr = szHexPrefix & Convert.ToString(nValue, 16)
                     szCharStr = GetCharVal(nValue)
                     szToolTipTitle = "Value"
 
                 Case "0" To "9"
                     nValue = Convert.ToInt32(szValue, 10)
                     szBinStr = GetBinaryString(nValue)
-                    szOctStr = as_str & Convert.ToString(nValue, 8)
-                    szDecStr = bu_str & szValue
-                    szHexStr = cd_str & Convert.ToString(nValue, 16)
+                    szOctStr = szOctPrefix & Convert.ToString(nValue, 8)
+                    szDecStr = szDecPrefix & szValue
+                    szHexStr = szHexPrefix & Convert.ToString(nValue, 16)
                     szCharStr = GetCharVal(nValue)
                     szToolTipTitle = "Value"
 
@@ -301,9 +301,9 @@ Partial Public Class frmProgram
                                 szNameCheck = szNameCheck.Replace("$", "")
                                 nValue = Convert.ToInt32(szNameCheck, 16)
                                 szBinStr = GetBinaryString(nValue)
-                                szOctStr = as_str & Convert.ToString(nValue, 8)
-                                szDecStr = bu_str & Convert.ToString(nValue, 10)
-                                szHexStr = cd_str & szNameCheck
+                                szOctStr = szOctPrefix & Convert.ToString(nValue, 8)
+                                szDecStr = szDecPrefix & Convert.ToString(nValue, 10)
+                                szHexStr = szHexPrefix & szNameCheck
                                 szCharStr = GetCharVal(nValue)
                                 szToolTipTitle = "Value"
 
@@ -311,9 +311,9 @@ Partial Public Class frmProgram
                                 szNameCheck = szNameCheck.Replace("%", "")
                                 nValue = Convert.ToInt32(szNameCheck, 2)
                                 szBinStr = GetBinaryString(nValue)
-                                szOctStr = as_str & Convert.ToString(nValue, 8)
-                                szDecStr = bu_str & Convert.ToString(nValue, 10)
-                                szHexStr = cd_str & Convert.ToString(nValue, 16)
+                                szOctStr = szOctPrefix & Convert.ToString(nValue, 8)
+                                szDecStr = szDecPrefix & Convert.ToString(nValue, 10)
+                                szHexStr = szHexPrefix & Convert.ToString(nValue, 16)
                                 szCharStr = GetCharVal(nValue)
                                 szToolTipTitle = "Value"
 
@@ -321,18 +321,18 @@ Partial Public Class frmProgram
                                 szNameCheck = szNameCheck.Replace("@", "")
                                 nValue = Convert.ToInt32(szNameCheck, 8)
                                 szBinStr = GetBinaryString(nValue)
-                                szOctStr = as_str & szNameCheck
-                                szDecStr = bu_str & Convert.ToString(nValue, 10)
-                                szHexStr = cd_str & Convert.ToString(nValue, 16)
+                                szOctStr = szOctPrefix & szNameCheck
+                                szDecStr = szDecPrefix & Convert.ToString(nValue, 10)
+                                szHexStr = szHexPrefix & Convert.ToString(nValue, 16)
                                 szCharStr = GetCharVal(nValue)
                                 szToolTipTitle = "Value"
 
                             Case "0" To "9"
                                 nValue = Convert.ToInt32(szNameCheck, 10)
                                 szBinStr = GetBinaryString(nValue)
-                                szOctStr = as_str & Convert.ToString(nValue, 8)
-                                szDecStr = bu_str & szNameCheck
-                                szHexStr = cd_str & Convert.ToString(nValue, 16)
+                                szOctStr = szOctPrefix & Convert.ToString(nValue, 8)
+                                szDecStr = szDecPrefix & szNameCheck
+                                szHexStr = szHexPrefix & Convert.ToString(nValue, 16)
                                 szCharStr = GetCharVal(nValue)
                                 szToolTipTitle = "Value"
                         End Select
