@@ -96,7 +96,7 @@ Public Class frmPBasic
     Private Sub GenerateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GenerateToolStripMenuItem.Click
         Dim pBASICProgram As New pBASIC.cProcBASIC
         Dim Program As New Collection
-        Dim ErrCol As New Collection
+        Dim SourceLines As New Collection
         Dim CBMResult As Boolean
         Dim ProgramLines As String()
         Dim sCBMInstance As String
@@ -107,10 +107,10 @@ Public Class frmPBasic
 
         ' The last element of ProgramLines is not added. An empty array adds nothing.
         For I1 As Integer = 0 To ProgramLines.GetUpperBound(0) - 1
-            ErrCol.Add(ProgramLines(I1), Nothing, Nothing, Nothing)
+            SourceLines.Add(ProgramLines(I1), Nothing, Nothing, Nothing)
         Next
 
-        CBMResult = pBASICProgram.CompileProgram(ErrCol, Program, False)
+        CBMResult = pBASICProgram.CompileProgram(SourceLines, Program, False)
 
         If CBMResult = True Then
             ' Collection is 1-based. On success, item 1 is the file the listing was written to,
