@@ -199,13 +199,13 @@ Public Class CmdParser
                                 ' Values come from Asc, the code of each already upper-cased
                                 ' character in the current Windows code page. For example, "ab" in
                                 ' hex gives $41, $42.
-                                m_szCmdResult += "$" + CInt(Asc(ch)).ToString("X2") + ", "
+                                m_szCmdResult += "$" + Asc(ch).ToString("X2") + ", "
                             Case Constants.ImportBase.BaseDecimal
-                                m_szCmdResult += CInt(Asc(ch)).ToString + ", "
+                                m_szCmdResult += Asc(ch).ToString + ", "
                             Case Constants.ImportBase.BaseBinary
-                                m_szCmdResult += "%" & Convert.ToString(CInt(Asc(ch)), 2).PadLeft(8, "0"c) + ", "
+                                m_szCmdResult += "%" & Convert.ToString(Asc(ch), 2).PadLeft(8, "0"c) + ", "
                             Case Constants.ImportBase.BaseOctal
-                                m_szCmdResult += "@" & Convert.ToString(CInt(Asc(ch)), 8).PadLeft(4, "0"c) + ", "
+                                m_szCmdResult += "@" & Convert.ToString(Asc(ch), 8).PadLeft(4, "0"c) + ", "
                         End Select
                     Next
                     ' After the trim, the last word is never empty, so at least one ", " was

@@ -67,7 +67,7 @@ Partial Public Class frmProgram
 
         FastColoredTextBox1.PreferredLineWidth = My.Settings.cfgColumnIndicator
         FastColoredTextBox1.WordWrap = My.Settings.cfgWordWrap
-        FastColoredTextBox1.TabLength = CInt(My.Settings.cfgTabSpaces)
+        FastColoredTextBox1.TabLength = My.Settings.cfgTabSpaces
         ' Only mode 1 wraps at word boundaries. Every other value wraps at characters.
         If (My.Settings.cfgWordWrapMode = 1) Then
             FastColoredTextBox1.WordWrapMode = WordWrapMode.WordWrapPreferredWidth
