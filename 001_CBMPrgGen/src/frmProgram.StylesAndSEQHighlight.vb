@@ -84,10 +84,10 @@ Partial Public Class frmProgram
         FastColoredTextBox1.IndentBackColor = My.Settings.cfgIDELineNoBackground
         FastColoredTextBox1.LineNumberColor = My.Settings.cfgIDELineNoText
         FastColoredTextBox1.AllowDrop = My.Settings.cfgAllowDragDrop
-        ' Only source types 1 and 15 get BASIC autocomplete and bracket completion. Other types
+        ' Only BASIC and pBASIC source get BASIC autocomplete and bracket completion. Other types
         ' keep whatever bracket setting they already had.
         Select Case m_nSourceType
-            Case 1, 15
+            Case Constants.sourceFileType.BASIC, Constants.sourceFileType.PBASIC
                 InitAutoCompleteBASICMenu()
                 FastColoredTextBox1.AutoCompleteBrackets = My.Settings.cfgAutoCompleteBrackets
             Case Else

@@ -51,9 +51,9 @@ Partial Public Class frmProgram
         ' The lookbehind leaves REM, !- or the prefix itself unstyled and marks only the rest of
         ' the line.
         Dim szCommentPref As String = "(?i)(?<=(rem\b|!-|namespace|" & szPBASICLabelPrefix & ")).*" ' comments
-        ' Only source type 15 keeps namespace and the label prefix as comment starters. Every
+        ' Only pBASIC source keeps namespace and the label prefix as comment starters. Every
         ' other type falls back to REM and !- alone.
-        If m_nSourceType <> 15 Then
+        If m_nSourceType <> Constants.sourceFileType.PBASIC Then
             szCommentPref = "(?i)(?<=(rem\b|!-)).*" ' comments
         End If
 
