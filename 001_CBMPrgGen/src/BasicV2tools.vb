@@ -1144,9 +1144,9 @@ Public Class BasicV2Tools
 
         ' The order of the integers must match MdiMain.cmdTidyCode_ButtonClick
         Select Case nOpts
-            Case 0 'Remove multiple spaces
+            Case Constants.TidyCodeOpts.tdyNoChange
 
-            Case 1 'Turn all to uppercase. Leave anything in quotes
+            Case Constants.TidyCodeOpts.tdyKeyToUpper 'Turn all to uppercase. Leave anything in quotes
                 'parse each line. Convert each character until a double quote found on the right hand side
                 Dim p As Integer
                 Dim x As Integer
@@ -1187,7 +1187,7 @@ Public Class BasicV2Tools
 
                 Next
 
-            Case 2
+            Case Constants.TidyCodeOpts.tdyKeyAndTextToUpper
                 'Turn all to uppercase
                 For y As Integer = 0 To szSrc.GetUpperBound(0)
                     If szSrc(y) <> "" Then
@@ -1200,7 +1200,7 @@ Public Class BasicV2Tools
 
             ' Only the text of the first quoted string, with its closing quote, changes case. Code
             ' around it and lines without a quote stay as they are.
-            Case 3 'Turn all to uppercase. Start in code segment only. Leave anything in quotes
+            Case Constants.TidyCodeOpts.tdyTextToUpper 'Turn all to uppercase. Start in code segment only. Leave anything in quotes
                 'parse each line. Convert each character until a double quote found on the right hand side
                 Dim p As Integer
                 Dim x As Integer
@@ -1231,7 +1231,7 @@ Public Class BasicV2Tools
 
 
             ' Same split as case 1, with the text outside the first quoted string lowered instead.
-            Case 4 'Turn all to lowercase. Leave anything in quotes
+            Case Constants.TidyCodeOpts.tdyKeyToLower 'Turn all to lowercase. Leave anything in quotes
 
                 Dim p As Integer
                 Dim x As Integer = 0
@@ -1265,7 +1265,7 @@ Public Class BasicV2Tools
 
                 Next
 
-            Case 5
+            Case Constants.TidyCodeOpts.tdyKeyAndTextToLower
                 'Turn all to lowercase
                 For y As Integer = 0 To szSrc.GetUpperBound(0)
                     If szSrc(y) <> "" Then
@@ -1278,7 +1278,7 @@ Public Class BasicV2Tools
 
             ' Only the text of the first quoted string, with its closing quote, changes case. Code
             ' around it and lines without a quote stay as they are.
-            Case 6 'Turn all to lowercase. Start in code segment only. Leave anything in quotes
+            Case Constants.TidyCodeOpts.tdyTextToLower 'Turn all to lowercase. Start in code segment only. Leave anything in quotes
                 'parse each line. Convert each character until a double quote found on the right hand side
                 Dim p As Integer
                 Dim x As Integer
