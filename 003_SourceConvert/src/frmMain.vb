@@ -43,10 +43,10 @@ Public Class frmMain
 
         Select Case cboSourceType.SelectedIndex
 
-            Case 0
+            Case SourceType.Develop64
 
                 conv = New cDevelop64Converter
-            Case 1
+            Case SourceType.Genesis
                 conv = New cGenesisConverter
 
         End Select
@@ -70,10 +70,10 @@ Public Class frmMain
 
         Select Case cboSourceType.SelectedIndex
 
-            Case 0
+            Case SourceType.Develop64
 
                 conv = New cDevelop64Converter
-            Case 1
+            Case SourceType.Genesis
                 conv = New cGenesisConverter
 
         End Select
@@ -97,7 +97,7 @@ Public Class frmMain
 
         Select Case cboSourceType.SelectedIndex
 
-            Case 0
+            Case SourceType.Develop64
 
                 If bOpening = True Then
                     dlgFile = New OpenFileDialog
@@ -107,7 +107,7 @@ Public Class frmMain
                     dlgFile.Filter = ("ASM files (*.asm)|*.asm")
                 End If
 
-            Case 1
+            Case SourceType.Genesis
 
                 If bOpening = True Then
                     dlgFile = New OpenFileDialog
