@@ -153,10 +153,10 @@ Public Class cDevelop64Converter
             If szDest = "" Then
                 ' An empty destination shows the result in a modal preview instead of writing a
                 ' file.
-                Dim dlgProjects As New dlgPreview
+                Dim oPreview As New dlgPreview
 
-                dlgProjects.txtPreview.Text = stOutput.ToString
-                dlgProjects.ShowDialog()
+                oPreview.txtPreview.Text = stOutput.ToString
+                oPreview.ShowDialog()
             Else
                 System.IO.File.WriteAllText(szDest, stOutput.ToString)
             End If

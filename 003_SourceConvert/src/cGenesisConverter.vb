@@ -78,10 +78,10 @@ Public Class cGenesisConverter
 
             ' Output the file if a dest has been passed in
             If szDest = "" Then
-                Dim dlgProjects As New dlgPreview
+                Dim oPreview As New dlgPreview
 
-                dlgProjects.txtPreview.Text = stOutput.ToString
-                dlgProjects.ShowDialog()
+                oPreview.txtPreview.Text = stOutput.ToString
+                oPreview.ShowDialog()
             Else
                 System.IO.File.WriteAllText(szDest, stOutput.ToString)
             End If
