@@ -23,30 +23,30 @@ Public Class cGenesisConverter
 
             aszLines = szFilelines.Split(Chr(13))
 
-            Dim txtEvent As String = ""
+            Dim szLineText As String = ""
 
             For Each szSourceline As String In aszLines
 
                 ' Everything through the first ':' is dropped; with none, IndexOf gives -1 and
                 ' nothing is removed.
                 nStart = szSourceline.IndexOf(":") + 1
-                txtEvent = szSourceline.Remove(0, nStart)
+                szLineText = szSourceline.Remove(0, nStart)
 
                 szLabel = ""
                 szInstruction = ""
                 Dim szOutput As String
 
-                If txtEvent.StartsWith(" ") = False Then
-                    nFirstSpace = txtEvent.IndexOf(" ")
+                If szLineText.StartsWith(" ") = False Then
+                    nFirstSpace = szLineText.IndexOf(" ")
 
                     If nFirstSpace > -1 Then
-                        szLabel = Left(txtEvent, nFirstSpace)
+                        szLabel = Left(szLineText, nFirstSpace)
                     End If
 
                     ' With no space the label stays empty and the whole text is the instruction.
-                    szInstruction = Trim(txtEvent.Remove(0, szLabel.Length))
+                    szInstruction = Trim(szLineText.Remove(0, szLabel.Length))
                 Else
-                    szInstruction = Trim(txtEvent)
+                    szInstruction = Trim(szLineText)
                 End If
 
                 If szInstruction = ":" Then
