@@ -59,7 +59,7 @@ Public Class cPrg
         Dim nChecksum As Integer = 0
 
         For i = 0 To m_nSize - 1
-            nChecksum += CInt(m_byBuffer(i))
+            nChecksum += m_byBuffer(i)
         Next
 
         Return "0x" & nChecksum.ToString("X8")
