@@ -46,14 +46,11 @@ Public Class ctlRecentFileItem
     ''' spaces trimmed, plus "...", so at most 63 characters.
     ''' </summary>
     Private Function TruncateAtWord(input As String, length As Integer) As String
-        Dim sz As String = ""
         If (input Is Nothing) OrElse (input.Length < length) Then
             Return input
         End If
 
-        sz = String.Format("{0}...", input.Substring(0, length).Trim)
-
-        Return sz
+        Return String.Format("{0}...", input.Substring(0, length).Trim)
     End Function
     Public WriteOnly Property ProjectIcon As Integer
         Set(value As Integer)

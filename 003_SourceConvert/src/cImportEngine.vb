@@ -322,11 +322,9 @@ Public Class cImportEngine
     ''' </summary>
     Private Function StripCharsFromFilename(ByVal szFileName As String) As String
 
-        Dim szFile As String = ""
         Dim szPadding As String = Chr(&HA0)
-        szFile = szFileName.Trim(szPadding.ToCharArray)
 
-        Return szFile
+        Return szFileName.Trim(szPadding.ToCharArray)
     End Function
 
 End Class
