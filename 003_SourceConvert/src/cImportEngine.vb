@@ -105,16 +105,16 @@ Public Class cImportEngine
         Dim nRet As Integer = 0
 
         Select Case nAddress
-            Case &H1001%
-                nRet = &H1001%
-            Case &H401%
-                nRet = &H401%
+            Case TargetBasicAddress.VIC20ExpNone
+                nRet = TargetBasicAddress.VIC20ExpNone
+            Case TargetBasicAddress.VIC20Exp3K
+                nRet = TargetBasicAddress.VIC20Exp3K
             Case TargetBasicAddress.VIC20Exp8k, TargetBasicAddress.VIC20Exp16k, TargetBasicAddress.VIC20Exp24k
-                nRet = &H1201%
-            Case &H801%
-                nRet = &H801%
-            Case &H1C01%
-                nRet = &H1C01%
+                nRet = TargetBasicAddress.VIC20Exp8k
+            Case TargetBasicAddress.C64Prg
+                nRet = TargetBasicAddress.C64Prg
+            Case TargetBasicAddress.C128Prg
+                nRet = TargetBasicAddress.C128Prg
         End Select
 
         Return (nRet)
@@ -286,19 +286,19 @@ Public Class cImportEngine
             Dim szMachineName As String = ""
 
             Select Case nTargetMachine
-                Case &H801%
+                Case TargetBasicAddress.C64Prg
                     szMachineName = "Commodore 64"
-                Case &H1001%
+                Case TargetBasicAddress.VIC20ExpNone
                     szMachineName = "Unexpanded VIC20 / C16 / Plus4"
-                Case &H401%
+                Case TargetBasicAddress.VIC20Exp3K
                     szMachineName = "VIC20 with 3K expansion"
-                Case &H1201%
+                Case TargetBasicAddress.VIC20Exp8k
                     szMachineName = "VIC20 with 8K expansion"
-                Case &H1201%
+                Case TargetBasicAddress.VIC20Exp16k
                     szMachineName = "VIC20 with 16K expansion"
-                Case &H1201%
+                Case TargetBasicAddress.VIC20Exp24k
                     szMachineName = "VIC20 with 24K expansion"
-                Case &H1C01%
+                Case TargetBasicAddress.C128Prg
                     szMachineName = "Commodore 128 BASIC 7/7.1"
                 Case Else
                     szMachineName = "Unknown Machine"
