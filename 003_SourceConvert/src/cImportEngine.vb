@@ -304,12 +304,8 @@ Public Class cImportEngine
                     szMachineName = "Unknown Machine"
             End Select
 
-            Dim szOutput As String = ""
-
-            szOutput += sbOutput.ToString
-
             ' Only reached after the final line, so a partial listing is never stored.
-            m_szImportedText = szOutput
+            m_szImportedText = sbOutput.ToString
         Catch ex As EndOfStreamException
             bParsable = False
         Catch ex As Exception
