@@ -84,9 +84,9 @@ Partial Public Class frmProgram
     Private Sub ConvertToBase(conversion As ConversionMode)
         Dim frmScript As frmProgram = frmMain.m_project.CurrentSource
 
-        Dim _szDecimal As String = "0"
+        Dim szNumber As String = "0"
         Dim szContents As String = frmScript.FastColoredTextBox1.SelectedText
-        Dim _iDecimal As Integer = 0
+        Dim nValue As Integer = 0
 
         Try
             ' An empty selection throws here. A bad digit or a value outside Int32 also throws.
@@ -94,42 +94,42 @@ Partial Public Class frmProgram
             Select Case szContents.Chars(0)
                 Case "$"
                     ' Replace strips every "$", not only the prefix.
-                    _szDecimal = szContents.Replace("$", "")
-                    _iDecimal = Convert.ToInt32(_szDecimal, 16)
+                    szNumber = szContents.Replace("$", "")
+                    nValue = Convert.ToInt32(szNumber, 16)
                 Case "@"
-                    _szDecimal = szContents.Replace("@", "")
-                    _iDecimal = Convert.ToInt32(_szDecimal, 8)
+                    szNumber = szContents.Replace("@", "")
+                    nValue = Convert.ToInt32(szNumber, 8)
                 Case "%"
-                    _szDecimal = szContents.Replace("%", "")
-                    _iDecimal = Convert.ToInt32(_szDecimal, 2)
+                    szNumber = szContents.Replace("%", "")
+                    nValue = Convert.ToInt32(szNumber, 2)
                 Case Else
-                    _szDecimal = szContents
-                    _iDecimal = Convert.ToInt32(_szDecimal, 10)
+                    szNumber = szContents
+                    nValue = Convert.ToInt32(szNumber, 10)
             End Select
 
             ' Normalises decimal input, e.g. "007" becomes "7".
-            Dim szDecimal As String = _iDecimal.ToString
+            Dim szDecimal As String = nValue.ToString
 
             Select Case conversion
                 Case ConversionMode.BaseHex
                     ' Output is lower case and padded to two digits, e.g. 5 gives "$05" and 255
                     ' gives "$ff". A negative value gives its 32-bit two's complement, "$ffffffff"
                     ' for -1.
-                    _szDecimal = Convert.ToString(_iDecimal, 16)
-                    _szDecimal = "$" & _szDecimal.PadLeft(2, "0")
+                    szNumber = Convert.ToString(nValue, 16)
+                    szNumber = "$" & szNumber.PadLeft(2, "0")
                 Case ConversionMode.BaseBinary
-                    _szDecimal = Convert.ToString(_iDecimal, 2)
+                    szNumber = Convert.ToString(nValue, 2)
                     ' Padded to one byte, e.g. 5 gives "%00000101".
-                    _szDecimal = "%" & _szDecimal.PadLeft(8, "0")
+                    szNumber = "%" & szNumber.PadLeft(8, "0")
                 Case ConversionMode.BaseOctal
-                    _szDecimal = Convert.ToString(_iDecimal, 8)
+                    szNumber = Convert.ToString(nValue, 8)
                     ' For example, 8 gives "@010".
-                    _szDecimal = "@" & _szDecimal.PadLeft(3, "0")
+                    szNumber = "@" & szNumber.PadLeft(3, "0")
                 Case ConversionMode.BaseDecimal
-                    _szDecimal = szDecimal
+                    szNumber = szDecimal
             End Select
 
-            frmScript.FastColoredTextBox1.SelectedText = _szDecimal
+            frmScript.FastColoredTextBox1.SelectedText = szNumber
         Catch ex As Exception
             frmScript.FastColoredTextBox1.SelectedText = szContents
         End Try
