@@ -111,8 +111,8 @@ Partial Public Class frmProgram
         Dim szLineTemp As String = szLine
         Dim nStartQuote As Long
         Dim nEndQuote As Long
-        Dim bInclude As Boolean
-        Dim bPrevInclude As Boolean
+        Dim bIsWhitespace As Boolean
+        Dim bWasWhitespace As Boolean
         Dim bIgnore As Boolean
         Dim szRet As StringBuilder = New StringBuilder(szLineTemp.Length)
         bIgnore = False
@@ -128,14 +128,14 @@ Partial Public Class frmProgram
                 szRet.Append(szLineTemp(i))
 
             Else
-                bPrevInclude = bInclude
-                bInclude = Char.IsWhiteSpace(szLineTemp(i))
+                bWasWhitespace = bIsWhitespace
+                bIsWhitespace = Char.IsWhiteSpace(szLineTemp(i))
 
-                If Not (bInclude) Then
+                If Not (bIsWhitespace) Then
                     ' The length check stops leading whitespace from becoming a space. A pending
                     ' space is written only before the next non-whitespace character, so trailing
                     ' whitespace is dropped.
-                    If bPrevInclude AndAlso szRet.Length > 0 Then
+                    If bWasWhitespace AndAlso szRet.Length > 0 Then
                         szRet.Append(Space(1))
                     End If
                     szRet.Append(szLineTemp(i))
