@@ -1082,18 +1082,17 @@ Public Class BasicV2Tools
     Public Function StripWhitespaces(ByVal szLine As String) As String
 
         Dim s_IsWhitespace As Boolean
-        Dim szLineCopy As String = szLine
-        Dim s_StringBuilder As New System.Text.StringBuilder(szLineCopy.Length)
+        Dim s_StringBuilder As New System.Text.StringBuilder(szLine.Length)
 
         Dim index As Integer
-        For index = 0 To szLineCopy.Length - 1
+        For index = 0 To szLine.Length - 1
             Dim s_WasWhitespace As Boolean = s_IsWhitespace
-            s_IsWhitespace = Char.IsWhiteSpace(szLineCopy(index))
+            s_IsWhitespace = Char.IsWhiteSpace(szLine(index))
             If Not s_IsWhitespace Then
                 If s_WasWhitespace AndAlso s_StringBuilder.Length > 0 Then
                     s_StringBuilder.Append(Space(1))
                 End If
-                s_StringBuilder.Append(szLineCopy(index))
+                s_StringBuilder.Append(szLine(index))
             End If
         Next
         Return s_StringBuilder.ToString()

@@ -108,28 +108,27 @@ Partial Public Class frmProgram
     ''' apostrophe toggles the copy-as-is state.
     ''' </summary>
     Public Function StripWhitespaces(ByVal szLine As String) As String
-        Dim szLineTemp As String = szLine
         Dim nStartQuote As Long
         Dim nEndQuote As Long
         Dim bIsWhitespace As Boolean
         Dim bWasWhitespace As Boolean
         Dim bIgnore As Boolean
-        Dim szRet As StringBuilder = New StringBuilder(szLineTemp.Length)
+        Dim szRet As StringBuilder = New StringBuilder(szLine.Length)
         bIgnore = False
-        nStartQuote = InStr(szLineTemp, ControlChars.Quote)
-        nEndQuote = InStrRev(szLineTemp, ControlChars.Quote)
+        nStartQuote = InStr(szLine, ControlChars.Quote)
+        nEndQuote = InStrRev(szLine, ControlChars.Quote)
 
-        For i = 0 To szLineTemp.Length - 1
-            If szLineTemp(i) = ControlChars.Quote Or szLineTemp(i) = "'" Then
+        For i = 0 To szLine.Length - 1
+            If szLine(i) = ControlChars.Quote Or szLine(i) = "'" Then
                 bIgnore = Not (bIgnore)
             End If
 
             If bIgnore Then
-                szRet.Append(szLineTemp(i))
+                szRet.Append(szLine(i))
 
             Else
                 bWasWhitespace = bIsWhitespace
-                bIsWhitespace = Char.IsWhiteSpace(szLineTemp(i))
+                bIsWhitespace = Char.IsWhiteSpace(szLine(i))
 
                 If Not (bIsWhitespace) Then
                     ' The length check stops leading whitespace from becoming a space. A pending
@@ -138,7 +137,7 @@ Partial Public Class frmProgram
                     If bWasWhitespace AndAlso szRet.Length > 0 Then
                         szRet.Append(Space(1))
                     End If
-                    szRet.Append(szLineTemp(i))
+                    szRet.Append(szLine(i))
                 End If
             End If
         Next
