@@ -86,7 +86,7 @@ Public Class CmdParser
                     ' Splits on single spaces, so only the first word after the keyword counts.
                     ' Two spaces in a row produce an empty parameter.
                     Dim aszParams() As String = szCommand.Split(" "c)
-                    Dim dLvl As Integer = My.Settings.cfgAssyDumpLevel
+                    Dim nDumpLevel As Integer = My.Settings.cfgAssyDumpLevel
                     My.Settings.cfgAssyDumpLevel = 0
                     If aszParams.Count > 1 Then
                         If aszParams(1) = "PROJECT" Then
@@ -102,7 +102,7 @@ Public Class CmdParser
                         ProgramEventHandler.GeneratePrgToFile()
                     End If
                     My.Settings.cfgMakeFilename = ""
-                    My.Settings.cfgAssyDumpLevel = dLvl
+                    My.Settings.cfgAssyDumpLevel = nDumpLevel
                     ' Tells the caller a build was started. DEBUG never sets it.
                     m_szMakeResult = "##make##"
                 End If
@@ -112,7 +112,7 @@ Public Class CmdParser
                 Else
                     My.Settings.cfgMakeFilename = ""
                     Dim aszParams() As String = szCommand.Split(" "c)
-                    Dim dLvl As Integer = My.Settings.cfgAssyDumpLevel
+                    Dim nDumpLevel As Integer = My.Settings.cfgAssyDumpLevel
                     My.Settings.cfgAssyDumpLevel = 0
                     If aszParams.Count > 1 Then
                         If aszParams(1) = "PROJECT" Then
@@ -128,7 +128,7 @@ Public Class CmdParser
                         ProgramEventHandler.GenerateAndLoad()
                     End If
                     My.Settings.cfgMakeFilename = ""
-                    My.Settings.cfgAssyDumpLevel = dLvl
+                    My.Settings.cfgAssyDumpLevel = nDumpLevel
                     m_szMakeResult = "##make##"
                 End If
             ElseIf szCommand.StartsWith("DEBUG") Then
@@ -137,7 +137,7 @@ Public Class CmdParser
                 Else
                     My.Settings.cfgMakeFilename = ""
                     Dim aszParams() As String = szCommand.Split(" "c)
-                    Dim dLvl As Integer = My.Settings.cfgAssyDumpLevel
+                    Dim nDumpLevel As Integer = My.Settings.cfgAssyDumpLevel
                     My.Settings.cfgAssyDumpLevel = 0
                     If aszParams.Count > 1 Then
                         If aszParams(1) = "PROJECT" Then
@@ -151,7 +151,7 @@ Public Class CmdParser
                         m_szCmdResult = "Starting debugger..."
                     End If
                     My.Settings.cfgMakeFilename = ""
-                    My.Settings.cfgAssyDumpLevel = dLvl
+                    My.Settings.cfgAssyDumpLevel = nDumpLevel
                 End If
             ElseIf szCommand = "CMD" Then
                 ProjectEventHandler.OpenCMD()
