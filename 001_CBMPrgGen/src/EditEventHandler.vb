@@ -61,8 +61,7 @@ Module EditEventHandler
         For i As Integer = 0 To aszLines.Length - 1
             aszLines(i) = fnChange(aszLines(i))
         Next
-        Dim szText As String = String.Join(vbCrLf, aszLines)
-        fctb.SelectedText = szText
+        fctb.SelectedText = String.Join(vbCrLf, aszLines)
         fctb.Selection = New Range(fctb, 0, nFirst, fctb.Lines(nLast).Length, nLast)
     End Sub
 
