@@ -61,7 +61,7 @@ Partial Public Class frmProgram
     End Sub
     Private Sub frmProgram_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
 
-        Dim DataObject As System.Windows.Forms.TreeNode
+        Dim oNode As System.Windows.Forms.TreeNode
         Dim szFullname As String
 
         If e.Data.GetData(DataFormats.FileDrop) IsNot Nothing Then
@@ -70,8 +70,8 @@ Partial Public Class frmProgram
             frmMain.OpenFileAfterDragDrop(szFullname)
         ElseIf e.Data.GetDataPresent("System.Windows.Forms.TreeNode", False) Then
             ' A dragged tree node inserts its text at the caret, not a file.
-            DataObject = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), System.Windows.Forms.TreeNode)
-            FastColoredTextBox1.InsertText(DataObject.Text)
+            oNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), System.Windows.Forms.TreeNode)
+            FastColoredTextBox1.InsertText(oNode.Text)
         End If
     End Sub
 #End Region
