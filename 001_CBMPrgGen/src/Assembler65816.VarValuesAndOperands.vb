@@ -62,22 +62,22 @@ Partial Public Class Assembler65816
                                 If szPar = mvar2.GetVarname Then
                                     Select Case ePars
                                         Case Evaluation.None
-                                            nValue = VarTextToInt(mvar2.Value)
+                                            nValue = ValueWithBase(mvar2.Value)
                                         Case Evaluation.Add
                                             ' Val reads the leading number of the right-hand
                                             ' side and ignores trailing text, so "tab+4x" adds 4
                                             ' and "tab+x" adds 0.
-                                            nValue = VarTextToInt(mvar2.Value) + Val(szPars(1))
+                                            nValue = ValueWithBase(mvar2.Value) + Val(szPars(1))
                                         Case Evaluation.Divide
                                             ' The quotient is a Double and is rounded to the
                                             ' nearest even integer on assignment. For example,
                                             ' 1001/2 = 500.5 becomes 500 and 1003/2 = 501.5
                                             ' becomes 502.
-                                            nValue = VarTextToInt(mvar2.Value) / Val(szPars(1))
+                                            nValue = ValueWithBase(mvar2.Value) / Val(szPars(1))
                                         Case Evaluation.Multiply
-                                            nValue = VarTextToInt(mvar2.Value) * Val(szPars(1))
+                                            nValue = ValueWithBase(mvar2.Value) * Val(szPars(1))
                                         Case Evaluation.Subtract
-                                            nValue = VarTextToInt(mvar2.Value) - Val(szPars(1))
+                                            nValue = ValueWithBase(mvar2.Value) - Val(szPars(1))
                                     End Select
                                     bFound = True
                                     Exit For
@@ -120,22 +120,6 @@ Partial Public Class Assembler65816
                 Exit For
             End If
         Next
-    End Function
-
-    ''' <summary>
-    ''' Reads variable text as an integer, decoding the $ hex, % binary and @ octal prefixes.
-    ''' </summary>
-    Private Function VarTextToInt(sText As String) As Integer
-        Select Case sText(0)
-            Case "$"c
-                Return Convert.ToInt32(sText.Substring(1), 16)
-            Case "%"c
-                Return Convert.ToInt32(sText.Substring(1), 2)
-            Case "@"c
-                Return Convert.ToInt32(sText.Substring(1), 8)
-            Case Else
-                Return CInt(sText)
-        End Select
     End Function
 
     ''' <summary>

@@ -175,6 +175,19 @@ Module AssemblerFunction
         End If
     End Function
 
+    ''' <summary>
+    ''' Reads a number written with the $ hex, % binary or @ octal prefix, or in decimal. Throws
+    ''' when the text is none of these.
+    ''' </summary>
+    Public Function ValueWithBase(ByVal szValue As String) As Integer
+        Select Case szValue(0)
+            Case "$"c : Return Convert.ToInt32(szValue.Substring(1), 16)
+            Case "%"c : Return Convert.ToInt32(szValue.Substring(1), 2)
+            Case "@"c : Return Convert.ToInt32(szValue.Substring(1), 8)
+            Case Else : Return CInt(szValue)
+        End Select
+    End Function
+
 
     ''' <summary>
     ''' The text of an assembler error code for the error list: the AssemblyError values, the

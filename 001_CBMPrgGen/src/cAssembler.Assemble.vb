@@ -620,12 +620,7 @@ Partial Public Class cAssembler
     ''' </summary>
     Private Function GetValueWithBase(ByVal szValue As String) As Integer
         Try
-            Select Case szValue(0)
-                Case "$"c : Return Convert.ToInt32(szValue.Substring(1), 16)
-                Case "%"c : Return Convert.ToInt32(szValue.Substring(1), 2)
-                Case "@"c : Return Convert.ToInt32(szValue.Substring(1), 8)
-                Case Else : Return CInt(szValue)
-            End Select
+            Return ValueWithBase(szValue)
         Catch ex As Exception
             Return 0
         End Try
