@@ -472,17 +472,8 @@ Partial Public Class c6510CPU
     End Sub
 
     Public Sub CopyMemory(ByVal nStartAddr As Integer, ByVal nEndAddr As Integer, ByVal nDestAddr As Integer)
-        Dim i As Integer = 0
-        If nDestAddr > nStartAddr And nDestAddr <= nEndAddr Then
-            For i = nEndAddr To nStartAddr Step -1
-                m_byBuffer(nDestAddr + i - nStartAddr) = m_byBuffer(i)
-            Next i
-        Else
-            For i = nStartAddr To nEndAddr
-                m_byBuffer(nDestAddr) = m_byBuffer(i)
-                nDestAddr += 1
-            Next i
-        End If
+        ' Array.Copy reads an overlapping source before it is overwritten.
+        Array.Copy(m_byBuffer, nStartAddr, m_byBuffer, nDestAddr, nEndAddr - nStartAddr + 1)
     End Sub
 
     Public Sub ClearRegisters()

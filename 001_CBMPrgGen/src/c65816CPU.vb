@@ -343,20 +343,8 @@ Partial Public Class c65816CPU
         Next
     End Sub
     Public Sub CopyMemory(nStartAddr As Integer, nEndAddr As Integer, nDestAddr As Integer)
-        Dim n As Integer = 0
-
-        ' Copies downward one byte at a time when nDestAddr lies inside (nStartAddr, nEndAddr],
-        ' so the source is read before it is overwritten. Otherwise it copies upward.
-        If nDestAddr > nStartAddr And nDestAddr <= nEndAddr Then
-            For n = nEndAddr To nStartAddr Step -1
-                m_byBuffer(nDestAddr + n - nStartAddr) = m_byBuffer(n)
-            Next
-        Else
-            For n = nStartAddr To nEndAddr
-                m_byBuffer(nDestAddr) = m_byBuffer(n)
-                nDestAddr += 1
-            Next
-        End If
+        ' Array.Copy reads an overlapping source before it is overwritten.
+        Array.Copy(m_byBuffer, nStartAddr, m_byBuffer, nDestAddr, nEndAddr - nStartAddr + 1)
     End Sub
     Public Sub ClearRegisters()
         m_AReg = 0
