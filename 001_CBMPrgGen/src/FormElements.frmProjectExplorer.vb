@@ -6,7 +6,6 @@ Public Class frmProjectExplorer
     ''' Set by a right-click on a category node; read by the Add New and Add Existing handlers.
     ''' </summary>
     Private m_fileType As sourceFileType
-    Private m_bShiftPressed As Boolean
     Public mySelectedNode As TreeNode
     ''' <summary>
     ''' Holds node texts, not paths, of the folders the user has expanded.
@@ -18,7 +17,6 @@ Public Class frmProjectExplorer
         MyBase.New()
         'This call is important for the form designer
         InitializeComponent()
-        m_bShiftPressed = False
     End Sub
 
     ''' <summary>
@@ -411,8 +409,6 @@ Public Class frmProjectExplorer
     ''' </summary>
     Private Sub tvProject_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tvProject.KeyUp
         Select Case e.KeyCode
-            Case Keys.ShiftKey
-                Me.m_bShiftPressed = False
             Case Keys.Delete
 
                 Dim N As TreeNode = tvProject.SelectedNode
@@ -421,15 +417,6 @@ Public Class frmProjectExplorer
                 frmMain.Cursor = Cursors.Default
 
         End Select
-    End Sub
-
-    ''' <summary>
-    ''' The flag stays True until a ShiftKey key-up reaches the tree.
-    ''' </summary>
-    Private Sub tvProject_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tvProject.KeyDown
-        If e.KeyCode = Windows.Forms.Keys.ShiftKey Then
-            Me.m_bShiftPressed = True
-        End If
     End Sub
 
     Private Sub CloneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloneToolStripMenuItem.Click
@@ -989,18 +976,18 @@ Public Class frmProjectExplorer
             If treeView.SelectedNode IsNot hoverNode Then
                 treeView.SelectedNode = hoverNode
             End If
-                Dim draggedNode As TreeNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
+            Dim draggedNode As TreeNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
 
-                ' Now determine if this is a valid target.  A valid target is any node not below
-                ' the node being draggedNode.
-                While hoverNode IsNot Nothing
-                    If hoverNode Is draggedNode Then
-                        e.Effect = DragDropEffects.None
-                        Exit Sub
-                    End If
+            ' Now determine if this is a valid target.  A valid target is any node not below
+            ' the node being draggedNode.
+            While hoverNode IsNot Nothing
+                If hoverNode Is draggedNode Then
+                    e.Effect = DragDropEffects.None
+                    Exit Sub
+                End If
 
-                    hoverNode = hoverNode.Parent
-                End While
+                hoverNode = hoverNode.Parent
+            End While
 
             ' If it hasn't bailed out yet, its ok to drop.
             e.Effect = DragDropEffects.Move
