@@ -315,7 +315,8 @@ Partial Public Class Project
                 For Each line As String In szLines
 
                     ' Only the first origin line in a file counts.
-                    If line.Replace(" ", "").Replace(vbTab, "").StartsWith("*=") Or line.Replace(" ", "").Replace(vbTab, "").StartsWith("@=") Then
+                    Dim szBare As String = line.Replace(" ", "").Replace(vbTab, "")
+                    If szBare.StartsWith("*=") Or szBare.StartsWith("@=") Then
                         nStartAddress = GetStartAddress(line)
                         Exit For
                     End If

@@ -136,13 +136,11 @@ Public Class cMacro
         ' 1. look for cheap label
         ' 2. do the paramters replacement
 
-        Dim szUniqueName As String
         Dim nCodeline As Integer
         Dim szCheapLabels As New Collection
         Dim myCheapLabel As cCheapLabel
         Dim szReplaceLabel As String
 
-        szUniqueName = m_szUniqueName
         For Each szCodeLine As String In szCode
             ' Tabs become spaces and runs of spaces collapse, so Split puts a label in element 0
             ' and an indented line yields an empty element 0.
@@ -164,13 +162,13 @@ Public Class cMacro
                                     If szLineArray(0).StartsWith("@") Then
                                         szReplaceLabel = szLineArray(0) & "{" & CBMPrgGen.frmMain.GetLabelID.ToString("d5") & "}"
                                         szReplaceLabel = szReplaceLabel.Replace("@", "~~~")
-                                        szCheapLabels.Add(New cCheapLabel(szUniqueName, szLineArray(0), szReplaceLabel))
+                                        szCheapLabels.Add(New cCheapLabel(m_szUniqueName, szLineArray(0), szReplaceLabel))
                                     Else
                                         ' A label renamed by an earlier expansion drops its
                                         ' 7-character "{nnnnn}" suffix and takes the current ID.
                                         If szLineArray(0).StartsWith("~~~") Then
                                             szReplaceLabel = Left(szLineArray(0), Len(szLineArray(0)) - 7) & "{" & CBMPrgGen.frmMain.GetLabelID.ToString("d5") & "}"
-                                            szCheapLabels.Add(New cCheapLabel(szUniqueName, szLineArray(0), szReplaceLabel))
+                                            szCheapLabels.Add(New cCheapLabel(m_szUniqueName, szLineArray(0), szReplaceLabel))
                                         End If
 
                                     End If
