@@ -166,7 +166,7 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("@SPHERE", &H4F, &HFE))
         m_cKeywords.Add(New cKeyWord("@CYLNDR", &H50, &HFE))
         m_cKeywords.Add(New cKeyWord("@TOROID", &H51, &HFE))
-        m_cKeywords.Add(New cKeyWord("@MOVSPR", &H5A, &HFE))
+        m_cKeywords.Add(New cKeyWord("@MOVSPR", &H5B, &HFE))
 
         m_cKeywords.Add(New cKeyWord("@CBRUSH", &H43, &HFE))
         m_cKeywords.Add(New cKeyWord("BSAVE", &H10, &HFE, "bS"))
@@ -801,7 +801,7 @@ Partial Public Class CBasic
         m_cKeywords.Add(New cKeyWord("@sphere", &H4F, &HFE))
         m_cKeywords.Add(New cKeyWord("@cylndr", &H50, &HFE))
         m_cKeywords.Add(New cKeyWord("@toroid", &H51, &HFE))
-        m_cKeywords.Add(New cKeyWord("@movspr", &H5A, &HFE))
+        m_cKeywords.Add(New cKeyWord("@movspr", &H5B, &HFE))
         m_cKeywords.Add(New cKeyWord("@cbrush", &H43, &HFE))
         m_cKeywords.Add(New cKeyWord("bsave", &H10, &HFE))
         m_cKeywords.Add(New cKeyWord("bload", &H11, &HFE))

@@ -16,6 +16,7 @@ Public Class BasicTests
     <InlineData(Constants.targetMachine.C16, "10 scnclr:color1,2", "01 10 0C 10 0A 00 E8 3A E7 31 2C 32 00 00 00")>
     <InlineData(Constants.targetMachine.PETBV4, "10 dload""x""", "01 04 0A 04 0A 00 D6 22 58 22 00 00 00")>
     <InlineData(Constants.targetMachine.C128, "10 bank0:graphic1", "01 1C 0C 1C 0A 00 FE 02 30 3A DE 31 00 00 00")>
+    <InlineData(Constants.targetMachine.C128, "10 @zoom:@movspr", "01 1C 0B 1C 0A 00 FE 5A 3A FE 5B 00 00 00")>
     <InlineData(Constants.targetMachine.Mega65, "10 border0", "01 20 09 20 0A 00 FE 3C 30 00 00 00")>
     <InlineData(Constants.targetMachine.X16, "10 vpoke1,0,0", "00 10 0C 10 0A 00 CE 84 31 2C 30 2C 30 00 00 00")>
     Public Sub TokenisesEachDialectFamily(ByVal eTarget As Constants.targetMachine, ByVal szLine As String, ByVal szExpected As String)
@@ -38,8 +39,8 @@ Public Class BasicTests
 
     ''' <summary>
     ''' The tokens of a C128 line (10 bank0:print"{clr}h") as the BASIC import reads them back:
-    ''' a one-byte token, a prefix that finds no token of its own and then the prefixed token, and
-    ''' characters and control codes through the screen code table.
+    ''' a one-byte token, a prefix that finds no token of its own and then the prefixed token
+    ''' (BANK, @ZOOM), and characters and control codes through the screen code table.
     ''' </summary>
     <Fact>
     Public Sub ReadsTokensBackToText()
@@ -48,6 +49,7 @@ Public Class BasicTests
         Assert.Equal("LAST_TOKEN", oBasic.GetTokenString(&HFE, 0))
         Assert.Equal("BANK", oBasic.GetTokenString(&H2, &HFE), ignoreCase:=True)
         Assert.Equal("PRINT", oBasic.GetTokenString(&H99, 0), ignoreCase:=True)
+        Assert.Equal("@ZOOM", oBasic.GetTokenString(&H5A, &HFE), ignoreCase:=True)
         Assert.Equal("0", oBasic.GetScreenCodeString(&H30))
         Assert.Equal("{clr}", oBasic.GetScreenCodeString(&H93))
         Assert.Equal("h", oBasic.GetScreenCodeString(&H48))
