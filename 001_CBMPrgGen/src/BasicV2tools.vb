@@ -359,8 +359,9 @@ Public Class BasicV2Tools
                 If szReversed(nPos) >= "a" And szReversed(nPos) <= "z" _
                     Or szReversed(nPos) >= "A" And szReversed(nPos) <= "Z" Then
                     bBuildingLineNum = False
-                    ' The letter is not a separator, so the slot step taken for it is undone.
-                    nCounter -= 1
+                    ' A letter right after a run ends that run, as a separator does; a letter after
+                    ' a separator is no separator itself, so the slot step taken for it is undone.
+                    If strLineNumbers(nCounter - 1) = "" Then nCounter -= 1
                 End If
 
             End If
