@@ -329,10 +329,11 @@ Public Class BasicV2Tools
     End Function
 
     ''' <summary>
-    ''' Reads the line backwards, collecting digit runs. Each other non-letter character moves on to
-    ''' the next slot, and the first letter stops the scan. Runs are reversed back to normal digit
-    ''' order but listed right to left: "on x goto 100,200" fills "200" then "100" and returns 2.
-    ''' strLineNumbers is filled in the caller's array.
+    ''' Reads the line backwards, collecting digit runs. A non-digit after a run moves on to the next
+    ''' slot, so blanks and commas between targets leave no empty slot, and the first letter stops
+    ''' the scan. Runs are reversed back to normal digit order but listed right to left:
+    ''' "on x goto 100, 200" fills "200" then "100" and returns 2. strLineNumbers is filled in the
+    ''' caller's array.
     ''' </summary>
     Public Function GetONLineNumbers(ByVal szLine As String, ByVal nStartPos As Integer, ByVal strLineNumbers() As String) As Integer
         Dim nPos As Integer
@@ -348,20 +349,19 @@ Public Class BasicV2Tools
         nCounter = 0
         Dim bBuildingLineNum As Boolean = True
         strLineNumbers(nCounter) = ""
-        ' A line ending in anything but a digit leaves slot 0 empty, which the caller reports as a
-        ' missing target.
+        ' A statement with no digits after its last letter leaves slot 0 empty, which the caller
+        ' reports as a missing target.
         Do While bBuildingLineNum = True
             If IsNumeric(szReversed(nPos)) Then
                 strLineNumbers(nCounter) &= szReversed(nPos)
             Else
-                nCounter += 1
+                ' Only the first non-digit after a run ends it; the slot count is then the number
+                ' of runs, the one next to the keyword included.
+                If strLineNumbers(nCounter) <> "" Then nCounter += 1
                 'We check for alpha characters in case the BASIC interpreter errors due to an undefined statement
                 If szReversed(nPos) >= "a" And szReversed(nPos) <= "z" _
                     Or szReversed(nPos) >= "A" And szReversed(nPos) <= "Z" Then
                     bBuildingLineNum = False
-                    ' A letter right after a run ends that run, as a separator does; a letter after
-                    ' a separator is no separator itself, so the slot step taken for it is undone.
-                    If strLineNumbers(nCounter - 1) = "" Then nCounter -= 1
                 End If
 
             End If
