@@ -11,8 +11,9 @@ Public Class MemoryTests
 
     ''' <summary>
     ''' Set writes $C010-$C012 (hex and decimal values) and selects their line; Go to $1000 selects
-    ''' line $100; Find "5,$8D" from there finds $C011 and selects line $C01 again. The hex editor
-    ''' opens an 18-byte file through its Open button, takes $AB typed over offset $11 and saves it.
+    ''' line $100; Find "5,$8D" from there finds $C011 and selects line $C01 again, and Find "^_
+    ''' finds the up and back arrows ($5E $5F) at $D010. The hex editor opens an 18-byte file
+    ''' through its Open button, takes $AB typed over offset $11 and saves it.
     ''' </summary>
     <Fact>
     Public Sub ViewerSetsGoesToAndFindsAndHexEditorSavesAByte()
@@ -45,6 +46,16 @@ Public Class MemoryTests
             Assert.Equal("$1000", szFrom)
             Assert.Equal(&HC01, frm.lstMemory.SelectedIndex)
             Assert.Equal(&HC01, frm.lstMemory.TopIndex)
+
+            Main.m_oMemory.m_byRAM(&HD010) = &H5E
+            Main.m_oMemory.m_byRAM(&HD011) = &H5F
+            AnswerModal(Of dlgFindMemory)(Sub(dlg)
+                                               dlg.txtFind.Text = """^_"
+                                               dlg.btnFind.PerformClick()
+                                               dlg.Close()
+                                           End Sub)
+            frm.btnFind.PerformClick()
+            Assert.Equal(&HD01, frm.lstMemory.SelectedIndex)
         Finally
             frm.Close()
         End Try

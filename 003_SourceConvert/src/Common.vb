@@ -2,8 +2,8 @@ Module Common
 
 #Region "PETASCII Conversion Function"
     ''' <summary>
-    ''' Only the first character of szCode is used. Codes 96-127 drop by 32, 32-93 pass through, and
-    ''' any other code drops by 96. Example: "a" (97) gives 65.
+    ''' Only the first character of szCode is used. Codes 96-127 drop by 32, 0-95 pass through, and
+    ''' codes above 127 drop by 96. Example: "a" (97) gives 65.
     ''' </summary>
     Public Function GetByteFromPETASCII(ByVal szCode As String) As Byte
 
@@ -13,9 +13,9 @@ Module Common
         Select Case nByteCode
             Case 96 To 127
                 nCode = nByteCode - 32
-            Case 64 To 93
+            Case 64 To 95
                 nCode = Asc(szCode)
-            Case 32 To 63
+            Case 0 To 63
                 nCode = Asc(szCode)
             Case Else
                 nCode = nByteCode - 96
