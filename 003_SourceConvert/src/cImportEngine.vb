@@ -253,7 +253,9 @@ Public Class cImportEngine
                             If m_byPrgBuffer(nMemPtr) <= &HCB Then
                                 sbOutput.Append(m_oBasic.GetTokenString(m_byPrgBuffer(nMemPtr)))
                             ElseIf m_byPrgBuffer(nMemPtr) = &HCE And m_byPrgBuffer(nMemPtr + 1) >= &H2 And m_byPrgBuffer(nMemPtr + 1) <= &HA Then
+                                ' BASIC 7 keywords under prefix &HCE, from POT (&H2) to POINTER (&HA).
                                 nMemPtr += 1
+                                sbOutput.Append(Split("POT,BUMP,PEN,RSPPOS,RSPRITE,RSPCOLOR,XOR,RWINDOW,POINTER", ",")(m_byPrgBuffer(nMemPtr) - 2))
                             ElseIf m_byPrgBuffer(nMemPtr) = &HFE And m_byPrgBuffer(nMemPtr + 1) >= &H2 And m_byPrgBuffer(nMemPtr + 1) <= &H37 Then
                                 nMemPtr += 1
                                 sbOutput.Append(m_oBasic.GetTokenString(m_byPrgBuffer(nMemPtr)))

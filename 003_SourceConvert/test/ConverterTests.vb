@@ -114,6 +114,16 @@ Public Class ConverterTests
     End Sub
 
     <Fact>
+    Public Sub ListsTheKeywordsUnderPrefixCE()
+        ' BASIC 7 writes POT, XOR and their kin as $CE and a second byte.
+        Dim szPrg As String = WriteGenesisPrg(New Object() {":A ", &HCE, &H2, "(1)"}, New Object() {":B ", &HCE, &H8})
+
+        Dim aszLines() As String = ConvertToText(New SourceConvert.cGenesisConverter, szPrg)
+
+        Assert.Equal({"A       POT(1)", "B       XOR", "        ", ""}, aszLines)
+    End Sub
+
+    <Fact>
     Public Sub PreviewShowsTheConversionWithoutWritingAFile()
         Dim szTxt As String = TempFile(".txt")
         File.WriteAllLines(szTxt, {"STRADR EQU $C000"})
