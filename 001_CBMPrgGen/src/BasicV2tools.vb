@@ -241,7 +241,8 @@ Public Class BasicV2Tools
 
                                 szWholeLine = Replace(szWholeLine, strCmd, "", 1, 1)
                                 szWholeLine = Replace(szWholeLine, strOSLineNum, "", 1, 1)
-                            Else
+                            ElseIf strOSLineNum <> "" Then
+                                ' Only a number that names no line is refused; a RUN with no number stays as it is.
                                 frmMain.m_Logger.LogWarning("Line """ & szLine & """ does not refer to an existing line number.", fileName, y + 1)
                                 bOutOfRange = True
                             End If
@@ -403,8 +404,8 @@ Public Class BasicV2Tools
         strLine = Trim(Right(szLine, Len(szLine) - nCmdLen))
         nPos = 0
         strSearch = ""
-        ' strLine(0) is read before any length check, so some text must follow the command.
-        Do While IsNumeric(strLine(nPos))
+        ' With no digits after the command, strLine comes back empty.
+        Do While nPos < Len(strLine) AndAlso IsNumeric(strLine(nPos))
             strSearch &= strLine(nPos)
             nPos += 1
             If nPos >= Len(strLine) Then Exit Do

@@ -57,16 +57,17 @@ Public Class BasicTests
 
     ''' <summary>
     ''' Line numbers and the targets of GOTO, GOSUB, THEN and ON ... GOTO follow the new numbering,
-    ''' also where an ON target follows its keyword without a blank or a blank follows a comma.
+    ''' also where an ON target follows its keyword without a blank or a blank follows a comma; a RUN
+    ''' without a number stays as it is.
     ''' </summary>
     <Fact>
     Public Sub RenumbersLinesAndJumpTargets()
         NewProject(Constants.targetMachine.C64)
         Dim aszSource() As String = {"10 print""a""", "20 goto 10", "30 gosub 20:if x then 10", "40 on x goto 10,20,30",
-                                     "50 on x gosub10,40", "60 on x goto 20, 30"}
+                                     "50 on x gosub10,40", "60 on x goto 20, 30", "70 if x then run"}
         Dim szResult As String = New BasicV2Tools().Renumber(100, 10, aszSource, "prog.bas")
         Assert.Equal(String.Join(vbCrLf, {"100 print""a""", "110 goto 100", "120 gosub 110:if x then 100", "130 on x goto 100,110,120",
-                                          "140 on x gosub100,130", "150 on x goto 110, 120"}), szResult)
+                                          "140 on x gosub100,130", "150 on x goto 110, 120", "160 if x then run"}), szResult)
     End Sub
 
     ''' <summary>
