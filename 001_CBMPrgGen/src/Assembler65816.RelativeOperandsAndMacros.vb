@@ -543,7 +543,7 @@ ValidateValue:
                     ' name and the remainder becomes its first code line.
                     Dim szSplit() As String = szMacroName.Split(" ")
                     If szSplit.Count > 1 Then
-                        Dim s As String = szMacroName.Replace(szSplit(0), "")
+                        Dim s As String = szMacroName.Substring(szSplit(0).Length)
                         If MacroExists(False, szFile, szSplit(0)) Then
                             cMacroErrors.Add(New cMacroError(-34, nLineNo, szMacroName, szFile))
                             bDuplicateMacro = True

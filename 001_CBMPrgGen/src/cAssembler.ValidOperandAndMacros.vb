@@ -361,7 +361,7 @@ Partial Public Class cAssembler
                         ' "defm name code" defines the macro and takes the rest of the line as its
                         ' first code line.
                         If MacroCodeLine.Count > 1 Then
-                            Dim SourceLineCode As String = szSavedMacroName.Replace(MacroCodeLine(0), "")
+                            Dim SourceLineCode As String = szSavedMacroName.Substring(MacroCodeLine(0).Length)
                             ' A name already defined in this file, or in any file if it ends with
                             ' "$", is reported as -34.
                             If MacroExists(False, szSourceFile, MacroCodeLine(0)) Then
