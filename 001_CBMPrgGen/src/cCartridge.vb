@@ -6,7 +6,7 @@ Public Class cCartridge
     Private Const BASE = 0
     Private Const CHIPBASE = 64
 
-    Private m_Type As AssemblerConstants.Cartridge
+    Private m_Type As AssemblerConstants.Cartridge = CType(My.Settings.cfgCrtCartType, AssemblerConstants.Cartridge)
     ''' <summary>
     ''' Declared with upper bound 65536, so each buffer holds 65537 bytes.
     ''' </summary>
@@ -42,8 +42,8 @@ Public Class cCartridge
         m_byBuffer(BASE + &H14) = Convert.ToInt32(frmMain.m_project.CrtVersionHigh)
         m_byBuffer(BASE + &H15) = Convert.ToInt32(frmMain.m_project.CrtVersionLow)
 
-        m_byBuffer(BASE + &H16) = CLng(frmMain.m_project.CrtVersionHigh) >> 8
-        m_byBuffer(BASE + &H17) = CLng(frmMain.m_project.CrtVersionLow) And &HFF
+        m_byBuffer(BASE + &H16) = CInt(m_Type) >> 8
+        m_byBuffer(BASE + &H17) = CInt(m_Type) And &HFF
 
         If frmMain.m_project.CrtEXROMActive Then
             m_byBuffer(BASE + &H18) = 1

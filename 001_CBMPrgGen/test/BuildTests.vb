@@ -132,4 +132,22 @@ Public Class BuildTests
         Assert.Equal(Bytes("A9 05 60"), abPrg.Skip(abPrg.Length - 3).ToArray())
     End Sub
 
+    ''' <summary>
+    ''' The cartridge header holds the version at $14-$15 and the hardware type setting at
+    ''' $16-$17, both high byte first.
+    ''' </summary>
+    <Fact>
+    Public Sub ACartridgeHeaderHoldsItsVersionAndHardwareType()
+        NewProject(Constants.targetMachine.C64, "main.asm", "*=$8000")
+        Dim nSaved As Integer = CBMPrgGen.My.Settings.cfgCrtCartType
+        Try
+            CBMPrgGen.My.Settings.cfgCrtCartType = AssemblerConstants.Cartridge.MagicDesk
+            Dim oCartridge As New cCartridge(New Byte(65536) {})
+            oCartridge.GenerateHeader()
+            Assert.Equal(Bytes("01 00 00 13"), oCartridge.m_byBuffer.Skip(&H14).Take(4).ToArray())
+        Finally
+            CBMPrgGen.My.Settings.cfgCrtCartType = nSaved
+        End Try
+    End Sub
+
 End Class
