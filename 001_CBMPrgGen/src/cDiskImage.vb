@@ -1185,11 +1185,11 @@ Public Class cDiskImage
                 Found = CheckTrack(Track)
                 If Not Found Then
                     ' Tracks below DirTrack are searched downwards to track 1. The search then
-                    ' jumps to track 19, the one after directory track 18 of D64 and D71, and
+                    ' jumps to the track after DirTrack (19 on D64 and D71, 41 on D81) and
                     ' goes upwards until it passes Tracks.
                     If Track < DirTrack Then
                         Track = CByte(Track - 1)
-                        If Track = 0 Then Track = 19
+                        If Track = 0 Then Track = CByte(DirTrack + 1)
                     Else
                         Track = CByte(Track + 1)
                         If Track > Tracks Then

@@ -36,4 +36,26 @@ Public Class DiskImageTests
         Assert.Equal(abyProgram, CBMPrgGen.DiskModule.LoadFromDisk("HELLO"))
     End Sub
 
+    ''' <summary>
+    ''' A D81 whose tracks below the directory track 40 are full saves onto track 41.
+    ''' </summary>
+    <Fact>
+    Public Sub SavesOntoTheUpperTracksOfAD81WhoseLowerTracksAreFull()
+        Dim szImage As String = TempFile(".d81")
+        Dim szHostPrg As String = TempFile(".prg")
+        File.WriteAllBytes(szHostPrg, {1, 8, 96})
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "FULL")
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        For nTrack As Integer = 1 To 39
+            For nSector As Integer = 0 To 39
+                CBMPrgGen.DiskModule.DiskImage.OccupySector(nTrack, nSector)
+            Next
+        Next
+        Dim tSave = Threading.Tasks.Task.Run(Function() CBMPrgGen.DiskModule.DiskImage.CopyToDisk("UP.prg", szHostPrg))
+        Assert.True(tSave.Wait(10000))
+        Assert.True(tSave.Result)
+        Assert.Equal(41, CBMPrgGen.DiskModule.DiskImage.Directory.Single(Function(d) d.FileName = "UP").FirstTrack)
+        Assert.Equal(New Byte() {1, 8, 96}, CBMPrgGen.DiskModule.LoadFromDisk("UP"))
+    End Sub
+
 End Class
