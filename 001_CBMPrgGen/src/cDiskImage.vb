@@ -517,8 +517,8 @@ Public Class cDiskImage
     End Sub
 
     ''' <summary>
-    ''' Returns the first exact match over the whole Directory array, scratched entries
-    ''' included, or -1 when none.
+    ''' Returns the first exact match among the entries that are not scratched, or -1 when
+    ''' none.
     ''' </summary>
     Public Function FindFile(ByVal FName As String) As Integer
         Dim Result As Integer
@@ -526,7 +526,7 @@ Public Class cDiskImage
         Result = -1
 
         For I = 0 To Directory.Length - 1
-            If Directory(I).FileName = FName Then
+            If Directory(I).FileName = FName AndAlso Not Directory(I).FileScratched Then
                 Result = I
                 Exit For
             End If
@@ -913,7 +913,7 @@ Public Class cDiskImage
             Occupied = False
             Created = False
             Entry = -1
-            ' Only live entries match here, while FindFile also returns scratched ones.
+            ' Only live entries match here, as in FindFile.
             For I As Integer = 0 To DirEntries - 1
                 If Not Directory(I).FileScratched Then
                     If Directory(I).FileName = FName Then

@@ -37,6 +37,31 @@ Public Class DiskImageTests
     End Sub
 
     ''' <summary>
+    ''' Deleting a name whose entry is already scratched, while a newer file holds its old blocks,
+    ''' finds no file and leaves the newer file's blocks used.
+    ''' </summary>
+    <Fact>
+    Public Sub DeletingAScratchedNameAgainFreesNothing()
+        Dim szImage As String = TempFile(".d64")
+        Dim szHostPrg As String = TempFile(".prg")
+        Dim szLargePrg As String = TempFile(".prg")
+        File.WriteAllBytes(szHostPrg, Enumerable.Repeat(CByte(7), 600).ToArray())
+        File.WriteAllBytes(szLargePrg, Enumerable.Repeat(CByte(9), 1500).ToArray())
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "TWICE")
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        With CBMPrgGen.DiskModule.DiskImage
+            Assert.True(.CopyToDisk("P", szHostPrg))
+            Assert.True(.CopyToDisk("A", szHostPrg))
+            Assert.True(.DelFile("A"))
+            Assert.True(.DelFile("P"))
+            Assert.True(.CopyToDisk("B", szLargePrg))
+            Dim nFree As Integer = .FreeBlocks
+            Assert.False(.DelFile("A"))
+            Assert.Equal(nFree, .FreeBlocks)
+        End With
+    End Sub
+
+    ''' <summary>
     ''' A D81 whose tracks below the directory track 40 are full saves onto track 41.
     ''' </summary>
     <Fact>
