@@ -748,8 +748,8 @@ Public Class cDiskImage
     End Function
 
     ''' <summary>
-    ''' Frees each block of the file's chain in the BAM and flags the entry scratched. The data
-    ''' bytes stay in the image.
+    ''' Frees each block of the file's chain in the BAM and flags the entry scratched, with file
+    ''' type 0 as DOS leaves it. The data bytes stay in the image.
     ''' </summary>
     Public Function DelFile(ByVal FName As String) As Boolean
         Dim Result As Boolean
@@ -784,6 +784,7 @@ Public Class cDiskImage
                 DelSector = NextSector
             Loop
             Directory(DirEntry).FileScratched = True
+            Directory(DirEntry).FileType = 0
 
             Call SaveDirectory()
 

@@ -37,8 +37,9 @@ Public Class DiskImageTests
     End Sub
 
     ''' <summary>
-    ''' Deleting a name whose entry is already scratched, while a newer file holds its old blocks,
-    ''' finds no file and leaves the newer file's blocks used.
+    ''' A deleted file's entry is written with type byte 0. Deleting a name whose entry is already
+    ''' scratched, while a newer file holds its old blocks, finds no file and leaves the newer
+    ''' file's blocks used.
     ''' </summary>
     <Fact>
     Public Sub DeletingAScratchedNameAgainFreesNothing()
@@ -54,6 +55,8 @@ Public Class DiskImageTests
             Assert.True(.CopyToDisk("A", szHostPrg))
             Assert.True(.DelFile("A"))
             Assert.True(.DelFile("P"))
+            ' Entry 1 of the first directory block, 18/1.
+            Assert.Equal(CByte(0), File.ReadAllBytes(szImage)(&H16600 + 32 + 2))
             Assert.True(.CopyToDisk("B", szLargePrg))
             Dim nFree As Integer = .FreeBlocks
             Assert.False(.DelFile("A"))
