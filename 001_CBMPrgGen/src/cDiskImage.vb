@@ -311,6 +311,7 @@ Public Class cDiskImage
     Public Sub EmptyD81(ByVal FName As String, ByVal szDiskName As String)
 
         Call InitD81(40)
+        DiskType = cDiskImage.DiskTypeEnum.D81
         RealFilename = FName
         ReDim RawData(819199) 'D81 Image
         DiskImage.BAM = New cBAM

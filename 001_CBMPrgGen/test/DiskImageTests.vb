@@ -65,6 +65,24 @@ Public Class DiskImageTests
     End Sub
 
     ''' <summary>
+    ''' A new D81 that a file is saved onto at once, as a build to a missing image does, keeps the
+    ''' D81 BAM layout: its BAM sector 40/1 carries version "D" and &amp;HBB, and read again it shows
+    ''' the free blocks less the file's one.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewD81KeepsItsBAMWhenAFileIsSavedOntoIt()
+        Dim szImage As String = TempFile(".d81")
+        Dim szHostPrg As String = TempFile(".prg")
+        File.WriteAllBytes(szHostPrg, {1, 8, 96})
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "NEW")
+        Assert.True(CBMPrgGen.DiskModule.DiskImage.CopyToDisk("ONE.prg", szHostPrg))
+        Dim abyImage() As Byte = File.ReadAllBytes(szImage)
+        Assert.Equal(Bytes("44 BB"), abyImage.Skip(39 * 40 * 256 + 256 + 2).Take(2).ToArray())
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        Assert.Equal(79 * 40 - 1, CBMPrgGen.DiskModule.DiskImage.FreeBlocks)
+    End Sub
+
+    ''' <summary>
     ''' A D81 whose tracks below the directory track 40 are full saves onto track 41.
     ''' </summary>
     <Fact>
