@@ -311,6 +311,7 @@ Public Class cDiskImage
     Public Sub EmptyD81(ByVal FName As String, ByVal szDiskName As String)
 
         Call InitD81(40)
+        DiskType = cDiskImage.DiskTypeEnum.D81
         RealFilename = FName
         ReDim RawData(819199) 'D81 Image
         DiskImage.BAM = New cBAM
@@ -517,8 +518,8 @@ Public Class cDiskImage
     End Sub
 
     ''' <summary>
-    ''' Returns the first exact match over the whole Directory array, scratched entries
-    ''' included, or -1 when none.
+    ''' Returns the first exact match among the entries that are not scratched, or -1 when
+    ''' none.
     ''' </summary>
     Public Function FindFile(ByVal FName As String) As Integer
         Dim Result As Integer
@@ -526,7 +527,7 @@ Public Class cDiskImage
         Result = -1
 
         For I = 0 To Directory.Length - 1
-            If Directory(I).FileName = FName Then
+            If Directory(I).FileName = FName AndAlso Not Directory(I).FileScratched Then
                 Result = I
                 Exit For
             End If
@@ -748,8 +749,8 @@ Public Class cDiskImage
     End Function
 
     ''' <summary>
-    ''' Frees each block of the file's chain in the BAM and flags the entry scratched. The data
-    ''' bytes stay in the image.
+    ''' Frees each block of the file's chain in the BAM and flags the entry scratched, with file
+    ''' type 0 as DOS leaves it. The data bytes stay in the image.
     ''' </summary>
     Public Function DelFile(ByVal FName As String) As Boolean
         Dim Result As Boolean
@@ -784,6 +785,7 @@ Public Class cDiskImage
                 DelSector = NextSector
             Loop
             Directory(DirEntry).FileScratched = True
+            Directory(DirEntry).FileType = 0
 
             Call SaveDirectory()
 
@@ -913,7 +915,7 @@ Public Class cDiskImage
             Occupied = False
             Created = False
             Entry = -1
-            ' Only live entries match here, while FindFile also returns scratched ones.
+            ' Only live entries match here, as in FindFile.
             For I As Integer = 0 To DirEntries - 1
                 If Not Directory(I).FileScratched Then
                     If Directory(I).FileName = FName Then
@@ -1185,11 +1187,11 @@ Public Class cDiskImage
                 Found = CheckTrack(Track)
                 If Not Found Then
                     ' Tracks below DirTrack are searched downwards to track 1. The search then
-                    ' jumps to track 19, the one after directory track 18 of D64 and D71, and
+                    ' jumps to the track after DirTrack (19 on D64 and D71, 41 on D81) and
                     ' goes upwards until it passes Tracks.
                     If Track < DirTrack Then
                         Track = CByte(Track - 1)
-                        If Track = 0 Then Track = 19
+                        If Track = 0 Then Track = CByte(DirTrack + 1)
                     Else
                         Track = CByte(Track + 1)
                         If Track > Tracks Then

@@ -36,4 +36,72 @@ Public Class DiskImageTests
         Assert.Equal(abyProgram, CBMPrgGen.DiskModule.LoadFromDisk("HELLO"))
     End Sub
 
+    ''' <summary>
+    ''' A deleted file's entry is written with type byte 0. Deleting a name whose entry is already
+    ''' scratched, while a newer file holds its old blocks, finds no file and leaves the newer
+    ''' file's blocks used.
+    ''' </summary>
+    <Fact>
+    Public Sub DeletingAScratchedNameAgainFreesNothing()
+        Dim szImage As String = TempFile(".d64")
+        Dim szHostPrg As String = TempFile(".prg")
+        Dim szLargePrg As String = TempFile(".prg")
+        File.WriteAllBytes(szHostPrg, Enumerable.Repeat(CByte(7), 600).ToArray())
+        File.WriteAllBytes(szLargePrg, Enumerable.Repeat(CByte(9), 1500).ToArray())
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "TWICE")
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        With CBMPrgGen.DiskModule.DiskImage
+            Assert.True(.CopyToDisk("P", szHostPrg))
+            Assert.True(.CopyToDisk("A", szHostPrg))
+            Assert.True(.DelFile("A"))
+            Assert.True(.DelFile("P"))
+            ' Entry 1 of the first directory block, 18/1.
+            Assert.Equal(CByte(0), File.ReadAllBytes(szImage)(&H16600 + 32 + 2))
+            Assert.True(.CopyToDisk("B", szLargePrg))
+            Dim nFree As Integer = .FreeBlocks
+            Assert.False(.DelFile("A"))
+            Assert.Equal(nFree, .FreeBlocks)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' A new D81 that a file is saved onto at once, as a build to a missing image does, keeps the
+    ''' D81 BAM layout: its BAM sector 40/1 carries version "D" and &amp;HBB, and read again it shows
+    ''' the free blocks less the file's one.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewD81KeepsItsBAMWhenAFileIsSavedOntoIt()
+        Dim szImage As String = TempFile(".d81")
+        Dim szHostPrg As String = TempFile(".prg")
+        File.WriteAllBytes(szHostPrg, {1, 8, 96})
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "NEW")
+        Assert.True(CBMPrgGen.DiskModule.DiskImage.CopyToDisk("ONE.prg", szHostPrg))
+        Dim abyImage() As Byte = File.ReadAllBytes(szImage)
+        Assert.Equal(Bytes("44 BB"), abyImage.Skip(39 * 40 * 256 + 256 + 2).Take(2).ToArray())
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        Assert.Equal(79 * 40 - 1, CBMPrgGen.DiskModule.DiskImage.FreeBlocks)
+    End Sub
+
+    ''' <summary>
+    ''' A D81 whose tracks below the directory track 40 are full saves onto track 41.
+    ''' </summary>
+    <Fact>
+    Public Sub SavesOntoTheUpperTracksOfAD81WhoseLowerTracksAreFull()
+        Dim szImage As String = TempFile(".d81")
+        Dim szHostPrg As String = TempFile(".prg")
+        File.WriteAllBytes(szHostPrg, {1, 8, 96})
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "FULL")
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        For nTrack As Integer = 1 To 39
+            For nSector As Integer = 0 To 39
+                CBMPrgGen.DiskModule.DiskImage.OccupySector(nTrack, nSector)
+            Next
+        Next
+        Dim tSave = Threading.Tasks.Task.Run(Function() CBMPrgGen.DiskModule.DiskImage.CopyToDisk("UP.prg", szHostPrg))
+        Assert.True(tSave.Wait(10000))
+        Assert.True(tSave.Result)
+        Assert.Equal(41, CBMPrgGen.DiskModule.DiskImage.Directory.Single(Function(d) d.FileName = "UP").FirstTrack)
+        Assert.Equal(New Byte() {1, 8, 96}, CBMPrgGen.DiskModule.LoadFromDisk("UP"))
+    End Sub
+
 End Class
