@@ -393,9 +393,9 @@ Partial Public Class c65816CPU
             Dim rawYRegDestinationAddress As Integer = m_YReg
             Dim rawYRegDestinationBank As Integer = m_byBuffer(m_PCReg + 1)
 
-            ' The loop runs from 0 to m_AReg - 1, so it copies m_AReg bytes; when m_AReg is 0 it
-            ' runs no iterations and copies nothing.
-            Dim count As Integer = m_AReg - 1
+            ' A holds the byte count less one: the loop runs from 0 to m_AReg, so it copies
+            ' m_AReg + 1 bytes, and one byte when m_AReg is 0.
+            Dim count As Integer = m_AReg
             Dim i As Integer
             ' X and Y index m_byBuffer directly with no bank added. Copying downward means a
             ' destination above an overlapping source is written only after its source bytes have
@@ -405,11 +405,11 @@ Partial Public Class c65816CPU
                 rawYRegDestinationAddress -= 1
                 rawXRegSourceAddress -= 1
             Next
-            ' Adding 1 undoes the last decrement, so X ends on the lowest source byte copied. For
-            ' example, X = &H1005 and A = 3 copy &H1005..&H1003 and leave X = &H1003.
-            m_XReg = rawXRegSourceAddress + 1
+            ' X and Y end one below the lowest byte copied. For example, X = &H1005 and A = 3
+            ' copy &H1005..&H1002 and leave X = &H1001.
+            m_XReg = rawXRegSourceAddress
 
-            m_YReg = rawYRegDestinationAddress + 1
+            m_YReg = rawYRegDestinationAddress
 
             ' When the move finishes, A always holds &HFFFF.
             m_AReg = &HFFFF
@@ -439,7 +439,7 @@ Partial Public Class c65816CPU
             Dim rawYRegDestinationAddress As Integer = m_YReg
             Dim rawYRegDestinationBank As Integer = m_byBuffer(m_PCReg + 1)
 
-            Dim count As Integer = m_AReg - 1
+            Dim count As Integer = m_AReg
             Dim i As Integer
             ' Copying upward means a destination below an overlapping source is written only after
             ' its source bytes have been read.
@@ -448,9 +448,10 @@ Partial Public Class c65816CPU
                 rawYRegDestinationAddress += 1
                 rawXRegSourceAddress += 1
             Next
-            m_XReg = rawXRegSourceAddress + 1
+            ' X and Y end one past the highest byte copied.
+            m_XReg = rawXRegSourceAddress
 
-            m_YReg = rawYRegDestinationAddress + 1
+            m_YReg = rawYRegDestinationAddress
 
             m_AReg = &HFFFF
             m_DBReg = rawYRegDestinationBank

@@ -361,4 +361,40 @@ Public Class DebuggerTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Loads hex bytes at an address of a new 65816 and sets the PC there.
+    ''' </summary>
+    Private Function New65816(ByVal nAddress As Integer, ByVal szHex As String) As c65816CPU
+        Dim oCPU As New c65816CPU(nAddress)
+        Dim aby() As Byte = Bytes(szHex)
+        For n As Integer = 0 To aby.Length - 1
+            oCPU.SetMemory(nAddress + n, aby(n))
+        Next
+        Return oCPU
+    End Function
+
+    ''' <summary>
+    ''' Block moves copy A + 1 bytes: mvn with A = 3 copies $1000-$1003 to $1100 and leaves X and Y
+    ''' one past the last byte; mvp copies $1003 down to $1000 into $1203-$1200 and leaves them one
+    ''' below it.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816BlockMoves()
+        For Each szCode As String In {"54 00 00", "44 00 00"}
+            Dim oCPU As c65816CPU = New65816(&H2000, szCode)
+            For n As Integer = 0 To 3
+                oCPU.SetMemory(&H1000 + n, CByte(n + 1))
+            Next
+            Dim bForward As Boolean = szCode.StartsWith("54")
+            oCPU.AReg = 3
+            oCPU.XReg = If(bForward, &H1000, &H1003)
+            oCPU.YReg = If(bForward, &H1100, &H1203)
+            oCPU.ExecuteInstruction(False)
+            Dim nTo As Integer = If(bForward, &H1100, &H1200)
+            Assert.Equal(Bytes("01 02 03 04"), oCPU.GetRAMBuffer(nTo, nTo + 3))
+            Assert.Equal(If(bForward, &H1004, &HFFF), oCPU.XReg)
+            Assert.Equal(If(bForward, &H1104, &H11FF), oCPU.YReg)
+        Next
+    End Sub
+
 End Class
