@@ -532,12 +532,14 @@ Partial Public Class c65816CPU
         '65816 only instruction
         If m_bExecute = True Then
             Dim arr As Byte() = m_byBuffer
-            Dim byLow As Byte = arr(m_byBuffer(m_PCReg + 1))
-            Dim byHi As Byte = arr(arr(m_PCReg + 1) + 1)
+            ' The operand plus X, within the program bank, points at the 16-bit target. For
+            ' example, operand $3000 and X $0004 take the target from $3004 and $3005.
+            Dim nPointer As Integer = (m_PCReg And &HFF0000) + ((arr(m_PCReg + 2) * &H100 + arr(m_PCReg + 1) + m_XReg) And &HFFFF)
+            Dim byLow As Byte = arr(nPointer)
+            Dim byHi As Byte = arr(nPointer + 1)
 
-            ' arr is the same array as m_byBuffer. For example, DB $01, pointer $2000 and X $0004
-            ' give $012004.
-            Dim nAddress As Integer = (m_DBReg * &H10000) + byHi * &H100 + byLow + m_XReg 'new 65816 behavior
+            ' The target stays in the program bank.
+            Dim nAddress As Integer = (m_PCReg And &HFF0000) + byHi * &H100 + byLow
 
             If (m_bGetEffectiveAddress = True) Then
                 m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
@@ -560,9 +562,11 @@ Partial Public Class c65816CPU
     Private Sub JSRIndirectX()
         '65816 only instruction
         Dim arr As Byte() = m_byBuffer
-        Dim byLow As Byte = arr(m_byBuffer(m_PCReg + 1))
-        Dim byHi As Byte = arr(arr(m_PCReg + 1) + 1)
-        Dim nAddress As Integer = (m_DBReg * &H10000) + byHi * &H100 + byLow + m_XReg 'new 65816 behavior
+        ' The target is read as in JMPIndirectX, from the operand plus X in the program bank.
+        Dim nPointer As Integer = (m_PCReg And &HFF0000) + ((arr(m_PCReg + 2) * &H100 + arr(m_PCReg + 1) + m_XReg) And &HFFFF)
+        Dim byLow As Byte = arr(nPointer)
+        Dim byHi As Byte = arr(nPointer + 1)
+        Dim nAddress As Integer = (m_PCReg And &HFF0000) + byHi * &H100 + byLow
 
         If (m_bGetEffectiveAddress = True) Then
             m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
@@ -576,9 +580,7 @@ Partial Public Class c65816CPU
             m_SPReg -= 1
             m_byBuffer(m_SPReg) = CByte((nAddress >> 8) And &HFF)
             m_SPReg -= 1
-            ' The new PC comes straight from the two operand bytes, high byte at PC+2 and low at
-            ' PC+1. For example, bytes $00,$C0 give PC $C000. The bank is left out.
-            m_PCReg = m_byBuffer(m_PCReg + 2) * &H100 + m_byBuffer(m_PCReg + 1)
+            m_PCReg = nAddress
 
             m_nLastInstructionCycles = 8
         Else

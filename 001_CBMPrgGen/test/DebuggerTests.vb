@@ -397,4 +397,30 @@ Public Class DebuggerTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' jsr (table,x) at $2002 and jmp (table,x) at $2005 take their target from the table entry
+    ''' that X picks, two at $200A.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816IndexedIndirectJumps()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " ldx #2", " jsr (table,x)", " jmp (table,x)", " brk",
+                                    "one brk", "two iny", " rts", "table word one, two"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = frm.oEMU
+            Dim anPC As New List(Of Integer)
+            For n As Integer = 1 To 2
+                oCPU.ExecuteInstruction(True)
+                anPC.Add(oCPU.PCReg)
+            Next
+            oCPU.PCReg = &H2005
+            oCPU.ExecuteInstruction(True)
+            anPC.Add(oCPU.PCReg)
+            Assert.Equal({&H2002, &H200A, &H200A}, anPC)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
