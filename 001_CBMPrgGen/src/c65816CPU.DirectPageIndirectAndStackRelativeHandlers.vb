@@ -574,11 +574,13 @@ Partial Public Class c65816CPU
         End If
 
         If (m_bExecute = True) Then
-            ' This pushes nAddress low byte first at m_SPReg, then the high byte one below. The
-            ' stack grows downward, and only 16 bits are pushed, so any bank bits are dropped.
-            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
+            ' The return address is the last byte of this three-byte instruction; RTS adds one.
+            ' As in JSRAbs the high byte goes to SP and the low byte to SP-1, and only 16 bits are
+            ' pushed.
+            Dim nReturnAddress As Integer = m_PCReg + 2
+            m_byBuffer(m_SPReg) = CByte((nReturnAddress >> 8) And &HFF)
             m_SPReg -= 1
-            m_byBuffer(m_SPReg) = CByte((nAddress >> 8) And &HFF)
+            m_byBuffer(m_SPReg) = CByte(nReturnAddress And &HFF)
             m_SPReg -= 1
             m_PCReg = nAddress
 

@@ -399,7 +399,7 @@ Public Class DebuggerTests
 
     ''' <summary>
     ''' jsr (table,x) at $2002 and jmp (table,x) at $2005 take their target from the table entry
-    ''' that X picks, two at $200A.
+    ''' that X picks, two at $200A, and its rts comes back to the jmp after the jsr.
     ''' </summary>
     <Fact>
     Public Sub Runs65816IndexedIndirectJumps()
@@ -410,14 +410,11 @@ Public Class DebuggerTests
         Try
             Dim oCPU As c65816CPU = frm.oEMU
             Dim anPC As New List(Of Integer)
-            For n As Integer = 1 To 2
+            For n As Integer = 1 To 5
                 oCPU.ExecuteInstruction(True)
                 anPC.Add(oCPU.PCReg)
             Next
-            oCPU.PCReg = &H2005
-            oCPU.ExecuteInstruction(True)
-            anPC.Add(oCPU.PCReg)
-            Assert.Equal({&H2002, &H200A, &H200A}, anPC)
+            Assert.Equal({&H2002, &H200A, &H200B, &H2005, &H200A}, anPC)
         Finally
             frm.Close()
         End Try
