@@ -152,25 +152,21 @@ Partial Public Class c65816CPU
         '65816 only instruction
         If m_bExecute = True Then
 
-            Dim byTemp As Byte = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
-            ' Unlike the other direct page indirect handlers, m_DPReg is added here, to the
-            ' fetched pointer. With pointer bytes $34,$12 and DP $0100, this gives $1334, and the
-            ' next line makes it $1335.
-            Dim nAddress As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1) * &H100 + byTemp + m_DPReg
-
-            nAddress = nAddress + 1
+            ' The 16-bit value at the direct page register plus the operand is pushed. With DP
+            ' $0100, operand $10 and bytes $34,$12 at $0110, this is $1234.
+            Dim nPointer As Integer = (m_DPReg + m_byBuffer(m_PCReg + 1)) And &HFFFF
+            Dim nAddress As Integer = m_byBuffer(nPointer + 1) * &H100 + m_byBuffer(nPointer)
 
             If (m_bGetEffectiveAddress = True) Then
                 m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
                 Return
             End If
 
-            ' Low byte first at m_SPReg, high byte at m_SPReg-1. SP must be at least 1, or the
-            ' second write indexes below the array.
-            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
-            m_SPReg -= 1
-            ' Only bits 8-15 are kept, so anything above $FFFF after adding DP is not pushed.
+            ' As in PEAAbsolute the high byte goes to m_SPReg and the low byte to m_SPReg-1, so a
+            ' pull takes the low byte first.
             m_byBuffer(m_SPReg) = CByte((nAddress And &HFF00) >> 8)
+            m_SPReg -= 1
+            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
             m_SPReg -= 1
 
             m_nLastInstructionCycles = 6

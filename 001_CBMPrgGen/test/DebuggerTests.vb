@@ -420,4 +420,17 @@ Public Class DebuggerTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' pei ($10) with the direct page at $0100 pushes the word at $0110, and pld takes it back.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816PushEffectiveIndirect()
+        Dim oCPU As c65816CPU = New65816(&H2000, "D4 10 2B")
+        oCPU.DPReg = &H100
+        oCPU.SetMemory(&H110, &H34) : oCPU.SetMemory(&H111, &H12)
+        oCPU.ExecuteInstruction(False)
+        oCPU.ExecuteInstruction(False)
+        Assert.Equal(&H1234, oCPU.DPReg)
+    End Sub
+
 End Class
