@@ -186,9 +186,11 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA + nEA.ToString("X4")
                 Return
             Else
-                ' Same CByte rule: A above 255 throws OverflowException. The store sets its own
-                ' base count of 6, and the extras below add to it.
-                m_byBuffer(nEA) = CByte(m_AReg)
+                ' The store sets its own base count of 6, and the extras below add to it.
+                m_byBuffer(nEA) = m_AReg And &HFF
+                If Not In8BitEmuMode() Then
+                    m_byBuffer(nEA + 1) = (m_AReg >> 8) And &HFF
+                End If
                 m_nLastInstructionCycles = 6
 
                 'In 16 bit mode we take an extra cycle

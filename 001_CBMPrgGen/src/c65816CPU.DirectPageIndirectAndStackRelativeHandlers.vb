@@ -66,9 +66,11 @@ Partial Public Class c65816CPU
                 Return
             End If
 
-            ' CByte raises OverflowException unless m_AReg is 0 to 255. Only the byte at nAddress
-            ' is written.
-            m_byBuffer(nAddress) = CByte(m_AReg)
+            ' A 16-bit accumulator is stored low byte first.
+            m_byBuffer(nAddress) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(nAddress + 1) = (m_AReg >> 8) And &HFF
+            End If
 
             m_nLastInstructionCycles = 5
 
@@ -399,7 +401,10 @@ Partial Public Class c65816CPU
                 Return
             End If
 
-            m_byBuffer(nAddress) = CByte(m_AReg)
+            m_byBuffer(nAddress) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(nAddress + 1) = (m_AReg >> 8) And &HFF
+            End If
 
             m_nLastInstructionCycles = 6
 
@@ -756,7 +761,10 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_byBuffer(m_SPReg - byOffset - m_YReg) = CByte(m_AReg)
+            m_byBuffer(m_SPReg - byOffset - m_YReg) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(m_SPReg - byOffset - m_YReg + 1) = (m_AReg >> 8) And &HFF
+            End If
 
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 8
@@ -931,7 +939,10 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_byBuffer(m_SPReg - byOffset) = CByte(m_AReg)
+            m_byBuffer(m_SPReg - byOffset) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(m_SPReg - byOffset + 1) = (m_AReg >> 8) And &HFF
+            End If
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 5
             Else

@@ -931,9 +931,10 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA & nRealAddress.ToString("X4")
                 Return
             Else
-                ' The whole of m_AReg is assigned to a byte slot, so it must already fit in 8
-                ' bits.
-                m_byBuffer(nRealAddress) = m_AReg
+                m_byBuffer(nRealAddress) = m_AReg And &HFF
+                If Not In8BitEmuMode() Then
+                    m_byBuffer(nRealAddress + 1) = (m_AReg >> 8) And &HFF
+                End If
                 ' The store takes a fixed 5 cycles with no page check, so a crossing costs nothing
                 ' extra.
                 m_nLastInstructionCycles = 5

@@ -32,9 +32,10 @@ Partial Public Class c65816CPU
                 ' debugger on the same instruction.
                 Exit Sub
             Else
-                ' CByte raises OverflowException if m_AReg is outside 0–255 while integer overflow
-                ' checks are on. Only one byte is written.
-                m_byBuffer(nEffectiveAddress) = CByte(m_AReg)
+                m_byBuffer(nEffectiveAddress) = m_AReg And &HFF
+                If Not In8BitEmuMode() Then
+                    m_byBuffer(nEffectiveAddress + 1) = (m_AReg >> 8) And &HFF
+                End If
                 m_nLastInstructionCycles = 5    'Native mode with accumulator flag set to 1
                 ' The base is 5 cycles, and 1 more outside 8-bit/emulation mode gives 6.
                 If (In8BitEmuMode() = False) Then
@@ -766,7 +767,10 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA + nEffectiveAddress.ToString("X4")
                 Exit Sub
             Else
-                m_byBuffer(nEffectiveAddress) = CByte(m_AReg)
+                m_byBuffer(nEffectiveAddress) = m_AReg And &HFF
+                If Not In8BitEmuMode() Then
+                    m_byBuffer(nEffectiveAddress + 1) = (m_AReg >> 8) And &HFF
+                End If
                 m_nLastInstructionCycles = 4
 
                 If (In8BitEmuMode() = False) Then
@@ -795,7 +799,10 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA + nEffectiveAddress.ToString("X4")
                 Exit Sub
             Else
-                m_byBuffer(nEffectiveAddress) = CByte(m_YReg)
+                m_byBuffer(nEffectiveAddress) = m_YReg And &HFF
+                If Not IndexRegisterSet() Then
+                    m_byBuffer(nEffectiveAddress + 1) = (m_YReg >> 8) And &HFF
+                End If
                 m_nLastInstructionCycles = 4
                 ' As with LDY, the extra cycle follows the index-register flag.
                 If (IndexRegisterSet() = False) Then
@@ -859,7 +866,10 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA + nEffectiveAddress.ToString("X4")
                 Exit Sub
             Else
-                m_byBuffer(nEffectiveAddress) = CByte(m_XReg)
+                m_byBuffer(nEffectiveAddress) = m_XReg And &HFF
+                If Not IndexRegisterSet() Then
+                    m_byBuffer(nEffectiveAddress + 1) = (m_XReg >> 8) And &HFF
+                End If
                 m_nLastInstructionCycles = 4
                 If (In8BitEmuMode() = False) Then
                     m_nLastInstructionCycles += 1
@@ -1157,7 +1167,7 @@ Partial Public Class c65816CPU
     End Sub
 
     ''' <summary>
-    ''' Stores A at the (dp,X) target. Only one byte is written, whatever the accumulator width.
+    ''' Stores A at the (dp,X) target. A 16-bit accumulator is stored low byte first.
     ''' </summary>
     Private Sub STAIndxInd()
         Dim nEffectiveAddress As Integer
@@ -1177,7 +1187,10 @@ Partial Public Class c65816CPU
                 m_szEffectiveAddress = m_szEA + nIndirectAddress.ToString("X4")
                 Exit Sub
             Else
-                m_byBuffer(nIndirectAddress) = CByte(m_AReg)
+                m_byBuffer(nIndirectAddress) = m_AReg And &HFF
+                If Not In8BitEmuMode() Then
+                    m_byBuffer(nIndirectAddress + 1) = (m_AReg >> 8) And &HFF
+                End If
 
                 m_nLastInstructionCycles = 6
                 If (In8BitEmuMode() = False) Then

@@ -433,4 +433,28 @@ Public Class DebuggerTests
         Assert.Equal(&H1234, oCPU.DPReg)
     End Sub
 
+    ''' <summary>
+    ''' With 16-bit registers the indexed and indirect stores write both bytes of A, X and Y.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816SixteenBitIndexedAndIndirectStores()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " rep #$30", " longa on", " longi on",
+                                    " lda #$3000", " sta $10", " lda #$1234", " ldx #2", " ldy #4", " sta ($10)", " sta ($10),y",
+                                    " sta $3006,x", " sta $3008,y", " sta ($0e,x)", " sta $20,x", " stx $30,y", " sty $40,x", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        ' A failed step shows its error in a message box; closing it stops the run.
+        Dim tmr As Timer = AnswerModal(Of Form)(Sub(dlg) dlg.Close(), Function(f) f.Modal)
+        Try
+            Dim oCPU As c65816CPU = RunToBrk(frm)
+            Assert.Equal(Bytes("34 12 00 00 34 12 00 00 34 12 00 00 34 12"), oCPU.GetRAMBuffer(&H3000, &H300D))
+            Assert.Equal(Bytes("34 12"), oCPU.GetRAMBuffer(&H22, &H23))
+            Assert.Equal(Bytes("02 00"), oCPU.GetRAMBuffer(&H34, &H35))
+            Assert.Equal(Bytes("04 00"), oCPU.GetRAMBuffer(&H42, &H43))
+        Finally
+            tmr.Stop()
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
