@@ -1345,10 +1345,15 @@ Partial Public Class c6510CPU
 
                 aListOfLines(i) = szProgCounter
 
-                ' The next line up is decoded at the current address minus the length of the
-                ' instruction just listed. For example, a three-byte instruction at $C010
-                ' makes the next line decode at $C00D.
-                nCurrAddress -= tInst.nArgs + 1
+                ' The next line up is the instruction that ends just before this one: the
+                ' longest size, from 3 bytes down, whose opcode that far back has that size in
+                ' the table, else the single byte before. For example, a three-byte opcode at
+                ' $C00D makes the line above $C010 decode at $C00D.
+                Dim nBack As Integer = 3
+                Do While nBack > 1 AndAlso (nCurrAddress < nBack OrElse GetInstructionDetails(m_byBuffer(nCurrAddress - nBack)).nArgs + 1 <> nBack)
+                    nBack -= 1
+                Loop
+                nCurrAddress -= nBack
                 ' nY follows nCurrAddress so the next line reads its operands at the new
                 ' address.
                 nY = nCurrAddress
