@@ -228,9 +228,14 @@ Partial Public Class c65816CPU
                                              szArg1, szArg2, szArg3, szLabel, szDetail)
                 szTotalList(nLineCount) = szDisAsm
 
-                ' The next line up is reached by subtracting the byte size (operands + 1) of the
-                ' instruction just decoded.
-                nPCSave -= (oInst.nArgs + 1)
+                ' The next line up is the instruction that ends just before this one: the longest
+                ' size, from 4 bytes down, whose opcode that far back has that size in the table,
+                ' else the single byte before.
+                Dim nBack As Integer = 4
+                Do While nBack > 1 AndAlso (nPCSave < nBack OrElse GetInstructionDetails(m_byBuffer(nPCSave - nBack)).nArgs + 1 <> nBack)
+                    nBack -= 1
+                Loop
+                nPCSave -= nBack
                 nPC = nPCSave
                 nLineCount -= 1
             Loop While nLineCount >= 0 And nPCSave >= 0

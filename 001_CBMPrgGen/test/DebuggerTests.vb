@@ -459,16 +459,24 @@ Public Class DebuggerTests
 
     ''' <summary>
     ''' The listing up to $FFFF steps back over instructions of their own length: with lda #5 at
-    ''' $FFFA, sta $d020 at $FFFC and nop at $FFFF, the lda and sta lines are listed where they
-    ''' start and no line at $FFFE.
+    ''' $FFFA, sta $d020 at $FFFC and nop at $FFFF, both emulators list the lda and sta lines where
+    ''' they start and no line at $FFFE.
     ''' </summary>
     <Fact>
     Public Sub ListsBackwardOverInstructionsOfDifferentLengths()
         Dim o6510 As c6510CPU = New6510(&HFFFA, "A9 05 8D 20 D0 EA")
-        Dim szListing As String = o6510.ShowDisassemblyRenderBackwards(&HFFFF)
-        Assert.Matches("FFFC .*8D 20 D0 +STA \$D020", szListing)
-        Assert.Matches("FFFA .*A9 05 +LDA #\$05", szListing)
-        Assert.DoesNotContain("FFFE ", szListing)
+        Dim frm As frmDebugger = DebugProject(NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$fffa", " lda #5", " sta $d020", " nop")))
+        Try
+            Dim o65816 As c65816CPU = frm.oEMU
+            For Each szListing As String In {o6510.ShowDisassemblyRenderBackwards(&HFFFF), o65816.ShowDisassemblyRenderBackwards(&HFFFF)}
+                Assert.Matches("FFFC .*8D 20 D0 +STA \$D020", szListing)
+                Assert.Matches("FFFA .*A9 05 +LDA #\$05", szListing)
+                Assert.DoesNotContain("FFFE ", szListing)
+            Next
+        Finally
+            frm.Close()
+        End Try
     End Sub
 
 End Class
