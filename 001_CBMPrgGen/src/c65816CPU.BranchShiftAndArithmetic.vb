@@ -408,9 +408,13 @@ Partial Public Class c65816CPU
                 Return
             Else
                 Dim nOriginal As Integer = m_AReg
-                ' CByte throws OverflowException when A is above 255, so A must hold a byte value
-                ' here.
-                nOriginal = LogicalShiftRight(CByte(nOriginal))
+                ' A 16-bit accumulator is shifted whole, bit 0 going to carry.
+                If In8BitEmuMode() Then
+                    nOriginal = LogicalShiftRight(CByte(nOriginal And &HFF))
+                Else
+                    If (nOriginal And 1) = 1 Then SetCarryFlag() Else ClearCarryFlag()
+                    nOriginal = nOriginal >> 1
+                End If
 
                 m_AReg = nOriginal
                 SetNZFlags(m_AReg)
@@ -461,8 +465,14 @@ Partial Public Class c65816CPU
                 Return
             Else
                 Dim nOriginal As Integer = m_AReg
-                ' Same CByte rule: A must be within 0 to 255.
-                nOriginal = RotateRight(CByte(nOriginal))
+                ' A 16-bit accumulator is rotated whole, the old carry entering at bit 15.
+                If In8BitEmuMode() Then
+                    nOriginal = RotateRight(CByte(nOriginal And &HFF))
+                Else
+                    Dim nCarryIn As Integer = If(CarryFlagSet(), &H8000, 0)
+                    If (nOriginal And 1) = 1 Then SetCarryFlag() Else ClearCarryFlag()
+                    nOriginal = (nOriginal >> 1) Or nCarryIn
+                End If
 
                 m_AReg = nOriginal
                 SetNZFlags(m_AReg)

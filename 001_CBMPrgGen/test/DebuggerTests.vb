@@ -479,4 +479,26 @@ Public Class DebuggerTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' With a 16-bit accumulator lsr a shifts $1234 to $091A, and ror a with carry set gives $848D
+    ''' and clears carry.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816SixteenBitShiftsRight()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " rep #$30", " longa on", " longi on",
+                                    " lda #$1234", " lsr a", " sta $3000", " sec", " ror a", " sta $3002", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        ' A failed step shows its error in a message box; closing it stops the run.
+        Dim tmr As Timer = AnswerModal(Of Form)(Sub(dlg) dlg.Close(), Function(f) f.Modal)
+        Try
+            Dim oCPU As c65816CPU = RunToBrk(frm)
+            Assert.Equal(Bytes("1A 09 8D 84"), oCPU.GetRAMBuffer(&H3000, &H3003))
+            Assert.Equal(0, oCPU.SRReg And 1)
+        Finally
+            tmr.Stop()
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
