@@ -66,9 +66,11 @@ Partial Public Class c65816CPU
                 Return
             End If
 
-            ' CByte raises OverflowException unless m_AReg is 0 to 255. Only the byte at nAddress
-            ' is written.
-            m_byBuffer(nAddress) = CByte(m_AReg)
+            ' A 16-bit accumulator is stored low byte first.
+            m_byBuffer(nAddress) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(nAddress + 1) = (m_AReg >> 8) And &HFF
+            End If
 
             m_nLastInstructionCycles = 5
 
@@ -152,25 +154,21 @@ Partial Public Class c65816CPU
         '65816 only instruction
         If m_bExecute = True Then
 
-            Dim byTemp As Byte = m_byBuffer(m_byBuffer(m_PCReg + 1)) 'direct page register is low byte: DPReg0DD
-            ' Unlike the other direct page indirect handlers, m_DPReg is added here, to the
-            ' fetched pointer. With pointer bytes $34,$12 and DP $0100, this gives $1334, and the
-            ' next line makes it $1335.
-            Dim nAddress As Integer = m_byBuffer(m_byBuffer(m_PCReg + 1) + 1) * &H100 + byTemp + m_DPReg
-
-            nAddress = nAddress + 1
+            ' The 16-bit value at the direct page register plus the operand is pushed. With DP
+            ' $0100, operand $10 and bytes $34,$12 at $0110, this is $1234.
+            Dim nPointer As Integer = (m_DPReg + m_byBuffer(m_PCReg + 1)) And &HFFFF
+            Dim nAddress As Integer = m_byBuffer(nPointer + 1) * &H100 + m_byBuffer(nPointer)
 
             If (m_bGetEffectiveAddress = True) Then
                 m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
                 Return
             End If
 
-            ' Low byte first at m_SPReg, high byte at m_SPReg-1. SP must be at least 1, or the
-            ' second write indexes below the array.
-            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
-            m_SPReg -= 1
-            ' Only bits 8-15 are kept, so anything above $FFFF after adding DP is not pushed.
+            ' As in PEAAbsolute the high byte goes to m_SPReg and the low byte to m_SPReg-1, so a
+            ' pull takes the low byte first.
             m_byBuffer(m_SPReg) = CByte((nAddress And &HFF00) >> 8)
+            m_SPReg -= 1
+            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
             m_SPReg -= 1
 
             m_nLastInstructionCycles = 6
@@ -403,7 +401,10 @@ Partial Public Class c65816CPU
                 Return
             End If
 
-            m_byBuffer(nAddress) = CByte(m_AReg)
+            m_byBuffer(nAddress) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(nAddress + 1) = (m_AReg >> 8) And &HFF
+            End If
 
             m_nLastInstructionCycles = 6
 
@@ -532,12 +533,14 @@ Partial Public Class c65816CPU
         '65816 only instruction
         If m_bExecute = True Then
             Dim arr As Byte() = m_byBuffer
-            Dim byLow As Byte = arr(m_byBuffer(m_PCReg + 1))
-            Dim byHi As Byte = arr(arr(m_PCReg + 1) + 1)
+            ' The operand plus X, within the program bank, points at the 16-bit target. For
+            ' example, operand $3000 and X $0004 take the target from $3004 and $3005.
+            Dim nPointer As Integer = (m_PCReg And &HFF0000) + ((arr(m_PCReg + 2) * &H100 + arr(m_PCReg + 1) + m_XReg) And &HFFFF)
+            Dim byLow As Byte = arr(nPointer)
+            Dim byHi As Byte = arr(nPointer + 1)
 
-            ' arr is the same array as m_byBuffer. For example, DB $01, pointer $2000 and X $0004
-            ' give $012004.
-            Dim nAddress As Integer = (m_DBReg * &H10000) + byHi * &H100 + byLow + m_XReg 'new 65816 behavior
+            ' The target stays in the program bank.
+            Dim nAddress As Integer = (m_PCReg And &HFF0000) + byHi * &H100 + byLow
 
             If (m_bGetEffectiveAddress = True) Then
                 m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
@@ -560,9 +563,11 @@ Partial Public Class c65816CPU
     Private Sub JSRIndirectX()
         '65816 only instruction
         Dim arr As Byte() = m_byBuffer
-        Dim byLow As Byte = arr(m_byBuffer(m_PCReg + 1))
-        Dim byHi As Byte = arr(arr(m_PCReg + 1) + 1)
-        Dim nAddress As Integer = (m_DBReg * &H10000) + byHi * &H100 + byLow + m_XReg 'new 65816 behavior
+        ' The target is read as in JMPIndirectX, from the operand plus X in the program bank.
+        Dim nPointer As Integer = (m_PCReg And &HFF0000) + ((arr(m_PCReg + 2) * &H100 + arr(m_PCReg + 1) + m_XReg) And &HFFFF)
+        Dim byLow As Byte = arr(nPointer)
+        Dim byHi As Byte = arr(nPointer + 1)
+        Dim nAddress As Integer = (m_PCReg And &HFF0000) + byHi * &H100 + byLow
 
         If (m_bGetEffectiveAddress = True) Then
             m_szEffectiveAddress = m_szEA + nAddress.ToString("X6")
@@ -570,15 +575,15 @@ Partial Public Class c65816CPU
         End If
 
         If (m_bExecute = True) Then
-            ' This pushes nAddress low byte first at m_SPReg, then the high byte one below. The
-            ' stack grows downward, and only 16 bits are pushed, so any bank bits are dropped.
-            m_byBuffer(m_SPReg) = CByte(nAddress And &HFF)
+            ' The return address is the last byte of this three-byte instruction; RTS adds one.
+            ' As in JSRAbs the high byte goes to SP and the low byte to SP-1, and only 16 bits are
+            ' pushed.
+            Dim nReturnAddress As Integer = m_PCReg + 2
+            m_byBuffer(m_SPReg) = CByte((nReturnAddress >> 8) And &HFF)
             m_SPReg -= 1
-            m_byBuffer(m_SPReg) = CByte((nAddress >> 8) And &HFF)
+            m_byBuffer(m_SPReg) = CByte(nReturnAddress And &HFF)
             m_SPReg -= 1
-            ' The new PC comes straight from the two operand bytes, high byte at PC+2 and low at
-            ' PC+1. For example, bytes $00,$C0 give PC $C000. The bank is left out.
-            m_PCReg = m_byBuffer(m_PCReg + 2) * &H100 + m_byBuffer(m_PCReg + 1)
+            m_PCReg = nAddress
 
             m_nLastInstructionCycles = 8
         Else
@@ -756,7 +761,10 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_byBuffer(m_SPReg - byOffset - m_YReg) = CByte(m_AReg)
+            m_byBuffer(m_SPReg - byOffset - m_YReg) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(m_SPReg - byOffset - m_YReg + 1) = (m_AReg >> 8) And &HFF
+            End If
 
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 8
@@ -931,7 +939,10 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_byBuffer(m_SPReg - byOffset) = CByte(m_AReg)
+            m_byBuffer(m_SPReg - byOffset) = m_AReg And &HFF
+            If Not In8BitEmuMode() Then
+                m_byBuffer(m_SPReg - byOffset + 1) = (m_AReg >> 8) And &HFF
+            End If
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 5
             Else

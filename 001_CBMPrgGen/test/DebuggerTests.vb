@@ -361,4 +361,144 @@ Public Class DebuggerTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Loads hex bytes at an address of a new 65816 and sets the PC there.
+    ''' </summary>
+    Private Function New65816(ByVal nAddress As Integer, ByVal szHex As String) As c65816CPU
+        Dim oCPU As New c65816CPU(nAddress)
+        Dim aby() As Byte = Bytes(szHex)
+        For n As Integer = 0 To aby.Length - 1
+            oCPU.SetMemory(nAddress + n, aby(n))
+        Next
+        Return oCPU
+    End Function
+
+    ''' <summary>
+    ''' Block moves copy A + 1 bytes: mvn with A = 3 copies $1000-$1003 to $1100 and leaves X and Y
+    ''' one past the last byte; mvp copies $1003 down to $1000 into $1203-$1200 and leaves them one
+    ''' below it.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816BlockMoves()
+        For Each szCode As String In {"54 00 00", "44 00 00"}
+            Dim oCPU As c65816CPU = New65816(&H2000, szCode)
+            For n As Integer = 0 To 3
+                oCPU.SetMemory(&H1000 + n, CByte(n + 1))
+            Next
+            Dim bForward As Boolean = szCode.StartsWith("54")
+            oCPU.AReg = 3
+            oCPU.XReg = If(bForward, &H1000, &H1003)
+            oCPU.YReg = If(bForward, &H1100, &H1203)
+            oCPU.ExecuteInstruction(False)
+            Dim nTo As Integer = If(bForward, &H1100, &H1200)
+            Assert.Equal(Bytes("01 02 03 04"), oCPU.GetRAMBuffer(nTo, nTo + 3))
+            Assert.Equal(If(bForward, &H1004, &HFFF), oCPU.XReg)
+            Assert.Equal(If(bForward, &H1104, &H11FF), oCPU.YReg)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' jsr (table,x) at $2002 and jmp (table,x) at $2005 take their target from the table entry
+    ''' that X picks, two at $200A, and its rts comes back to the jmp after the jsr.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816IndexedIndirectJumps()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " ldx #2", " jsr (table,x)", " jmp (table,x)", " brk",
+                                    "one brk", "two iny", " rts", "table word one, two"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = frm.oEMU
+            Dim anPC As New List(Of Integer)
+            For n As Integer = 1 To 5
+                oCPU.ExecuteInstruction(True)
+                anPC.Add(oCPU.PCReg)
+            Next
+            Assert.Equal({&H2002, &H200A, &H200B, &H2005, &H200A}, anPC)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' pei ($10) with the direct page at $0100 pushes the word at $0110, and pld takes it back.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816PushEffectiveIndirect()
+        Dim oCPU As c65816CPU = New65816(&H2000, "D4 10 2B")
+        oCPU.DPReg = &H100
+        oCPU.SetMemory(&H110, &H34) : oCPU.SetMemory(&H111, &H12)
+        oCPU.ExecuteInstruction(False)
+        oCPU.ExecuteInstruction(False)
+        Assert.Equal(&H1234, oCPU.DPReg)
+    End Sub
+
+    ''' <summary>
+    ''' With 16-bit registers the indexed and indirect stores write both bytes of A, X and Y.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816SixteenBitIndexedAndIndirectStores()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " rep #$30", " longa on", " longi on",
+                                    " lda #$3000", " sta $10", " lda #$1234", " ldx #2", " ldy #4", " sta ($10)", " sta ($10),y",
+                                    " sta $3006,x", " sta $3008,y", " sta ($0e,x)", " sta $20,x", " stx $30,y", " sty $40,x", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        ' A failed step shows its error in a message box; closing it stops the run.
+        Dim tmr As Timer = AnswerModal(Of Form)(Sub(dlg) dlg.Close(), Function(f) f.Modal)
+        Try
+            Dim oCPU As c65816CPU = RunToBrk(frm)
+            Assert.Equal(Bytes("34 12 00 00 34 12 00 00 34 12 00 00 34 12"), oCPU.GetRAMBuffer(&H3000, &H300D))
+            Assert.Equal(Bytes("34 12"), oCPU.GetRAMBuffer(&H22, &H23))
+            Assert.Equal(Bytes("02 00"), oCPU.GetRAMBuffer(&H34, &H35))
+            Assert.Equal(Bytes("04 00"), oCPU.GetRAMBuffer(&H42, &H43))
+        Finally
+            tmr.Stop()
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The listing up to $FFFF steps back over instructions of their own length: with lda #5 at
+    ''' $FFFA, sta $d020 at $FFFC and nop at $FFFF, both emulators list the lda and sta lines where
+    ''' they start and no line at $FFFE.
+    ''' </summary>
+    <Fact>
+    Public Sub ListsBackwardOverInstructionsOfDifferentLengths()
+        Dim o6510 As c6510CPU = New6510(&HFFFA, "A9 05 8D 20 D0 EA")
+        Dim frm As frmDebugger = DebugProject(NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$fffa", " lda #5", " sta $d020", " nop")))
+        Try
+            Dim o65816 As c65816CPU = frm.oEMU
+            For Each szListing As String In {o6510.ShowDisassemblyRenderBackwards(&HFFFF), o65816.ShowDisassemblyRenderBackwards(&HFFFF)}
+                Assert.Matches("FFFC .*8D 20 D0 +STA \$D020", szListing)
+                Assert.Matches("FFFA .*A9 05 +LDA #\$05", szListing)
+                Assert.DoesNotContain("FFFE ", szListing)
+            Next
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' With a 16-bit accumulator lsr a shifts $1234 to $091A, and ror a with carry set gives $848D
+    ''' and clears carry.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816SixteenBitShiftsRight()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " rep #$30", " longa on", " longi on",
+                                    " lda #$1234", " lsr a", " sta $3000", " sec", " ror a", " sta $3002", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        ' A failed step shows its error in a message box; closing it stops the run.
+        Dim tmr As Timer = AnswerModal(Of Form)(Sub(dlg) dlg.Close(), Function(f) f.Modal)
+        Try
+            Dim oCPU As c65816CPU = RunToBrk(frm)
+            Assert.Equal(Bytes("1A 09 8D 84"), oCPU.GetRAMBuffer(&H3000, &H3003))
+            Assert.Equal(0, oCPU.SRReg And 1)
+        Finally
+            tmr.Stop()
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
