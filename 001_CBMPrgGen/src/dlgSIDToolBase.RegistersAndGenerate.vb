@@ -472,13 +472,13 @@ Partial Public Class dlgSIDToolBase
             End With
         Next
 
-        ' Resonance and routing: external 8, voices 1 to 3 4, 2 and 1; mode: voice 3 off 128, high,
+        ' Resonance and routing: external 8, voices 1 to 3 1, 2 and 4; mode: voice 3 off 128, high,
         ' band and low pass 64, 32 and 16.
         tbFilter.Value = oSID.byFilterHi * 8 + oSID.byFilterLo
         udResonance.Value = oSID.byResonance >> 4
         udVolume.Value = oSID.byModeVolume And 15
         Dim chkFilter() As CheckBox = {chkFiltExt, chkFilterV1, chkFilterV2, chkFilterV3, chkCutOffV3, chkFiltHighPass, chkFiltBandPass, chkFiltLowPass}
-        Dim nFilterBits() As Integer = {8, 4, 2, 1, 128, 64, 32, 16}
+        Dim nFilterBits() As Integer = {8, 1, 2, 4, 128, 64, 32, 16}
         For i As Integer = 0 To 7
             chkFilter(i).Checked = (If(i < 4, oSID.byResonance, oSID.byModeVolume) And nFilterBits(i)) <> 0
         Next

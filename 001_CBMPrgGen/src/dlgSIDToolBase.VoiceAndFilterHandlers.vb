@@ -112,20 +112,20 @@ Partial Public Class dlgSIDToolBase
         Dim nValue As Byte = 0
 
         ' The resonance goes in the upper four bits, so it must stay within 0 to 15 to fit a byte.
-        ' The lower bits select external input (8) and voices 1 (4), 2 (2) and 3 (1). For example,
-        ' resonance 15 with voice 1 filtered gives 244.
+        ' The lower bits select external input (8) and voices 3 (4), 2 (2) and 1 (1). For example,
+        ' resonance 15 with voice 1 filtered gives 241.
         nValue = CType(udResonance.Value, Long) << 4
         If chkFiltExt.Checked Then
             nValue = CType(nValue Or 8UL, Byte)
         End If
         If chkFilterV1.Checked Then
-            nValue = CType(nValue Or 4UL, Byte)
+            nValue = CType(nValue Or 1UL, Byte)
         End If
         If chkFilterV2.Checked Then
             nValue = CType(nValue Or 2UL, Byte)
         End If
         If chkFilterV3.Checked Then
-            nValue = CType(nValue Or 1UL, Byte)
+            nValue = CType(nValue Or 4UL, Byte)
         End If
         m_cSID.byResonance = nValue
         m_Sid.Write(Constants.SID.FilterRes, nValue)

@@ -13,9 +13,9 @@ Public Class SidToolTests
     ''' <summary>
     ''' Voice 2 plays A in octave 4 (440 Hz: 440 * 2^24 / 1022727 Hz ~ 7217 = $1C31) as a pulse
     ''' (64) with its gate (1) at half width ($800), attack 1 decay 2, sustain 12 release 5; the
-    ''' filter takes voice 2 (2) at resonance 10 and cut-off 700 (low three bits 4, the rest 87),
-    ''' low-pass (16) at volume 15. Voice 2's registers start at 7, the filter's at 21; the chip
-    ''' sits at 54272.
+    ''' filter takes voices 1 (1) and 2 (2) at resonance 10 and cut-off 700 (low three bits 4, the
+    ''' rest 87), low-pass (16) at volume 15. Voice 2's registers start at 7, the filter's at 21;
+    ''' the chip sits at 54272.
     ''' </summary>
     <Fact>
     Public Sub PlaysVoiceAndFilterAndGeneratesTheirPokes()
@@ -35,12 +35,13 @@ Public Class SidToolTests
             dlg.udV2Release.Value = 5
             dlg.tbFilter.Value = 700
             dlg.udResonance.Value = 10
+            dlg.chkFilterV1.Checked = True
             dlg.chkFilterV2.Checked = True
             dlg.chkFiltLowPass.Checked = True
             dlg.btnPlay.PerformClick()
 
             Dim dExpected As New Dictionary(Of Integer, Integer) From {
-                {7, &H31}, {8, &H1C}, {9, 0}, {10, 8}, {11, 65}, {12, &H12}, {13, &HC5}, {21, 4}, {22, 87}, {23, &HA2}, {24, &H1F}}
+                {7, &H31}, {8, &H1C}, {9, 0}, {10, 8}, {11, 65}, {12, &H12}, {13, &HC5}, {21, 4}, {22, 87}, {23, &HA3}, {24, &H1F}}
             Dim abyChip() As Byte = SIDRegisters(dlg)
             Assert.Equal(dExpected, dExpected.Keys.ToDictionary(Function(n) n, Function(n) CInt(abyChip(n))))
 

@@ -39,7 +39,7 @@ Public Class ToolFileTests
 
     ''' <summary>
     ''' Settings > Save writes the SID tool's settings; opening the .stf from the project, as the
-    ''' explorer does, brings the tool up with the same registers written.
+    ''' explorer does, brings the tool up with the same registers written (voice 1 still filtered).
     ''' </summary>
     <Fact>
     Public Sub SavesAndLoadsSIDSettings()
@@ -54,6 +54,7 @@ Public Class ToolFileTests
         oTool.chkV3Saw.Checked = True
         oTool.chkV1Output.Checked = True
         oTool.udResonance.Value = 12
+        oTool.chkFilterV1.Checked = True
         oTool.chkFilterV2.Checked = True
         oTool.chkFiltLowPass.Checked = True
         oTool.udVolume.Value = 7
