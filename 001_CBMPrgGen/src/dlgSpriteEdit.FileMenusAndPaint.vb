@@ -201,7 +201,7 @@ Partial Public Class dlgSpriteEdit
         ' first.
         Dim nPosX As Integer = pbPad.PointToClient(New Point(e.X, e.Y)).X
         Dim nPosY As Integer = pbPad.PointToClient(New Point(e.X, e.Y)).Y
-        If (nPosX >= pbPad.Location.X And nPosX <= pbPad.Location.X + pbPad.Width And nPosY >= pbPad.Location.Y And nPosY <= pbPad.Location.Y + pbPad.Height) Then
+        If (nPosX >= 0 And nPosX < pbPad.Width And nPosY >= 0 And nPosY < pbPad.Height) Then
             Dim mPoint As Point = pbPad.PointToClient(New Point(e.X, e.Y))
 
             ' VB "/" divides as floating point, so Int is needed to get a whole cell index. A pad

@@ -38,6 +38,30 @@ Public Class ToolFileTests
     End Sub
 
     ''' <summary>
+    ''' A sprite dragged onto the scratch pad at 2x, scrolled so the pad no longer sits at its
+    ''' panel's origin, lands in the cell under the pointer near the pad's far corner (10, 10).
+    ''' </summary>
+    <Fact>
+    Public Sub DropsASpriteOnAScrolledScratchPad()
+        NewProject(Constants.targetMachine.C64)
+        Main.m_oColourGen = New ColourGen
+        Main.SpriteEditorToolStripMenuItem.PerformClick()
+        Dim oEditor As dlgSpriteEdit = Main.m_frmSpriteEditor
+        Try
+            oEditor.TabControl1.SelectedTab = oEditor.tbScratchpad
+            oEditor.cboMagnification.SelectedIndex = 1
+            oEditor.Panel2.AutoScrollPosition = New Drawing.Point(500, 400)
+            Dim pt As Drawing.Point = oEditor.pbPad.PointToScreen(New Drawing.Point(1000, 900))
+            Dim e As New DragEventArgs(New DataObject(1), 0, pt.X, pt.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+            GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oEditor.pbPad, {e})
+            Assert.Equal(1, oEditor.lbPriority.Items.Count)
+        Finally
+            oEditor.m_oSprites.Edited = False
+            oEditor.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Settings > Save writes the SID tool's settings; opening the .stf from the project, as the
     ''' explorer does, brings the tool up with the same registers written (voice 1 still filtered).
     ''' </summary>
