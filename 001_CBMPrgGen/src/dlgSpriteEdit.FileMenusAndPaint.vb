@@ -38,10 +38,9 @@ Partial Public Class dlgSpriteEdit
                 Me.Invalidate()
 
                 Dim oInfo As FileInfo = My.Computer.FileSystem.GetFileInfo(oLoadSprites.m_szFilename)
-                Dim szExtension As String = oInfo.Extension
-                ' The title shows the loaded name with the .spt extension, so "ship.bin" is shown
-                ' as "ship.spt".
-                Dim szSpriteFilename As String = oLoadSprites.m_szFilename.Replace(szExtension, ".spt")
+                ' The title shows the loaded name with the .spt extension, so "ship.bin" (or "ship")
+                ' is shown as "ship.spt".
+                Dim szSpriteFilename As String = Path.ChangeExtension(oLoadSprites.m_szFilename, ".spt")
                 oInfo = My.Computer.FileSystem.GetFileInfo(szSpriteFilename)
                 Text = My.Settings.cfgSpriteEdTitle & "[" & oInfo.Name & "]"
                 CommitChange()

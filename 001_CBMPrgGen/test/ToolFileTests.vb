@@ -62,6 +62,31 @@ Public Class ToolFileTests
     End Sub
 
     ''' <summary>
+    ''' File > Load Binary on a file named without an extension: its sprite comes in and the
+    ''' title names it with the .spt extension.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadsBinarySpritesFromAFileWithNoExtension()
+        NewProject(Constants.targetMachine.C64)
+        Dim szFile As String = Main.m_project.Location & "ship"
+        File.WriteAllBytes(szFile, New Byte(64) {})
+        Main.m_oColourGen = New ColourGen
+        Main.SpriteEditorToolStripMenuItem.PerformClick()
+        Dim oEditor As dlgSpriteEdit = Main.m_frmSpriteEditor
+        Try
+            AnswerModal(Of dlgImportFromBinary)(Sub(dlg)
+                                                    dlg.Controls.OfType(Of TextBox)().Single().Text = szFile
+                                                    dlg.AcceptButton.PerformClick()
+                                                End Sub)
+            oEditor.ToolStripMenuItem6.PerformClick()
+            Assert.EndsWith("[ship.spt]", oEditor.Text)
+        Finally
+            oEditor.m_oSprites.Edited = False
+            oEditor.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Settings > Save writes the SID tool's settings; opening the .stf from the project, as the
     ''' explorer does, brings the tool up with the same registers written (voice 1 still filtered).
     ''' </summary>
