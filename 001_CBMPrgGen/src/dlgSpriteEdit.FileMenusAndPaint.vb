@@ -34,6 +34,7 @@ Partial Public Class dlgSpriteEdit
                 txtDescription.Text = m_oSprites.GetSpriteDescription(m_nCurrentSprite)
                 txtSpriteNo.Text = m_nCurrentSprite & " of " & m_oSprites.GetNumSprites()
                 chkMulti.Checked = m_oSprites.GetMultiColour(m_nCurrentSprite)
+                m_bLoading = False
 
                 Me.Invalidate()
 

@@ -63,7 +63,7 @@ Public Class ToolFileTests
 
     ''' <summary>
     ''' File > Load Binary on a file named without an extension: its sprite comes in and the
-    ''' title names it with the .spt extension.
+    ''' title names it with the .spt extension; ticking Multicolour afterwards reaches the sprite.
     ''' </summary>
     <Fact>
     Public Sub LoadsBinarySpritesFromAFileWithNoExtension()
@@ -80,6 +80,8 @@ Public Class ToolFileTests
                                                 End Sub)
             oEditor.ToolStripMenuItem6.PerformClick()
             Assert.EndsWith("[ship.spt]", oEditor.Text)
+            oEditor.chkMulti.Checked = True
+            Assert.True(oEditor.m_oSprites.GetMultiColour(1))
         Finally
             oEditor.m_oSprites.Edited = False
             oEditor.Close()
