@@ -202,10 +202,9 @@ Partial Public Class dlgCharEdit
         m_bAnimating = Not m_bAnimating
 
         If (m_bAnimating) Then
-            ' Convert.ToInt32 throws on text that is not a number, unlike the Val used by the
-            ' validation.
-            m_nStartChar = Convert.ToInt32(txtStartChar.Text)
-            m_nEndChar = Convert.ToInt32(txtEndChar.Text)
+            ' Val reads the leading digits, as the validation that enabled the button does.
+            m_nStartChar = Val(txtStartChar.Text)
+            m_nEndChar = Val(txtEndChar.Text)
 
             m_nAnimInc = 1
             btnAnimate.Text = "Stop"

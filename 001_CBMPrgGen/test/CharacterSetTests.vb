@@ -51,6 +51,31 @@ Public Class CharacterSetTests
     End Sub
 
     ''' <summary>
+    ''' Animate with a start of "3x" (which the range check reads as 3) runs from 3 and stops again.
+    ''' </summary>
+    <Fact>
+    Public Sub AnimatesARangeWhoseStartHasTrailingText()
+        NewProject(Constants.targetMachine.C64)
+        Main.m_oColourGen = New ColourGen
+        Dim szFile As String = Path.Combine(Main.m_project.Location, "chars.cst")
+        File.WriteAllText(szFile, String.Join(vbCrLf, "<?xml version=""1.0"" encoding=""utf-8""?>", "<charset>",
+            "  <FileVersion>2</FileVersion>", "  <Uppercase>True</Uppercase>", "</charset>"))
+
+        FileEventHandler.OpenDataEditor(Constants.sourceFileType.CharData, szFile)
+        Dim dlg As dlgCharEdit = Main.m_frmCharacterEditor
+        Try
+            dlg.txtStartChar.Text = "3x"
+            dlg.txtEndChar.Text = "10"
+            dlg.btnAnimate.PerformClick()
+            Assert.True(dlg.Timer1.Enabled)
+            dlg.btnAnimate.PerformClick()
+            Assert.False(dlg.Timer1.Enabled)
+        Finally
+            dlg.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Copying characters 0 to 3 onto 1 to 4 (ranges that overlap) gives 1 to 4 the old 0 to 3.
     ''' </summary>
     <Fact>
