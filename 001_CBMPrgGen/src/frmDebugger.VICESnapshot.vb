@@ -190,7 +190,8 @@ Partial Public Class frmDebugger
                 End If
 
                 'Load ROM
-                If Not (oSnapShot.GetVICROMBlock(o, expansion) = -1) Then
+                Dim nROMBytes As Integer = oSnapShot.GetVICROMBlock(o, expansion)
+                If Not (nROMBytes = -1) Then
                     ' The ROM buffer is read from the start again: 8 KB + 8 KB + 4 KB, leaving l
                     ' at 20480 before the I/O copy.
                     l = 0
@@ -232,7 +233,9 @@ Partial Public Class frmDebugger
                     End If
 
                     'Copies the I/O content next to the Kernel map in the same order than the VIC did.
-                    For i As Integer = Start To Start + &H3FFF
+                    ' Only bytes the ROM block holds past the character ROM are copied: the rest of
+                    ' the buffer is left over from the RAM, which must not be written over.
+                    For i As Integer = Start To Start + Math.Min(&H3FFF, nROMBytes - l - 1)
                         oEMU.SetMemory(i, o(l))
                         l += 1
                     Next

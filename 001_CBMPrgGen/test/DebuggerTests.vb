@@ -275,6 +275,37 @@ Public Class DebuggerTests
     End Sub
 
     ''' <summary>
+    ''' A VIC 20 snapshot laid under a loaded program (unexpanded: 1 KB at $0000, 4 KB at $1000,
+    ''' colour RAM, then KERNAL, BASIC and character ROM) keeps its RAM next to the ROM it brings.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadsAVIC20SnapshotUnderAProgram()
+        Dim oProject As Project = NewProject(Constants.targetMachine.VIC20)
+        Dim Fill = Function(nCount As Integer, byValue As Byte) Enumerable.Repeat(byValue, nCount)
+        Dim Block = Function(szName As String, abyData As IEnumerable(Of Byte)) Text.Encoding.ASCII.GetBytes(szName.PadRight(16, ChrW(0))).
+            Concat(Bytes("01 00")).Concat(BitConverter.GetBytes(abyData.Count() + 22)).Concat(abyData)
+        Dim szSnapshot As String = oProject.Location & "vic.vsf"
+        IO.File.WriteAllBytes(szSnapshot, Text.Encoding.ASCII.GetBytes("VICE Snapshot File" & ChrW(26)).Concat(Bytes("02 00")).
+            Concat(Text.Encoding.ASCII.GetBytes("VIC20".PadRight(16, ChrW(0)))).
+            Concat(Block("VIC20MEM", Bytes("00").Concat(Fill(1024, &H11)).Concat(Fill(4096, &H22)).Concat(Fill(2048, &H3)))).
+            Concat(Block("VIC20ROM", Bytes("07").Concat(Fill(8192, &HEE)).Concat(Fill(8192, &HBB)).Concat(Fill(4096, &HCC)))).ToArray())
+        IO.File.WriteAllBytes(oProject.Location & "p.prg", Bytes("00 18 EA 60"))
+        CBMPrgGen.My.Settings.cfgOverlay = szSnapshot
+        CBMPrgGen.My.Settings.cfgUseOverlay = True
+
+        Dim frm As New frmDebugger("", False)
+        Try
+            frm.Show()
+            frm.LoadProgramFile(oProject.Location & "p.prg")
+            Dim oCPU As c6510CPU = frm.oEMU
+            Assert.Equal(Bytes("11 22 EA EE BB CC"), {&H10, &H1000, &H1800, &HE000, &HC000, &H8000}.Select(Function(n) CByte(oCPU.GetMemory(n))))
+        Finally
+            CBMPrgGen.My.Settings.cfgUseOverlay = False
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Runs the debugger's program, which stays in bank 0, until it stops (at a brk) and returns
     ''' its CPU.
     ''' </summary>
