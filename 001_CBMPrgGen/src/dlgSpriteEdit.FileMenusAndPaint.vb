@@ -34,14 +34,14 @@ Partial Public Class dlgSpriteEdit
                 txtDescription.Text = m_oSprites.GetSpriteDescription(m_nCurrentSprite)
                 txtSpriteNo.Text = m_nCurrentSprite & " of " & m_oSprites.GetNumSprites()
                 chkMulti.Checked = m_oSprites.GetMultiColour(m_nCurrentSprite)
+                m_bLoading = False
 
                 Me.Invalidate()
 
                 Dim oInfo As FileInfo = My.Computer.FileSystem.GetFileInfo(oLoadSprites.m_szFilename)
-                Dim szExtension As String = oInfo.Extension
-                ' The title shows the loaded name with the .spt extension, so "ship.bin" is shown
-                ' as "ship.spt".
-                Dim szSpriteFilename As String = oLoadSprites.m_szFilename.Replace(szExtension, ".spt")
+                ' The title shows the loaded name with the .spt extension, so "ship.bin" (or "ship")
+                ' is shown as "ship.spt".
+                Dim szSpriteFilename As String = Path.ChangeExtension(oLoadSprites.m_szFilename, ".spt")
                 oInfo = My.Computer.FileSystem.GetFileInfo(szSpriteFilename)
                 Text = My.Settings.cfgSpriteEdTitle & "[" & oInfo.Name & "]"
                 CommitChange()
@@ -201,7 +201,7 @@ Partial Public Class dlgSpriteEdit
         ' first.
         Dim nPosX As Integer = pbPad.PointToClient(New Point(e.X, e.Y)).X
         Dim nPosY As Integer = pbPad.PointToClient(New Point(e.X, e.Y)).Y
-        If (nPosX >= pbPad.Location.X And nPosX <= pbPad.Location.X + pbPad.Width And nPosY >= pbPad.Location.Y And nPosY <= pbPad.Location.Y + pbPad.Height) Then
+        If (nPosX >= 0 And nPosX < pbPad.Width And nPosY >= 0 And nPosY < pbPad.Height) Then
             Dim mPoint As Point = pbPad.PointToClient(New Point(e.X, e.Y))
 
             ' VB "/" divides as floating point, so Int is needed to get a whole cell index. A pad
