@@ -27,7 +27,7 @@ Partial Public Class c65816CPU
     Private m_cWatchList As Collection  ' watch list for use by the debugger (incomplete internal implementation)
     Private m_cBreakPoints As Collection  ' breakpoint list for use by the debugger
     Private m_cLabels As Collection  ' this collection holds all labels the user has set
-    Private m_cTransitions As List(Of cLongAITrans)  ' transitions
+    Private m_cTransitions As New List(Of cLongAITrans)  ' transitions
     Private m_bKeepRunning As Boolean  ' debugger (or external code) control flags
     Public m_nLastInstructionCycles As Integer  ' used by the debugger to display instruction cycles
     Public m_bPageBoundaryCrossed As Boolean  ' used by the debugger to display instruction cycles

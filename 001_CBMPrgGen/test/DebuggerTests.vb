@@ -405,6 +405,14 @@ Public Class DebuggerTests
     End Function
 
     ''' <summary>
+    ''' A program loaded without debug info has no width changes recorded, and still lists.
+    ''' </summary>
+    <Fact>
+    Public Sub Lists65816CodeLoadedWithoutDebugInfo()
+        Assert.Contains("NOP", New65816(&H2000, "EA 00").ShowDisassembly(&H2000))
+    End Sub
+
+    ''' <summary>
     ''' Block moves copy A + 1 bytes: mvn with A = 3 copies $1000-$1003 to $1100 and leaves X and Y
     ''' one past the last byte; mvp copies $1003 down to $1000 into $1203-$1200 and leaves them one
     ''' below it.
