@@ -779,6 +779,7 @@ Partial Public Class c65816CPU
          End If
       Else
          m_nLastInstructionCycles = 0
+         m_PCReg += If(bCOPInst, 2, 1)
       End If
    End Sub
 #End Region

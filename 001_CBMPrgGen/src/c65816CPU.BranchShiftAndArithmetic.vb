@@ -960,7 +960,7 @@ Partial Public Class c65816CPU
     Private Sub CompareStackRelative(ByVal nReg As Integer)
         Dim nValue As Integer = m_byBuffer(m_PCReg + 1)
 
-        Dim nStackValue As Integer = m_byBuffer(m_SPReg - nValue)
+        Dim nStackValue As Integer = m_byBuffer(m_SPReg + nValue)
         Dim nOriginalValue As Integer = nStackValue
 
         If (nReg + 256 - nOriginalValue) > &HFF Then
@@ -978,7 +978,7 @@ Partial Public Class c65816CPU
     Private Sub CompareStackRelativeIndIndexY(ByVal nReg As Integer)
         Dim nValue As Integer = m_byBuffer(m_PCReg + 1)
 
-        Dim nLoc As Integer = m_SPReg - nValue - m_YReg
+        Dim nLoc As Integer = m_byBuffer(m_SPReg + nValue) + m_byBuffer(m_SPReg + nValue + 1) * 256 + m_YReg
 
         If nLoc < 0 Then
             nLoc = &H10000 + nLoc

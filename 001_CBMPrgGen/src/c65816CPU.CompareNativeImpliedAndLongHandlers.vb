@@ -279,6 +279,7 @@ Partial Public Class c65816CPU
             End If
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 1
         End If
 
     End Sub
@@ -841,9 +842,8 @@ Partial Public Class c65816CPU
                 m_nLastInstructionCycles = 8
             End If
         Else
-            ' PC is not stepped here when not executing, unlike the short handlers.
-            ' JMPAbsoluteLong and RTLImplied behave the same way.
             m_nLastInstructionCycles = 0
+            m_PCReg += 4
         End If
 
     End Sub
@@ -935,6 +935,7 @@ Partial Public Class c65816CPU
             End If
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 4
         End If
 
     End Sub

@@ -547,12 +547,13 @@ Partial Public Class c65816CPU
                 Return
             End If
 
-            ' A jump replaces the PC outright, so none of the jump or branch handlers add an
-            ' instruction length, even when m_bExecute is False.
+            ' A jump replaces the PC outright, so no instruction length is added; when not
+            ' executing, the PC steps past the instruction instead.
             m_PCReg = nAddress
             m_nLastInstructionCycles = 6
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 3
         End If
     End Sub
 
@@ -588,6 +589,7 @@ Partial Public Class c65816CPU
             m_nLastInstructionCycles = 8
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 3
         End If
     End Sub
 
@@ -606,6 +608,7 @@ Partial Public Class c65816CPU
             m_nLastInstructionCycles = 4
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 3
         End If
     End Sub
 
@@ -629,6 +632,7 @@ Partial Public Class c65816CPU
             End If
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 2
         End If
     End Sub
 
@@ -641,10 +645,10 @@ Partial Public Class c65816CPU
                 Return
             End If
 
-            ' Stack relative indirect indexed: the address is SP - offset - Y. SP $01F0, offset
-            ' $03 and Y $02 give $01EB, which must not go below zero.
+            ' Stack relative indirect indexed: the pointer is the word at SP + offset, and Y is
+            ' added to it. SP $01F0, offset $03, $00 $30 at $01F3 and Y $02 give $3002.
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg Or m_byBuffer(m_SPReg - byOffset - m_YReg)
+            m_AReg = m_AReg Or m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
 
             Set65816Flags(m_AReg)
 
@@ -670,7 +674,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg And m_byBuffer(m_SPReg - byOffset - m_YReg)
+            m_AReg = m_AReg And m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
 
             Set65816Flags(m_AReg)
 
@@ -702,7 +706,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg Xor m_byBuffer(m_SPReg - byOffset - m_YReg)
+            m_AReg = m_AReg Xor m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
 
             Set65816Flags(m_AReg)
 
@@ -727,16 +731,14 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset - m_YReg)
+            Dim byData As Integer = m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
 
             m_nLastInstructionCycles = 7
 
             If (DecimalFlagSet()) Then
-                ' The 16-bit add routines are used in both modes. The mode only changes the cycle
-                ' count.
-                AddBCDWithCarry16Bit(byData)
+                If In8BitEmuMode() Then AddBCDWithCarry(byData) Else AddBCDWithCarry16Bit(byData)
             Else
-                AddWithCarry16Bit(byData)
+                If In8BitEmuMode() Then AddWithCarry(byData) Else AddWithCarry16Bit(byData)
             End If
 
             Set65816Flags(m_AReg)
@@ -761,9 +763,9 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_byBuffer(m_SPReg - byOffset - m_YReg) = m_AReg And &HFF
+            m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg) = m_AReg And &HFF
             If Not In8BitEmuMode() Then
-                m_byBuffer(m_SPReg - byOffset - m_YReg + 1) = (m_AReg >> 8) And &HFF
+                m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg + 1) = (m_AReg >> 8) And &HFF
             End If
 
             If Not In8BitEmuMode() Then
@@ -788,7 +790,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_byBuffer(m_SPReg - byOffset - m_YReg)
+            m_AReg = m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
             Set65816Flags(m_AReg)
 
             If Not In8BitEmuMode() Then
@@ -836,7 +838,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset - m_YReg)
+            Dim byData As Integer = m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
 
             If DecimalFlagSet() Then
                 SubBCDWithCarry16Bit(byData)
@@ -867,7 +869,8 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg Or m_byBuffer(m_SPReg - byOffset)
+            m_AReg = m_AReg Or m_byBuffer(m_SPReg + byOffset)
+            Set65816Flags(m_AReg)
 
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 5
@@ -891,7 +894,8 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg And m_byBuffer(m_SPReg - byOffset)
+            m_AReg = m_AReg And m_byBuffer(m_SPReg + byOffset)
+            Set65816Flags(m_AReg)
 
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 5
@@ -915,7 +919,8 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg Xor m_byBuffer(m_SPReg - byOffset)
+            m_AReg = m_AReg Xor m_byBuffer(m_SPReg + byOffset)
+            Set65816Flags(m_AReg)
 
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 5
@@ -939,9 +944,9 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_byBuffer(m_SPReg - byOffset) = m_AReg And &HFF
+            m_byBuffer(m_SPReg + byOffset) = m_AReg And &HFF
             If Not In8BitEmuMode() Then
-                m_byBuffer(m_SPReg - byOffset + 1) = (m_AReg >> 8) And &HFF
+                m_byBuffer(m_SPReg + byOffset + 1) = (m_AReg >> 8) And &HFF
             End If
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 5
@@ -965,13 +970,13 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset)
+            Dim byData As Integer = m_byBuffer(m_SPReg + byOffset)
 
             m_nLastInstructionCycles = 4
             If (DecimalFlagSet()) Then
-                AddBCDWithCarry16Bit(byData)
+                If In8BitEmuMode() Then AddBCDWithCarry(byData) Else AddBCDWithCarry16Bit(byData)
             Else
-                AddWithCarry16Bit(byData)
+                If In8BitEmuMode() Then AddWithCarry(byData) Else AddWithCarry16Bit(byData)
             End If
 
             Set65816Flags(m_AReg)
@@ -1001,7 +1006,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_byBuffer(m_SPReg - byOffset)
+            m_AReg = m_byBuffer(m_SPReg + byOffset)
             Set65816Flags(m_AReg)
             If Not In8BitEmuMode() Then
                 m_nLastInstructionCycles = 5
@@ -1047,7 +1052,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            Dim byData As Integer = m_byBuffer(m_SPReg - byOffset)
+            Dim byData As Integer = m_byBuffer(m_SPReg + byOffset)
 
             If DecimalFlagSet() Then
                 SubBCDWithCarry16Bit(byData)
@@ -1069,8 +1074,8 @@ Partial Public Class c65816CPU
     End Sub
 
     ''' <summary>
-    ''' Both directions truncate A, X and Y to their low 8 bits and set bit 8 of SP. Carry is left as
-    ''' XCEImplied swapped it.
+    ''' Both directions truncate A, X and Y to their low 8 bits and set bit 8 of SP; into emulation
+    ''' mode SP is also cut to page one. Carry is left as XCEImplied swapped it.
     ''' </summary>
     Private Sub ChangeEmulationMode(ByVal bNativeIntoEMUMode As Boolean)
 
@@ -1078,9 +1083,8 @@ Partial Public Class c65816CPU
             m_AReg = m_AReg And &HFF
             m_XReg = m_XReg And &HFF
             m_YReg = m_YReg And &HFF
-            ' Or only sets bit 8, so higher bits stay, e.g. $2050 becomes $2150. SP is forced into
-            ' page one only when it was already below $200.
-            m_SPReg = m_SPReg Or &H100
+            ' SP is forced into page one, keeping its low byte, e.g. $2050 becomes $0150.
+            m_SPReg = (m_SPReg And &HFF) Or &H100
         Else
             m_AReg = m_AReg And &HFF
             m_XReg = m_XReg And &HFF

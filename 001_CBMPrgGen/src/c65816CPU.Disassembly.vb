@@ -43,6 +43,7 @@ Partial Public Class c65816CPU
         ' A negative start would fail on the first buffer read, so it is clamped to the start of
         ' memory.
         If nStartAddress < 0 Then nStartAddress = 0
+        SetLONGAIBefore((DBReg << 16) + nStartAddress)
 
         Dim szRenderLine As String = ""
         Dim nInstAddress As Integer = nStartAddress
@@ -510,6 +511,18 @@ Partial Public Class c65816CPU
     End Function
 
     ''' <summary>
+    ''' Sets the width flags a window starting at this 24-bit address begins with: the reset widths,
+    ''' changed by every width event before it, in address order.
+    ''' </summary>
+    Private Sub SetLONGAIBefore(ByVal nAddress As Integer)
+        m_bLongIActive = My.Settings.cfgLONGION
+        m_bLongAActive = My.Settings.cfgLONGAON
+        For Each nEventAddress As Integer In m_cTransitions.Select(Function(c) c.m_nAddress).Where(Function(n) n < nAddress).Distinct().OrderBy(Function(n) n)
+            UpdateLONGAITransitions(nEventAddress)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Applies every A/I width event recorded at this 24-bit address, in list order. It sets the
     ''' persistent width flags and returns a marker such as "A+I- " for the line. When two events of
     ''' the same kind share an address, the later one decides the flag.
@@ -517,8 +530,8 @@ Partial Public Class c65816CPU
     Private Function UpdateLONGAITransitions(ByVal nAddress As Integer) As String
         Dim szTracePrefix As String = ""
 
-        ' The flags are only changed here. Between matching addresses they keep the width from the
-        ' last line rendered, including lines from an earlier call.
+        ' The flags are only changed here and in SetLONGAIBefore. Between matching addresses they
+        ' keep the width from the last line rendered.
         For Each cEvent As cLongAITrans In m_cTransitions
 
             If cEvent.m_nAddress = nAddress Then
@@ -686,9 +699,8 @@ Partial Public Class c65816CPU
                     If tInstDet.szInst.EndsWith("X") = True _
                         Or tInstDet.szInst.EndsWith("Y") = True Then
 
-                        ' The width comes from state carried over from earlier lines. A window
-                        ' that starts after the last width event still uses whatever width the
-                        ' previous render left set.
+                        ' The width comes from state carried over from earlier lines, which
+                        ' SetLONGAIBefore sets up for the window's start.
                         If m_bLongIActive = True Then
                             ' ldx #$3100
                             ' we have Op and 2 args
@@ -959,6 +971,7 @@ Partial Public Class c65816CPU
             nStartAddress16 = nStartAddress
         End If
         If nStartAddress16 < 0 Then nStartAddress16 = 0
+        SetLONGAIBefore((DBReg << 16) + nStartAddress16)
         nEndAddress = nStartAddress16 + 256
 
         Dim szRenderLine As String = ""

@@ -157,6 +157,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
         End If
 
     End Sub
@@ -278,6 +279,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
 
         End If
 
@@ -336,6 +338,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
 
         End If
 
@@ -370,6 +373,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If IndexRegisterSet() Then m_PCReg += 2 Else m_PCReg += 3
 
         End If
 
@@ -464,6 +468,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
 
         End If
 
@@ -503,6 +508,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If IndexRegisterSet() Then m_PCReg += 2 Else m_PCReg += 3
 
         End If
 
@@ -538,6 +544,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If IndexRegisterSet() Then m_PCReg += 2 Else m_PCReg += 3
 
         End If
 
@@ -605,6 +612,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            If In8BitEmuMode() Then m_PCReg += 2 Else m_PCReg += 3
 
         End If
 
@@ -971,6 +979,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 3
 
         End If
 

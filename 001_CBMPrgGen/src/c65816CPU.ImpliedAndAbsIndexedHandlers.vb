@@ -147,6 +147,7 @@ Partial Public Class c65816CPU
             End If
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 1
         End If
     End Sub
 
@@ -179,6 +180,7 @@ Partial Public Class c65816CPU
             End If
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 1
         End If
     End Sub
 
@@ -434,8 +436,8 @@ Partial Public Class c65816CPU
                 m_nLastInstructionCycles = 5
             End If
         Else
-            ' Unlike the implied and indexed handlers, PC is not advanced when m_bExecute is off.
             m_nLastInstructionCycles = 0
+            m_PCReg += 3
         End If
     End Sub
 

@@ -293,6 +293,7 @@ Partial Public Class c65816CPU
             m_nLastInstructionCycles = 6
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 3
         End If
 
     End Sub

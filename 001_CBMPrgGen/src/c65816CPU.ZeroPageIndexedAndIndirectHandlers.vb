@@ -887,9 +887,8 @@ Partial Public Class c65816CPU
     ''' <summary>
     ''' This is the (dp,X) form. X is added to the operand byte, a pointer is read there with the
     ''' low byte first, and that pointer is the target. For example, operand $20 with X=$04 reads
-    ''' the pointer at $24/$25, and $00/$30 there gives $3000. Unlike most handlers here, m_PCReg
-    ''' moves only on the executing path, by 2 in either mode. A query or a
-    ''' non-executing call leaves it where it was.
+    ''' the pointer at $24/$25, and $00/$30 there gives $3000. m_PCReg moves by 2 in either mode;
+    ''' only a query leaves it where it was.
     ''' </summary>
     Private Sub ADCIndxInd()
         Dim nEffectiveAddress As Integer
@@ -951,6 +950,7 @@ Partial Public Class c65816CPU
 
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 2
         End If
     End Sub
 
@@ -1209,8 +1209,7 @@ Partial Public Class c65816CPU
     ''' <summary>
     ''' This is the (dp),Y form. A pointer is read at the operand byte and the address after it, low
     ''' byte first, and Y is then added. For example, operand $40, with $00 at $40 and $30 at $41
-    ''' and Y=$05, gives $3005. As in ADCIndxInd, m_PCReg moves only on the executing path, by 2 in
-    ''' either mode.
+    ''' and Y=$05, gives $3005. As in ADCIndxInd, m_PCReg moves by 2 in either mode.
     ''' </summary>
     Private Sub ADCIndIndy()
         Dim nEffectiveAddress As Integer
@@ -1281,6 +1280,7 @@ Partial Public Class c65816CPU
             End If
         Else
             m_nLastInstructionCycles = 0
+            m_PCReg += 2
         End If
     End Sub
 

@@ -100,6 +100,12 @@ Public Class DebuggerTests
             Assert.Equal(&H31, anStatus(1))
             Assert.Equal(&H1, anStatus(2))
             Assert.Equal(0, anStatus(4) And &H1)
+            ' Back in emulation mode the stack pointer is cut to page one: $2050 becomes $0150.
+            Dim oNative As c65816CPU = New65816(&H2000, "18 FB C2 30 A2 50 20 9A 38 FB")
+            For n As Integer = 1 To 7
+                oNative.ExecuteInstruction(False)
+            Next
+            Assert.Equal(&H150, oNative.SPReg)
         Finally
             frm.Close()
         End Try
@@ -536,6 +542,75 @@ Public Class DebuggerTests
             Assert.Equal(0, oCPU.SRReg And 1)
         Finally
             tmr.Stop()
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Stack relative operands lie above SP, where PHA and PEA put their bytes: with 1 pushed, $FF
+    ''' adc 1,s in 8-bit emulation mode gives 0 with carry and zero set, ora 1,s then clears zero,
+    ''' and lda (1,s),y after pea $3000 with Y = 2 reads $3002.
+    ''' </summary>
+    <Fact>
+    Public Sub Runs65816StackRelativeOperands()
+        Dim oCPU As c65816CPU = New65816(&H2000, "A9 01 48 A9 FF 18 63 01 03 01 F4 00 30 A0 02 B3 01")
+        oCPU.SetMemory(&H3002, &H5A)
+        For n As Integer = 1 To 5
+            oCPU.ExecuteInstruction(False)
+        Next
+        Assert.Equal(0, oCPU.AReg)
+        Assert.Equal(3, oCPU.SRReg And 3)
+        oCPU.ExecuteInstruction(False)
+        Assert.Equal(1, oCPU.AReg)
+        Assert.Equal(0, oCPU.SRReg And 2)
+        For n As Integer = 1 To 3
+            oCPU.ExecuteInstruction(False)
+        Next
+        Assert.Equal(&H5A, oCPU.AReg)
+    End Sub
+
+    ''' <summary>
+    ''' Skip moves a 65816 program's PC past each instruction without running it: adc ($10,x), a
+    ''' 16-bit lda #, jmp and rts.
+    ''' </summary>
+    <Fact>
+    Public Sub Skips65816InstructionsWithoutRunningThem()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " xce", " rep #$30", " longa on", " longi on",
+                                    " adc ($10,x)", " lda #$1234", " jmp $3000", " rts", " brk"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            For n As Integer = 1 To 3
+                frm.StepProgram()
+            Next
+            Dim anPC As New List(Of Integer)
+            For n As Integer = 1 To 4
+                frm.StepProgramNoRun()
+                anPC.Add(frm.oEMU.PCReg)
+            Next
+            Assert.Equal({&H2006, &H2009, &H200C, &H200D}, anPC)
+            Assert.Equal(0, frm.oEMU.AReg)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A listing that starts between the program's start and a width change reads the immediate
+    ''' there with the width in force at its start, whatever a longer listing before left set.
+    ''' </summary>
+    <Fact>
+    Public Sub Lists65816ImmediatesBeforeAWidthChangeFromAnyStart()
+        Dim oProject As Project = NewProject(Constants.targetMachine.C64,
+            "main.asm", String.Join(vbCrLf, "supercpu", "*=$2000", " clc", " lda #$12", " rep #$20", " longa on", " lda #$1234", " nop"))
+        Dim frm As frmDebugger = DebugProject(oProject)
+        Try
+            Dim oCPU As c65816CPU = frm.oEMU
+            oCPU.ShowDisassembly(&H2000)
+            Dim szListing As String = oCPU.ShowDisassembly(&H2001)
+            Assert.Matches("2001 .*A9 12 +LDA #\$12", szListing)
+            Assert.Matches("2005 .*A9 34 12 +LDA #\$1234", szListing)
+        Finally
             frm.Close()
         End Try
     End Sub
