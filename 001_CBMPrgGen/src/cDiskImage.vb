@@ -171,13 +171,13 @@ Public Class cDiskImage
         If System.IO.File.Exists(FName) Then
 
             result = True
-            ' RawData is replaced even if the size is then rejected.
-            RawData = System.IO.File.ReadAllBytes(FName)
+            ' RawData is replaced only once the size is accepted.
+            Dim FileData() As Byte = System.IO.File.ReadAllBytes(FName)
 
             ' These are upper bounds, one less than the byte counts: D64 683 blocks * 256 =
             ' 174848, D71 1366 * 256 = 349696, D81 3200 * 256 = 819200. Any other size, such
             ' as an image with extra bytes, is rejected.
-            Select Case RawData.GetUpperBound(0)
+            Select Case FileData.GetUpperBound(0)
                 Case 174847
                     DiskType = cDiskImage.DiskTypeEnum.D64
                     Call InitD64(35)
@@ -195,6 +195,7 @@ Public Class cDiskImage
             End Select
 
             If result Then
+                RawData = FileData
                 RealFilename = FName
 
                 BAM = New cBAM
@@ -261,11 +262,12 @@ Public Class cDiskImage
     Public Sub EmptyD64(ByVal FName As String, ByVal szDiskName As String)
 
         Call InitD64(35)
+        DiskType = cDiskImage.DiskTypeEnum.D64
         RealFilename = FName
         ReDim RawData(174847) 'D64 Image
-        DiskImage.BAM = New cBAM
+        BAM = New cBAM
         ' EmptyBAM must run before OccupySector, which changes entries of the new BAM.
-        DiskImage.BAM.EmptyBAM(DirTrack, DirSector, TrackTable, False, cDiskImage.DiskTypeEnum.D64, szDiskName)
+        BAM.EmptyBAM(DirTrack, DirSector, TrackTable, False, cDiskImage.DiskTypeEnum.D64, szDiskName)
         OccupySector(BAMTrack1, BAMSector1)
         OccupySector(DirTrack, DirSector)
 
@@ -281,10 +283,11 @@ Public Class cDiskImage
         Dim I As Integer
 
         Call InitD71(35)
+        DiskType = cDiskImage.DiskTypeEnum.D71
         RealFilename = FName
         ReDim RawData(349695) 'D71 Image
-        DiskImage.BAM = New cBAM
-        DiskImage.BAM.EmptyBAM(DirTrack, DirSector, TrackTable, True, cDiskImage.DiskTypeEnum.D71, szDiskName)
+        BAM = New cBAM
+        BAM.EmptyBAM(DirTrack, DirSector, TrackTable, True, cDiskImage.DiskTypeEnum.D71, szDiskName)
         OccupySector(BAMTrack1, BAMSector1)
         ' All of track 53 is marked used, not only its BAM sector, so data allocation skips
         ' that track.
@@ -314,8 +317,8 @@ Public Class cDiskImage
         DiskType = cDiskImage.DiskTypeEnum.D81
         RealFilename = FName
         ReDim RawData(819199) 'D81 Image
-        DiskImage.BAM = New cBAM
-        DiskImage.BAM.EmptyBAM(DirTrack, DirSector, TrackTable, True, cDiskImage.DiskTypeEnum.D81, szDiskName)
+        BAM = New cBAM
+        BAM.EmptyBAM(DirTrack, DirSector, TrackTable, True, cDiskImage.DiskTypeEnum.D81, szDiskName)
         OccupySector(DirTrack, DirSector)
         OccupySector(BAMTrack1, BAMSector1)
         OccupySector(BAMTrack2, BAMSector2)
@@ -457,14 +460,12 @@ Public Class cDiskImage
 
     ''' <summary>
     ''' Fields are copied one by one, so a field added to cDirEntry has to be added to all three
-    ''' groups or it stays with its slot.
+    ''' groups or it stays with its slot. The link to the next directory block stays with its slot.
     ''' </summary>
     Public Sub SwapDirEntries(ByVal Nr1 As Integer, ByVal Nr2 As Integer)
         Dim tmpEntry As New cDirEntry
 
         If ((Nr1 >= 0) And (Nr2 >= 0) And (Nr1 < DirEntries) And (Nr2 < DirEntries)) Then
-            tmpEntry.LinkTrack = Directory(Nr1).LinkTrack
-            tmpEntry.LinkSector = Directory(Nr1).LinkSector
             tmpEntry.FileType = Directory(Nr1).FileType
             tmpEntry.FileLocked = Directory(Nr1).FileLocked
             tmpEntry.FileScratched = Directory(Nr1).FileScratched
@@ -479,8 +480,6 @@ Public Class cDiskImage
             tmpEntry.NumBytes = Directory(Nr1).NumBytes
             tmpEntry.TrackList = Directory(Nr1).TrackList
 
-            Directory(Nr1).LinkTrack = Directory(Nr2).LinkTrack
-            Directory(Nr1).LinkSector = Directory(Nr2).LinkSector
             Directory(Nr1).FileType = Directory(Nr2).FileType
             Directory(Nr1).FileLocked = Directory(Nr2).FileLocked
             Directory(Nr1).FileScratched = Directory(Nr2).FileScratched
@@ -495,8 +494,6 @@ Public Class cDiskImage
             Directory(Nr1).NumBytes = Directory(Nr2).NumBytes
             Directory(Nr1).TrackList = Directory(Nr2).TrackList
 
-            Directory(Nr2).LinkTrack = tmpEntry.LinkTrack
-            Directory(Nr2).LinkSector = tmpEntry.LinkSector
             Directory(Nr2).FileType = tmpEntry.FileType
             Directory(Nr2).FileLocked = tmpEntry.FileLocked
             Directory(Nr2).FileScratched = tmpEntry.FileScratched

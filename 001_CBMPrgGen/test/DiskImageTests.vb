@@ -104,4 +104,58 @@ Public Class DiskImageTests
         Assert.Equal(New Byte() {1, 8, 96}, CBMPrgGen.DiskModule.LoadFromDisk("UP"))
     End Sub
 
+    ''' <summary>
+    ''' A file of another size is refused and the image opened before stays: a rename then saves
+    ''' that image, at its own size, with the new name.
+    ''' </summary>
+    <Fact>
+    Public Sub ARefusedOpenKeepsTheImageOpenedBefore()
+        Dim szImage As String = TempFile(".d64")
+        Dim szOther As String = TempFile(".d64")
+        File.WriteAllBytes(szOther, New Byte(199999) {})
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "KEEP")
+        Dim oImage As New CBMPrgGen.cDiskImage
+        Assert.True(oImage.OpenDxx(szImage))
+        Assert.False(oImage.OpenDxx(szOther))
+        oImage.ChangeName(0, "RENAMED")
+        Assert.Equal(174848L, New FileInfo(szImage).Length)
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        Assert.Equal("RENAMED", CBMPrgGen.DiskModule.DiskImage.Directory(0).FileName)
+    End Sub
+
+    ''' <summary>
+    ''' An empty D64 made by an image that held a D81 gets the D64 layout and all its free blocks.
+    ''' </summary>
+    <Fact>
+    Public Sub AnEmptyD64MadeAfterAD81HasTheD64Layout()
+        Dim szD81 As String = TempFile(".d81")
+        Dim szD64 As String = TempFile(".d64")
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szD81, "BIG")
+        Dim oImage As New CBMPrgGen.cDiskImage
+        Assert.True(oImage.OpenDxx(szD81))
+        oImage.EmptyD64(szD64, "SMALL")
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szD64))
+        Assert.Equal(664, CBMPrgGen.DiskModule.DiskImage.FreeBlocks)
+    End Sub
+
+    ''' <summary>
+    ''' Swapping the first entry of a directory block with the next one keeps the link to the
+    ''' following block: of nine files over two blocks, all nine are listed again, the first two
+    ''' swapped.
+    ''' </summary>
+    <Fact>
+    Public Sub SwappingTheFirstEntryKeepsTheDirectoryChain()
+        Dim szImage As String = TempFile(".d64")
+        Dim szHostPrg As String = TempFile(".prg")
+        File.WriteAllBytes(szHostPrg, {1, 8, 96})
+        CBMPrgGen.DiskModule.CreateEmptyDisk(szImage, "NINE")
+        For n As Integer = 1 To 9
+            Assert.True(CBMPrgGen.DiskModule.DiskImage.CopyToDisk("F" & n, szHostPrg))
+        Next
+        CBMPrgGen.DiskModule.DiskImage.SwapDirEntries(0, 1)
+        Assert.True(CBMPrgGen.DiskModule.OpenDisk(szImage))
+        Assert.Equal({"F2", "F1", "F3", "F4", "F5", "F6", "F7", "F8", "F9"},
+                     CBMPrgGen.DiskModule.DiskImage.Directory.Take(9).Select(Function(d) d.FileName))
+    End Sub
+
 End Class
