@@ -77,7 +77,8 @@ Partial Public Class dlgSpriteEdit
             With m_oSprites
                 Dim nNumSprites As Integer = .GetNumSprites()
                 ' Sprites are numbered from 1. Each takes 21 rows of 3 bytes, 63 bytes, or 64 with
-                ' padding. From address 8192 with padding, sprite 2 starts at 8256.
+                ' padding. From address 8192 with padding, sprite 2 starts at 8256. Bytes past the
+                ' end of memory are dropped.
                 For nSprID As Integer = 1 To nNumSprites
                     ' The include-all setting exports every sprite whatever its own include flag.
                     If .GetIncluded(nSprID) Or bIncAll Then
@@ -87,15 +88,15 @@ Partial Public Class dlgSpriteEdit
                             Dim byVal2 As Byte
                             Dim byVal3 As Byte
                             m_oSprites.GetDataRowAsBytes(nSprID, nRow, byVal1, byVal2, byVal3)
-                            frmMain.m_oMemory.m_byRAM(nMemPtr) = byVal1
+                            If nMemPtr <= 65535 Then frmMain.m_oMemory.m_byRAM(nMemPtr) = byVal1
                             nMemPtr += 1
-                            frmMain.m_oMemory.m_byRAM(nMemPtr) = byVal2
+                            If nMemPtr <= 65535 Then frmMain.m_oMemory.m_byRAM(nMemPtr) = byVal2
                             nMemPtr += 1
-                            frmMain.m_oMemory.m_byRAM(nMemPtr) = byVal3
+                            If nMemPtr <= 65535 Then frmMain.m_oMemory.m_byRAM(nMemPtr) = byVal3
                             nMemPtr += 1
                         Next
                         If bPad Then
-                            frmMain.m_oMemory.m_byRAM(nMemPtr) = 0
+                            If nMemPtr <= 65535 Then frmMain.m_oMemory.m_byRAM(nMemPtr) = 0
                             nMemPtr += 1
                         End If
                     End If

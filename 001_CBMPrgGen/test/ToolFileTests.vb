@@ -153,4 +153,31 @@ Public Class ToolFileTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Export > To Memory at $FFF0 writes the sprite's bytes up to the end of memory and drops
+    ''' the rest.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportsSpritesToTheTopOfMemory()
+        NewProject(Constants.targetMachine.C64)
+        Main.m_oColourGen = New ColourGen
+        Main.m_oMemory = New CMemory
+        Main.SpriteEditorToolStripMenuItem.PerformClick()
+        Dim oEditor As dlgSpriteEdit = Main.m_frmSpriteEditor
+        Try
+            For nAddress As Integer = &HFFF0 To &HFFFF
+                Main.m_oMemory.m_byRAM(nAddress) = &HFF
+            Next
+            AnswerModal(Of dlgExportToMemory)(Sub(dlg)
+                                                  dlg.Controls.OfType(Of TextBox)().Single().Text = "$FFF0"
+                                                  dlg.AcceptButton.PerformClick()
+                                              End Sub)
+            oEditor.ToolStripMenuItem8.PerformClick()
+            Assert.All(Main.m_oMemory.m_byRAM.Skip(&HFFF0), Sub(by) Assert.Equal(CByte(0), by))
+        Finally
+            oEditor.m_oSprites.Edited = False
+            oEditor.Close()
+        End Try
+    End Sub
+
 End Class
