@@ -978,11 +978,7 @@ Partial Public Class c65816CPU
     Private Sub CompareStackRelativeIndIndexY(ByVal nReg As Integer)
         Dim nValue As Integer = m_byBuffer(m_PCReg + 1)
 
-        Dim nLoc As Integer = m_byBuffer(m_SPReg + nValue) + m_byBuffer(m_SPReg + nValue + 1) * 256 + m_YReg
-
-        If nLoc < 0 Then
-            nLoc = &H10000 + nLoc
-        End If
+        Dim nLoc As Integer = StackRelativeIndIndexYAddress(nValue)
 
         Dim nOriginalValue As Integer = m_byBuffer(nLoc)
 

@@ -636,6 +636,14 @@ Partial Public Class c65816CPU
         End If
     End Sub
 
+    ''' <summary>
+    ''' Stack relative indirect indexed: the pointer is the word at SP + offset, and Y is added to
+    ''' it. SP $01F0, offset $03, $00 $30 at $01F3 and Y $02 give $3002.
+    ''' </summary>
+    Private Function StackRelativeIndIndexYAddress(ByVal nOffset As Integer) As Integer
+        Return m_byBuffer(m_SPReg + nOffset) + m_byBuffer(m_SPReg + nOffset + 1) * 256 + m_YReg
+    End Function
+
     'new in 65816 (denoted by sr,s)
     Private Sub ORAStackRelativeIndIndexY()
         '65816 only instruction
@@ -645,10 +653,8 @@ Partial Public Class c65816CPU
                 Return
             End If
 
-            ' Stack relative indirect indexed: the pointer is the word at SP + offset, and Y is
-            ' added to it. SP $01F0, offset $03, $00 $30 at $01F3 and Y $02 give $3002.
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg Or m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
+            m_AReg = m_AReg Or m_byBuffer(StackRelativeIndIndexYAddress(byOffset))
 
             Set65816Flags(m_AReg)
 
@@ -674,7 +680,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg And m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
+            m_AReg = m_AReg And m_byBuffer(StackRelativeIndIndexYAddress(byOffset))
 
             Set65816Flags(m_AReg)
 
@@ -706,7 +712,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_AReg Xor m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
+            m_AReg = m_AReg Xor m_byBuffer(StackRelativeIndIndexYAddress(byOffset))
 
             Set65816Flags(m_AReg)
 
@@ -731,7 +737,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            Dim byData As Integer = m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
+            Dim byData As Integer = m_byBuffer(StackRelativeIndIndexYAddress(byOffset))
 
             m_nLastInstructionCycles = 7
 
@@ -763,9 +769,9 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg) = m_AReg And &HFF
+            m_byBuffer(StackRelativeIndIndexYAddress(byOffset)) = m_AReg And &HFF
             If Not In8BitEmuMode() Then
-                m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg + 1) = (m_AReg >> 8) And &HFF
+                m_byBuffer(StackRelativeIndIndexYAddress(byOffset) + 1) = (m_AReg >> 8) And &HFF
             End If
 
             If Not In8BitEmuMode() Then
@@ -790,7 +796,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            m_AReg = m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
+            m_AReg = m_byBuffer(StackRelativeIndIndexYAddress(byOffset))
             Set65816Flags(m_AReg)
 
             If Not In8BitEmuMode() Then
@@ -838,7 +844,7 @@ Partial Public Class c65816CPU
             End If
 
             Dim byOffset As Integer = m_byBuffer(m_PCReg + 1)
-            Dim byData As Integer = m_byBuffer(m_byBuffer(m_SPReg + byOffset) + m_byBuffer(m_SPReg + byOffset + 1) * 256 + m_YReg)
+            Dim byData As Integer = m_byBuffer(StackRelativeIndIndexYAddress(byOffset))
 
             If DecimalFlagSet() Then
                 SubBCDWithCarry16Bit(byData)
